@@ -108,7 +108,7 @@ Public Class ScriptSetting
     End Function
 
     Private Shared Function TryConvertTo(ByVal o As Object, ByVal t As Type, ByRef s As String) As Boolean
-        Dim tc As ComponentModel.TypeConverter = ComponentModel.TypeDescriptor.GetConverter(t)
+        Dim tc As System.ComponentModel.TypeConverter = System.ComponentModel.TypeDescriptor.GetConverter(t)
         If tc Is Nothing Then Return False 'на входе подозрительный тип для преобразования - отменяем
         ' Requiring conversion from String keeps only types whose text TryConvertFrom can parse
         ' back.
@@ -120,7 +120,7 @@ Public Class ScriptSetting
     End Function
 
     Private Shared Function TryConvertFrom(ByVal s As String, ByVal t As Type, ByRef o As Object) As Boolean
-        Dim tc As ComponentModel.TypeConverter = ComponentModel.TypeDescriptor.GetConverter(t)
+        Dim tc As System.ComponentModel.TypeConverter = System.ComponentModel.TypeDescriptor.GetConverter(t)
         If tc Is Nothing Then Return False 'на входе подозрительный тип для преобразования - отменяем
         If tc.CanConvertFrom(GetType(String)) = False Then Return False 'тип не поддерживает преобразование в строку - отменяем
         ' IsValid screens out text the converter cannot parse, such as "abc" for Integer, before
