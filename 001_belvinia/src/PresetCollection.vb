@@ -142,7 +142,7 @@ End Property
         ''' <summary>
         ''' Through the interface, Item yields the name; PresetValue returns the item itself.
         ''' </summary>
-        Private ReadOnly Property PresetNameAt(index As Integer) As String Implements iPresetCollection.Item
+        Private ReadOnly Property PresetNameAt(index As Integer) As String Implements iPresetCollection.PresetName
             Get
                 Return Me(index).PresetName
             End Get

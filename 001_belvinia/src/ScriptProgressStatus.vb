@@ -2,7 +2,7 @@ Imports kbScriptEngine
 
 Namespace belvinia
 Friend Class ScriptProgressStatus
-    Inherits ProgressStatus
+    Inherits kbScriptEngine.ProgressStatus
 
     Public Sub New(ByVal TargetValue As UInteger)
         MyBase.New(TargetValue)
@@ -19,7 +19,7 @@ Friend Class ScriptProgressStatus
         Get
             Dim Result As UInteger = Me.Value
             SyncLock Me.ActiveTasks
-                For Each Progress In Me.ActiveTasks
+                For Each Progress As kbScriptEngine.ProgressStatus In Me.ActiveTasks
                     Result += Progress.Value
                 Next
             End SyncLock

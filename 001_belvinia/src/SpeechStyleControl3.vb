@@ -1,4 +1,4 @@
-Imports StyleUI
+Imports belvinia.StyleUI
 Imports belvinia.userinterface
 
 Namespace belvinia

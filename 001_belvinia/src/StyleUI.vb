@@ -47,5 +47,9 @@ Partial Friend Class StyleUI
         End Function
     End Class
 
+    Friend Interface iKeyedItem(Of T)
+        ReadOnly Property Key As T
+    End Interface
+
 End Class
 End Namespace

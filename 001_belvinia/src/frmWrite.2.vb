@@ -10,7 +10,6 @@ Partial Friend Class frmWrite
 #Region "kbWrite"
 
     Friend Shared derp As Boolean = True
-    Private WithEvents TextProcessor As ProjectProcessorManager
 
     Private Function ShortenFN(FN As String)
         ' Case-insensitive prefix match; the +1 drops the separator after the folder, e.g.

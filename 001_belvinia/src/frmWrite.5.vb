@@ -10,7 +10,7 @@ Partial Friend Class frmWrite
     Dim LibF As New List(Of kbProject)
     Dim LibSel As New List(Of String)
 
-    Dim TextProcessor As New TextProcessing.ProjectProcessorManager(Me)
+    Private WithEvents TextProcessor As New TextProcessing.ProjectProcessorManager(Me)
 
     Dim pQueue As New Dictionary(Of String, WriteTask)
     Dim OpenQ As New Queue(Of String)

@@ -19,7 +19,7 @@ Class frmVST
     Friend Sub LoadPresets()
         tProgramms.Items.Clear()
         For i As Integer = 0 To plugin.Plugin.PluginInfo.ProgramCount - 1
-            tProgramms.Items.Add(CType(plugin.Plugin.PluginCommandStub, Jacobi.Vst.Core.IVstPluginCommands20).GetProgramNameIndexed(i))
+            tProgramms.Items.Add(CType(plugin.Plugin.PluginCommandStub, Global.Jacobi.Vst.Core.IVstPluginCommands20).GetProgramNameIndexed(i))
         Next
     End Sub
 
@@ -52,8 +52,8 @@ Class frmVST
 
         For i As Integer = 0 To plugin.Plugin.PluginInfo.ParameterCount - 1
             Dim lbl As New Label With {.AutoSize = True}
-            lbl.Text = CType(plugin.Plugin.PluginCommandStub, Jacobi.Vst.Core.IVstPluginCommands10).GetParameterName(i) & "=" & plugin.Plugin.PluginCommandStub.GetParameter(i)
-            lbl.Tag = CType(plugin.Plugin.PluginCommandStub, Jacobi.Vst.Core.IVstPluginCommands10).GetParameterName(i)
+            lbl.Text = CType(plugin.Plugin.PluginCommandStub, Global.Jacobi.Vst.Core.IVstPluginCommands10).GetParameterName(i) & "=" & plugin.Plugin.PluginCommandStub.GetParameter(i)
+            lbl.Tag = CType(plugin.Plugin.PluginCommandStub, Global.Jacobi.Vst.Core.IVstPluginCommands10).GetParameterName(i)
             ' Sliders run 0..1000 over the plugin's 0..1 parameter range, so 0.25 shows as 250;
             ' Tag carries the parameter index and label for the change handler.
             Dim tr As New TrackBar With {.Orientation = Orientation.Horizontal, .TickStyle = TickStyle.None, .Tag = New Object() {i, lbl}, _

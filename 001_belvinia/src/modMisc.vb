@@ -124,6 +124,9 @@ Module modMisc
             Return IO.Path.Combine(IO.Path.GetPathRoot(Application.StartupPath), "pr\BelviNia\trunk\Help")
         End Get
     End Property
+    Friend Function CoreCount() As Integer
+        Return CPUinfo.CPUThreadCount
+    End Function
     Friend Function GetSystemNfo() As String
         Dim inf As New System.Text.StringBuilder
         Dim key As RegistryKey = Registry.LocalMachine

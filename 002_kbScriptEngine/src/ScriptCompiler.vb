@@ -86,12 +86,12 @@ Public Class ScriptCompiler
                                                                    .TreatWarningsAsErrors = False, _
                                                                    .WarningLevel = 4}
                 With _CompilerParameters.ReferencedAssemblies
-                    ' kbScriptEngine.dll is referenced so that compiled scripts can inherit Script
-                    ' and use ProgressStatus.
+                    ' The engine's own assembly is referenced where it was loaded from, so that
+                    ' compiled scripts can inherit Script and use ProgressStatus.
                     .AddRange(New String() {"System.dll", _
                                                      "System.Windows.Forms.dll", _
                                                      "Microsoft.VisualBasic.dll", _
-                                                     "kbScriptEngine.dll", _
+                                                     GetType(Script).Assembly.Location, _
                                                      "System.Xml.dll", _
                                                      "System.Xml.Linq.dll"})
                 End With

@@ -20,8 +20,8 @@ Public Class ScriptSetting
         If control Is Nothing Then Return
 
         Select Case Me.ControlType
-            Case ScriptSettingControlType.TextBox : DirectCast(control, CheckBox).Checked = CBool(v)
-            Case ScriptSettingControlType.CheckBox : DirectCast(control, TextBox).Text = CStr(v)
+            Case ScriptSettingControlType.CheckBox : DirectCast(control, CheckBox).Checked = CBool(v)
+            Case ScriptSettingControlType.TextBox : DirectCast(control, TextBox).Text = CStr(v)
             Case ScriptSettingControlType.ComboBox, _
                  ScriptSettingControlType.DropDown : DirectCast(control, ComboBox).Text = CStr(v)
         End Select
@@ -31,8 +31,8 @@ Public Class ScriptSetting
         If control Is Nothing Then Return Nothing
 
         Select Case Me.ControlType
-            Case ScriptSettingControlType.TextBox : Return DirectCast(control, CheckBox).Checked
-            Case ScriptSettingControlType.CheckBox : Return DirectCast(control, TextBox).Text
+            Case ScriptSettingControlType.CheckBox : Return DirectCast(control, CheckBox).Checked
+            Case ScriptSettingControlType.TextBox : Return DirectCast(control, TextBox).Text
             Case ScriptSettingControlType.ComboBox, _
                  ScriptSettingControlType.DropDown : Return DirectCast(control, ComboBox).Text
             Case Else : Return Nothing
@@ -46,17 +46,17 @@ Public Class ScriptSetting
         ' ValueList.
         If Me.ControlType = ScriptSettingControlType.Default Then
             If vType Is GetType(Boolean) Then
-                Me.ControlType = ScriptSettingControlType.TextBox
+                Me.ControlType = ScriptSettingControlType.CheckBox
             ElseIf Me.ValueList IsNot Nothing AndAlso _
                    Me.ValueList.Length > 0 Then
                 Me.ControlType = ScriptSettingControlType.ComboBox
             Else
-                Me.ControlType = ScriptSettingControlType.CheckBox
+                Me.ControlType = ScriptSettingControlType.TextBox
             End If
         End If
 
         Select Case Me.ControlType
-            Case ScriptSettingControlType.TextBox
+            Case ScriptSettingControlType.CheckBox
                 Dim cb As New CheckBox
                 cb.Text = " "
                 cb.Checked = CBool(value)
@@ -65,13 +65,13 @@ Public Class ScriptSetting
                 cb.CheckAlign = Drawing.ContentAlignment.MiddleLeft
                 Return cb
 
-            Case ScriptSettingControlType.CheckBox
-                Dim s_checkbox As String = String.Empty
+            Case ScriptSettingControlType.TextBox
+                Dim s_textbox As String = String.Empty
                 ' A value whose type has no usable string converter gets no control, and the
                 ' function falls through to return Nothing.
-                If TryConvertTo(value, vType, s_checkbox) Then
+                If TryConvertTo(value, vType, s_textbox) Then
                     Dim tb As New TextBox
-                    tb.Text = s_checkbox
+                    tb.Text = s_textbox
                     tb.Anchor = AnchorStyles.Left Or AnchorStyles.Top Or AnchorStyles.Right
                     tb.Margin = New Padding(3)
                     Return tb
@@ -119,7 +119,7 @@ Public Class ScriptSetting
         Return True
     End Function
 
-    Private Shared Function TryConvertFrom(ByVal s As String, ByVal t As Type, ByRef o As Object) As Boolean
+    Friend Shared Function TryConvertFrom(ByVal s As String, ByVal t As Type, ByRef o As Object) As Boolean
         Dim tc As System.ComponentModel.TypeConverter = System.ComponentModel.TypeDescriptor.GetConverter(t)
         If tc Is Nothing Then Return False 'на входе подозрительный тип для преобразования - отменяем
         If tc.CanConvertFrom(GetType(String)) = False Then Return False 'тип не поддерживает преобразование в строку - отменяем

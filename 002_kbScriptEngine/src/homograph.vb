@@ -6,6 +6,10 @@ Public Class homograph
 
     Private rxHomographs As Regex
 
+    ' The word list, one word a line, read on the first ProcessText call.
+    <ScriptSetting(Name:="Word list")> _
+    Public Property DicPath As String = "d:\Soft\MP3book2005\DIC\homograph.txt"
+
     Public Sub New()
         MyBase.New()
         Me.Name = "Homograph"
@@ -16,7 +20,7 @@ Public Class homograph
 
     Private Sub LoadHDic()
         Dim l As String
-        Dim f As New System.IO.StreamReader("d:\Soft\MP3book2005\DIC\homograph.txt", System.Text.Encoding.Default, True)
+        Dim f As New System.IO.StreamReader(DicPath, System.Text.Encoding.Default, True)
         Dim sb As New Text.StringBuilder
         Do While Not f.EndOfStream
             l = f.ReadLine()

@@ -18,6 +18,7 @@ Friend Interface iDraftProcessor
 
 	Sub Process(ByVal Draft As Draft)
 	Sub Initialize()
+	ReadOnly Property ProcessingFlags As ProcessingFlags
 
 End Interface
 

@@ -30,7 +30,7 @@ Class kbTTSStatus
     Public Property Engine As String
     Public Property TimeoutCount As Integer
 End Class
-<Serializable, kbScriptEngine.XMLSerializable> _
+<Serializable, XMLSerializable> _
 Class kbTTSFMT
 
     Public Property Hz As Integer

@@ -1,6 +1,6 @@
 Namespace belvinia.userinterface
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class SearchTextBox2
+Partial Class SearchTextBox
     Inherits System.Windows.Forms.UserControl
 
     'Пользовательский элемент управления (UserControl) переопределяет метод Dispose для очистки списка компонентов.
@@ -23,7 +23,7 @@ Partial Class SearchTextBox2
     'Не изменяйте ее в редакторе исходного кода.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-    Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(SearchTextBox2))
+    Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(SearchTextBox))
     Me.PictureBox1 = New System.Windows.Forms.PictureBox()
     Me.TextBox1 = New System.Windows.Forms.TextBox()
     Me.ClearButton = New System.Windows.Forms.Button()

@@ -1,5 +1,5 @@
 Namespace belvinia.userinterface
-Public Class SearchTextBox2
+Public Class SearchTextBox
     Public Class SearchEventArgs
         Inherits EventArgs
 

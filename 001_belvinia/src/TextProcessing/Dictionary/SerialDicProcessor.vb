@@ -61,7 +61,7 @@ Class SerialDicProcessor        'Обычная обработка
     End Function
 
 
-    Property Enabled As Boolean = True Implements Plugins.iStringProcessor.Enabled
+    Property Enabled As Boolean = True Implements Plugins.iStringProcessor.Enabled, Plugins.iPlugin.Enabled
     Sub Initialize() Implements Plugins.iStringProcessor.Initialize
     End Sub
 End Class

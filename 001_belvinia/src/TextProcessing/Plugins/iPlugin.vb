@@ -3,6 +3,13 @@ Imports belvinia.kbTextToSpeech
 Namespace belvinia.TextProcessing.Plugins
 
     ''' <summary>
+    ''' What PluginLoader takes from a plug-in DLL; the processor interfaces build on it.
+    ''' </summary>
+    Public Interface iPlugin
+        ReadOnly Property Enabled As Boolean
+    End Interface
+
+    ''' <summary>
     ''' Subclasses that never set ProcessingFlags keep Multiline without External, because the field
     ''' initializer bypasses the setter.
     ''' </summary>
@@ -14,7 +21,7 @@ Namespace belvinia.TextProcessing.Plugins
 
         Public MustOverride Sub Process(ByVal Draft As Draft) Implements iDraftProcessor.Process
 
-        Public Property ProcessingFlags As ProcessingFlags
+        Public Property ProcessingFlags As ProcessingFlags Implements iDraftProcessor.ProcessingFlags
             Protected Set(value As ProcessingFlags)
                 ' Every value assigned through this setter gains the External flag.
                 If value.HasFlag(Plugins.ProcessingFlags.External) Then
@@ -28,7 +35,7 @@ Namespace belvinia.TextProcessing.Plugins
             End Get
         End Property
 
-        Public Property Enabled As Boolean
+        Public Property Enabled As Boolean Implements iPlugin.Enabled
             Get
                 Return _Enabled
             End Get
@@ -50,7 +57,7 @@ Namespace belvinia.TextProcessing.Plugins
 
         Public MustOverride Function Process(ByVal Text As String) As String Implements iStringProcessor.Process
 
-        Public Property Enabled As Boolean Implements iStringProcessor.Enabled
+        Public Property Enabled As Boolean Implements iStringProcessor.Enabled, iPlugin.Enabled
 
         Public Overridable Sub Initialize() Implements iStringProcessor.Initialize
         End Sub

@@ -1,6 +1,6 @@
 Imports System.IO
 
-Namespace belvinia.TextProcessingExperimental.Dictionary
+Namespace belvinia.TextProcessing.Dictionary
     Class DicConfig
 
         ''' <summary>

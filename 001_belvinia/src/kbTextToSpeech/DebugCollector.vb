@@ -1,4 +1,4 @@
-Namespace belvinia.kbTTS
+Namespace belvinia.kbTextToSpeech
 Module DebugCollector
     Friend ttsdebug As New List(Of IkbTTSSynth)
     ''' <summary>

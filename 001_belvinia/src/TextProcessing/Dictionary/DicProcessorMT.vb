@@ -1,13 +1,13 @@
 Imports System.Text.RegularExpressions
 Imports System.Collections.Concurrent
 
-Namespace belvinia.TextProcessingExperimental.Dictionary
+Namespace belvinia.TextProcessing.Dictionary
     ''' <summary>
     ''' Applies dictionary rules to a draft. Exact-word rules are looked up per word, regex rules
     ''' run in parallel, and all replacements are collected as tokens.
     ''' </summary>
     Public Class DicProcessorMT
-        Inherits Plugins.TextProcessingPluginBase
+        Inherits Plugins.DraftProcessorBase
 
 
         Friend RegexRules As New RuleCollection
@@ -70,7 +70,7 @@ Namespace belvinia.TextProcessingExperimental.Dictionary
             Parser.Load(DicFiles, Sub(rule As Rule)
                                       ' c counts every parsed rule, so order values have gaps
                                       ' where the collections reject duplicates or error rules.
-                                      rule.order = c
+                                      rule.Preference = c
                                       c += 1
                                       If Not rule.Optimized Then
                                           RegexRules.Add(rule)
@@ -92,14 +92,14 @@ Namespace belvinia.TextProcessingExperimental.Dictionary
             OptimizedIgnoreCase.Clear()
             OnDicChanged()
         End Sub
-        Public Overrides ReadOnly Property ProcessingFlags As Plugins.ProcessingFlags
+        Public Shadows ReadOnly Property ProcessingFlags As Plugins.ProcessingFlags
             Get
                 Return Plugins.ProcessingFlags.Multiline
             End Get
         End Property
         Public Overrides Sub Process(Processing As Draft)
             ' Only regex rules advance progress; exact-word lookups are not counted.
-            Processing.Progress.Count = RegexRules.Count
+            Processing.Progress.TargetValue = RegexRules.Count
 
             'use ConcurrentBag for multiple threads to synchronize prompts generation
             Dim Repl As New ConcurrentBag(Of Token.DicReplace)
@@ -130,9 +130,9 @@ Namespace belvinia.TextProcessingExperimental.Dictionary
                                                                            ' used; otherwise the pattern and options are passed
                                                                            ' to the static Regex.Matches on every call.
                                                                            If RegexCache Then
-                                                                               mt = r.RegExPattern.Matches(Processing.Text)
+                                                                               mt = r.PatternRegEx.Matches(Processing.Text)
                                                                            Else
-                                                                               mt = Regex.Matches(Processing.Text, r.Pattern, r.RegExOpt)
+                                                                               mt = Regex.Matches(Processing.Text, r.Pattern, r.RegExOptions)
                                                                            End If
                                                                            For Each m As Match In mt
                                                                                If r.IsNumeric Then
@@ -153,10 +153,10 @@ Namespace belvinia.TextProcessingExperimental.Dictionary
                                                                                    ' original string. For example, "xabcy" at index 10
                                                                                    ' with MatchOffset 1 and MatchLenOffset 2 gives
                                                                                    ' "abc" at index 11.
-                                                                                   Repl.Add(New Token.DicReplace With {.OriginalString = m.Value.Substring(r.MatchOffset, m.Length - r.MatchLenOffset), .ReplacementString = m.Result(r.Result), .Rule = r, .Index = m.Index + r.MatchOffset})
+                                                                                   Repl.Add(New Token.DicReplace With {.OriginalString = m.Value.Substring(r.IndexOffset, m.Length - r.LengthOffset), .ReplacementString = m.Result(r.Result), .Rule = r, .Index = m.Index + r.IndexOffset})
                                                                                End If
                                                                            Next m
-                                                                           Processing.Progress.Position += 1
+                                                                           Processing.Progress.Value += 1
                                                                        End Sub, Processing.CancellationToken)
 
 
