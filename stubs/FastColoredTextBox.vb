@@ -179,6 +179,7 @@ Namespace FastColoredTextBoxNS
             rtb.BorderStyle = Windows.Forms.BorderStyle.None
             rtb.HideSelection = False
             rtb.DetectUrls = False
+            rtb.WordWrap = False
             gutter.Dock = DockStyle.Left
             gutter.Width = 0
             Controls.Add(rtb)
@@ -314,13 +315,17 @@ Namespace FastColoredTextBoxNS
             End Set
         End Property
 
+        Private linesCache As IList(Of String)
         Public ReadOnly Property Lines As IList(Of String)
             Get
-                Dim l As New List(Of String)(starts.Count)
-                For i = 0 To starts.Count - 1
-                    l.Add(GetLineText(i))
-                Next
-                Return l
+                If linesCache Is Nothing Then
+                    Dim l As New List(Of String)(starts.Count)
+                    For i = 0 To starts.Count - 1
+                        l.Add(GetLineText(i))
+                    Next
+                    linesCache = l.AsReadOnly()
+                End If
+                Return linesCache
             End Get
         End Property
 
@@ -365,18 +370,25 @@ Namespace FastColoredTextBoxNS
             If jumpToCaret Then rtb.ScrollToCaret()
         End Sub
 
+        ''' <summary>Removes whole lines, hidden marks and styles of the others staying.</summary>
         Public Sub RemoveLines(iLines As List(Of Integer))
-            For Each i In iLines.Distinct().OrderByDescending(Function(x) x)
-                If i < 0 OrElse i >= starts.Count Then Continue For
-                If starts.Count = 1 Then
-                    Replace(0, _text.Length, "")
-                ElseIf i < starts.Count - 1 Then
-                    Replace(starts(i), starts(i + 1), "")
-                Else
-                    Replace(starts(i) - 1, _text.Length, "")
-                End If
+            Dim drop As New HashSet(Of Integer)(iLines)
+            Dim sb As New System.Text.StringBuilder, newMasks As New List(Of UShort), newHidden As New List(Of Boolean)
+            For i = 0 To starts.Count - 1
+                If drop.Contains(i) Then Continue For
+                If newHidden.Count > 0 Then sb.Append(vbLf) : newMasks.Add(0)
+                sb.Append(GetLineText(i))
+                newMasks.AddRange(masks.GetRange(starts(i), LineLength(i)))
+                newHidden.Add(hidden IsNot Nothing AndAlso hidden(i))
             Next
+            If newHidden.Count = 0 Then newHidden.Add(False)
+            Dim caretLine = Math.Min(If(drop.Count > 0, drop.Min(), 0), newHidden.Count - 1)
+            _text = sb.ToString()
+            masks = newMasks
+            If hidden IsNot Nothing Then hidden = newHidden
             ShowText()
+            SelectionStart = starts(Math.Max(0, caretLine))
+            rtb.ScrollToCaret()
             OnTextEdited(Range)
         End Sub
 
@@ -465,10 +477,9 @@ Namespace FastColoredTextBoxNS
             rtb.ScrollToCaret()
         End Sub
 
-        ''' <summary>Scrolls the range's start into view, unhiding its line; the selection stays.</summary>
+        ''' <summary>Scrolls the range's start into view, unhiding its line; the caret goes there.</summary>
         Public Sub DoRangeVisible(range As Range, tryToCentre As Boolean)
             If GetVisibleState(range.Start.iLine) = VisibleState.Hidden Then SetVisibleState(range.Start.iLine, VisibleState.Visible)
-            Dim s = rtb.SelectionStart, l = rtb.SelectionLength
             updating = True
             Dim target = PosToBox(range.FromPos)
             If tryToCentre Then
@@ -479,7 +490,6 @@ Namespace FastColoredTextBoxNS
             End If
             rtb.Select(target, 0)
             rtb.ScrollToCaret()
-            rtb.Select(s, l)
             updating = False
         End Sub
 #End Region
@@ -519,6 +529,8 @@ Namespace FastColoredTextBoxNS
         Private Sub PaintStyles(fromPos As Integer, toPos As Integer)
             If toPos <= fromPos Then Return
             Dim s = rtb.SelectionStart, l = rtb.SelectionLength
+            Dim top = rtb.GetCharIndexFromPosition(New Point(1, 1))
+            Dim bottom = rtb.GetCharIndexFromPosition(New Point(rtb.ClientSize.Width - 1, rtb.ClientSize.Height - 1))
             updating = True
             Dim i = fromPos
             While i < toPos
@@ -542,7 +554,14 @@ Namespace FastColoredTextBoxNS
                 End If
                 i = j
             End While
-            rtb.Select(s, l)
+            ' Selecting scrolls the box to the selection, so painting must end in the shown part:
+            ' the selection comes back if it was shown, else the caret goes to the top shown line.
+            If s >= top AndAlso s <= bottom Then
+                rtb.Select(s, l)
+            Else
+                rtb.Select(rtb.TextLength, 0)
+                rtb.Select(top, 0)
+            End If
             updating = False
         End Sub
 
@@ -616,6 +635,7 @@ Namespace FastColoredTextBoxNS
 
         ''' <summary>Recomputes the line starts and which lines the box shows.</summary>
         Private Sub Recount()
+            linesCache = Nothing
             starts = New List(Of Integer) From {0}
             Dim i = _text.IndexOf(vbLf)
             While i >= 0
@@ -704,6 +724,8 @@ Namespace FastColoredTextBoxNS
             dispText = nd
             ' A character typed next to a styled one takes its look in the box; show it plain.
             If styles.Count > 0 Then PaintStyles(a, a + ins.Length)
+            ' Mono's box may leave lines below a new line break unpainted.
+            If ins.Contains(vbLf) OrElse b - a > ins.Length Then rtb.Invalidate()
             UpdateGutter()
             OnTextEdited(New Range(Me, PosToPlace(a), PosToPlace(a + ins.Length)))
         End Sub
@@ -722,6 +744,8 @@ Namespace FastColoredTextBoxNS
         End Sub
 
         Private Sub rtb_SelectionChanged(sender As Object, e As EventArgs) Handles rtb.SelectionChanged
+            ' A selection may scroll the box without a VScroll event.
+            gutter.Invalidate()
             If updating Then Return
             selectionTimer.Stop()
             selectionTimer.Start()
@@ -739,8 +763,8 @@ Namespace FastColoredTextBoxNS
         End Sub
 
         Private Sub rtb_Scrolled(sender As Object, e As EventArgs) Handles rtb.VScroll, rtb.Resize, rtb.MouseWheel, rtb.KeyUp
+            gutter.Invalidate()
             If updating Then Return
-            UpdateGutter()
             visibleTimer.Stop()
             visibleTimer.Start()
         End Sub

@@ -32,6 +32,20 @@ Module DicFunctions
     End Function
 
     ''' <summary>
+    ''' Hides the markup tags of a text from the dictionary: each character inside a tag is moved
+    ''' into the private use area (U+E000 on), where no rule matches it. mark2tag moves them back,
+    ''' so the round trip restores every tag made of characters below U+1900.
+    ''' </summary>
+    Friend Function tag2mark(ByVal txt As String) As String
+        If String.IsNullOrEmpty(txt) Then Return ""
+        Return Regex.Replace(txt, "<[^<>]*>", Function(m As Match) New String(m.Value.Select(Function(c) If(AscW(c) < &H1900, ChrW(&HE000 + AscW(c)), c)).ToArray))
+    End Function
+    Friend Function mark2tag(ByVal txt As String) As String
+        If String.IsNullOrEmpty(txt) Then Return ""
+        Return New String(txt.Select(Function(c) If(AscW(c) >= &HE000 AndAlso AscW(c) < &HF900, ChrW(AscW(c) - &HE000), c)).ToArray)
+    End Function
+
+    ''' <summary>
     ''' Возвращает тип шаблона (из словаря)
     ''' </summary>
     ''' <param name="wrd">Шаблон в PHGX</param>

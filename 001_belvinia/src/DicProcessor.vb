@@ -79,6 +79,10 @@ Friend Class DicProcessor
     ''' </summary>
     Friend SkipDup As Boolean = True
     Friend AllowNumeric As Boolean = True
+    ''' <summary>
+    ''' Upper-case Roman numerals in the text become numbers before the rules run.
+    ''' </summary>
+    Friend AllowRoman As Boolean = False
     Friend SingleThread As Boolean = True
     Private rNum As New MatchEvaluator(AddressOf MatchToNumeric)
     Friend mtPriority As Threading.ThreadPriority = Threading.ThreadPriority.Normal
@@ -279,8 +283,16 @@ Friend Class DicProcessor
         Return Process(txt, New ProgressInfo())
     End Function
 
+    ''' <summary>
+    ''' The older name of Process.
+    ''' </summary>
+    Friend Function Dict(txt As String) As String
+        Return Process(txt)
+    End Function
+
     Friend Function Process(txt As String, Progress As ProgressInfo) As String
         If String.IsNullOrEmpty(txt) Then Return ""
+        If AllowRoman Then txt = RepRoman(txt)
 
         ' "<" and ">" become "ˊ" and "ˋ" for the whole run. Rule results, and "\<" or "\>" in
         ' regex patterns, get the same swap when loaded, so rules match and emit the substitutes.

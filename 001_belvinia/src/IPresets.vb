@@ -7,6 +7,7 @@ Friend Interface iPresetCollection
 	''' </summary>
 	Default ReadOnly Property PresetName(ByVal index As Integer) As String
 	ReadOnly Property Count As Integer
+	ReadOnly Property PresetValue(key As String) As iPresetItem
 
 	Function Contains(key As String) As Boolean
 	Sub AddOrSet(NewItem As Object, Optional index As Integer = -1)

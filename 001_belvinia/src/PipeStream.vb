@@ -84,6 +84,31 @@ Partial Friend Class PipeStream
         _newparam = NewArg
         _upd = True
     End Sub
+    ''' <summary>
+    ''' Runs the program again with the arguments given to UpdateProc: the running one gets the end
+    ''' of its input and its output is copied out before the new one starts, with the same
+    ''' priority, OutStream and error reading.
+    ''' </summary>
+    Private Sub upd(ByVal NewArg As String)
+        WriteStream.Close()
+        If OE AndAlso Not _outThread.Join(60000) Then _outThread.Abort()
+        If showerr AndAlso Not _errThread.Join(5000) Then _errThread.Abort()
+        _Process.WaitForExit()
+        Dim prio As ProcessPriorityClass = _Process.PriorityClass
+        Dim psi As ProcessStartInfo = _Process.StartInfo
+        psi.Arguments = NewArg
+        _Process = New Process With {.StartInfo = psi}
+        _Process.Start()
+        _Process.PriorityClass = prio
+        If showerr Then
+            _errThread = New Thread(AddressOf ReadStdErr) With {.Priority = ThreadPriority.BelowNormal, .IsBackground = True}
+            _errThread.Start()
+        End If
+        If OE Then
+            _outThread = New Thread(AddressOf RedirectOutput) With {.IsBackground = True}
+            _outThread.Start()
+        End If
+    End Sub
     Private ReadOnly Property WriteStream() As Stream
         Get
             Return _Process.StandardInput.BaseStream
@@ -91,6 +116,12 @@ Partial Friend Class PipeStream
     End Property
 #End Region
 #Region "CTOR"
+    ''' <summary>
+    ''' For a program that writes its output itself (to a file named in its arguments).
+    ''' </summary>
+    Public Sub New(ByVal EXEFile As String, ByVal Arguments As String, ByVal ShowStdErr As Boolean, Optional ByVal Prior As Integer = 2)
+        Me.New(EXEFile, Arguments, Nothing, ShowStdErr, 16384, Prior)
+    End Sub
     ''' <summary>
     ''' The process starts here. Stdout is redirected only when OutStream is given, and stderr only
     ''' when ShowStdErr is set. Prior 0, 1, 3 and 4 map to Idle, BelowNormal, AboveNormal and High;

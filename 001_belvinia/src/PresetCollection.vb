@@ -128,7 +128,7 @@ Get
     Return Me(index)
 End Get
 End Property
-Public ReadOnly Property PresetValue( key As String) As iPresetItem
+Public ReadOnly Property PresetValue( key As String) As iPresetItem Implements iPresetCollection.PresetValue
 Get
     Return Me(key)
 End Get

@@ -2,7 +2,7 @@ Imports Jacobi.Vst.Core
 
 Namespace belvinia
 Public Class frmAudioConsole
-    Private fmt As kbTTS.kbTTSFMT = New kbTTS.kbTTSFMT(44100, 32, 2)
+    Private fmt As kbTextToSpeech.kbTTSFMT = New kbTextToSpeech.kbTTSFMT(44100, 32, 2)
     Private Sub PictureBox2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
     End Sub
@@ -95,7 +95,7 @@ Public Class frmAudioConsole
             ' Six digits from 100000 to 999998 plus the file name, e.g. Reverb.dll gives
             ' "(voice_123456_Reverb)".
             Dim vstid As String = "(voice_" & rnd.Next(100000, 999999) & vstfile & ")"
-            While IO.File.Exists(modDataFolder.appPath & "\VSTbanks\" & vstid & ".*")
+            While IO.File.Exists(kbDataFolder.appPath & "\VSTbanks\" & vstid & ".*")
                 vstid = "(voice_" & rnd.Next(100000, 999999) & vstfile & ") "
             End While
             vst.ID = vstid

@@ -40,7 +40,7 @@ Class kbAudioChain
         End If
     End Sub
 
-    Sub New(ByVal InputFormat As kbTTS.kbTTSFMT,
+    Sub New(ByVal InputFormat As kbTextToSpeech.kbTTSFMT,
             ByVal SpeechFX As Boolean, ByVal SpeechFXstring As String,
             ByVal Mixer As Boolean, ByVal MixerFXstring As String,
             ByVal WOdev As Integer)
@@ -241,10 +241,10 @@ Class kbAudioChain
         End Set
     End Property
 
-    Private ReadOnly Property MixFormat() As kbTTS.kbTTSFMT
+    Private ReadOnly Property MixFormat() As kbTextToSpeech.kbTTSFMT
         Get
             If EnableSox Then
-                Dim tmpFMT As New kbTTS.kbTTSFMT(InputFormat.Hz, InputFormat.Bt, InputFormat.Ch)
+                Dim tmpFMT As New kbTextToSpeech.kbTTSFMT(InputFormat.Hz, InputFormat.Bt, InputFormat.Ch)
                 ' Digits after "rate ", optionally after one flag. "rate -v 44100" gives 44100.
                 ' Only the first match counts.
                 Dim m As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(SoxFX, "(?<=rate\ (-[A-z]\ )?)\d+", Text.RegularExpressions.RegexOptions.IgnoreCase)

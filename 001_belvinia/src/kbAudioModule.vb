@@ -28,6 +28,7 @@ Namespace belvinia
     Friend Overridable Property OutStream As Stream
     Friend Overridable Property Bypass As Boolean = False
     Dim _len As Long
+    Dim _OutputFormat As kbTextToSpeech.kbTTSFMT
     Public Overrides Sub Write(buffer() As Byte, offset As Integer, count As Integer)
       If OutStream IsNot Nothing Then OutStream.Write(buffer, offset, count)
       ' Counts bytes even when OutStream is Nothing. Length, Position and Seek all return this

@@ -289,6 +289,16 @@ Friend Class kbProject
         End Property
 
         Public Status As Integer
+        ''' <summary>
+        ''' The block's text after the older dictionary pass (DicProcessor_multithreaded); the
+        ''' current processing keeps its result in Prompt.
+        ''' </summary>
+        Public TextD As String
+        ''' <summary>
+        ''' The block's prompt in the older node format, as the older preparation (kbTextProcessor)
+        ''' builds it.
+        ''' </summary>
+        Public PromptT As kbTTS.TTSprompt
 
     End Class
 
@@ -410,6 +420,34 @@ Friend Class kbProject
             End If
         End Get
     End Property
+
+    ''' <summary>
+    ''' The output folder of this project as GetOutFolder gives it with this tag replacer.
+    ''' </summary>
+    Default Friend ReadOnly Property Item(ByVal TR As kbTagReplacer) As String
+        Get
+            Return GetOutFolder(TR)
+        End Get
+    End Property
+    ''' <summary>
+    ''' The folder the output pattern gives for this project, whether or not OutputFolder is set.
+    ''' </summary>
+    Friend ReadOnly Property DefaultOutput As String
+        Get
+            SyncLock Me
+                Dim own As String = OutputFolder
+                OutputFolder = Nothing
+                Try
+                    Return GetOutFolder()
+                Finally
+                    OutputFolder = own
+                End Try
+            End SyncLock
+        End Get
+    End Property
+    Friend Function GetProjOutputName() As String
+        Return GetOutFolder()
+    End Function
 
     Friend Property IsInvalid As Boolean = False
     Friend Property Errors As New List(Of Exception)

@@ -8,6 +8,14 @@ Namespace belvinia
 <Serializable, XMLSerializable(RootElementName:="settings")> Friend Class kbSettings
     Implements iPropertyNotify
 
+    ''' <summary>
+    ''' Values of TTS.API. 0 is the .NET speech layer, whose text is SSML (the older kbTTS layout
+    ''' picker tests API = 0 for SSML).
+    ''' </summary>
+    Friend Enum enAPILayer
+        SAPI4 = 0
+    End Enum
+
     Public Event PropertyRequested(ByVal sender As Object, ByVal e As PropertyNotifyEventArgs)
     Public Event PropertyChanged(ByVal sender As Object, ByVal e As PropertyNotifyEventArgs)
     ''' <summary>

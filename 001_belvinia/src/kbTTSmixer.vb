@@ -1,6 +1,6 @@
 Namespace belvinia
 Friend Class kbTTSmixer
-    Implements kbTTS.IkbTTSSynth
+    Implements kbTextToSpeech.IkbTTSSynth
 
     ''' <summary>
     ''' Segment separator. Speak sends even-numbered segments to tts1 and odd-numbered ones to tts2,
@@ -12,8 +12,8 @@ Friend Class kbTTSmixer
     ''' Declared WithEvents so that assigning a new engine in SetVoice moves the Handles clauses to
     ''' it.
     ''' </summary>
-    Public WithEvents tts1 As kbTTS.IkbTTSSynth
-    Public WithEvents tts2 As kbTTS.IkbTTSSynth
+    Public WithEvents tts1 As kbTextToSpeech.IkbTTSSynth
+    Public WithEvents tts2 As kbTextToSpeech.IkbTTSSynth
 
     Public IsXML1 As Boolean
     Public IsXML2 As Boolean
@@ -29,7 +29,7 @@ Friend Class kbTTSmixer
 
     Private tLen As Integer
 
-    Public Sub Speak(ByVal TextToSpeak As String, ByVal IsXML As Boolean) Implements kbTTS.IkbTTSSynth.Speak
+    Public Sub Speak(ByVal TextToSpeak As String, ByVal IsXML As Boolean) Implements kbTextToSpeech.IkbTTSSynth.Speak
 
         Dim ss As String() = Split(TextToSpeak, SplitChar)
 
@@ -71,8 +71,8 @@ Friend Class kbTTSmixer
         End If
     End Sub
 
-    Private Sub ttsProgress(ByVal e As kbTTS.kbTTSProgressInfo) Handles tts1.Progress, tts2.Progress
-        Dim xe As New kbTTS.kbTTSProgressInfo
+    Private Sub ttsProgress(ByVal e As kbTextToSpeech.kbTTSProgressInfo) Handles tts1.Progress, tts2.Progress
+        Dim xe As New kbTextToSpeech.kbTTSProgressInfo
         ' Maps the position inside a segment to the whole text. With gPos 2 and e.Position 1, it
         ' reports 3 of gLen 5.
         xe.Position = gPos + e.Position
@@ -81,38 +81,56 @@ Friend Class kbTTSmixer
         RaiseEvent Progress(xe)
     End Sub
 
-    Public Sub Cancel() Implements kbTTS.IkbTTSSynth.Cancel
+    ''' <summary>
+    ''' Speaks the segments one after another, alternating the engines as Speak does, and returns
+    ''' when the last one is spoken.
+    ''' </summary>
+    Public Sub SpeakSync(ByVal TextToSpeak As String, ByVal IsXML As Boolean) Implements kbTextToSpeech.IkbTTSSynth.SpeakSync
+        Dim i As Integer = 0
+        For Each s As String In Split(TextToSpeak, SplitChar)
+            If i Mod 2 = 0 Then tts1.SpeakSync(s, IsXML1) Else tts2.SpeakSync(s, IsXML2)
+            i += 1
+        Next
+    End Sub
+
+    Public ReadOnly Property Speaking As Boolean Implements kbTextToSpeech.IkbTTSSynth.Speaking
+        Get
+            Return Lines.Count > 0 OrElse tts1.Speaking OrElse tts2.Speaking
+        End Get
+    End Property
+
+    Public Sub Cancel() Implements kbTextToSpeech.IkbTTSSynth.Cancel
 
     End Sub
 
-    Public Event Complete(ByVal Success As Boolean) Implements kbTTS.IkbTTSSynth.Complete
+    Public Event Complete(ByVal Success As Boolean) Implements kbTextToSpeech.IkbTTSSynth.Complete
 
-    Public Property Format() As kbTTS.kbTTSFMT Implements kbTTS.IkbTTSSynth.Format
+    Public Property Format() As kbTextToSpeech.kbTTSFMT Implements kbTextToSpeech.IkbTTSSynth.Format
         Get
             Return tts1.Format
         End Get
-        Set(ByVal value As kbTTS.kbTTSFMT)
+        Set(ByVal value As kbTextToSpeech.kbTTSFMT)
             tts1.Format = value
             tts2.Format = value
         End Set
     End Property
 
-    Public Function GetVoices() As String() Implements kbTTS.IkbTTSSynth.GetVoices
+    Public Function GetVoices() As String() Implements kbTextToSpeech.IkbTTSSynth.GetVoices
         Return Nothing
     End Function
 
-    Friend Event Progress(ByVal obj As kbTTS.kbTTSProgressInfo) Implements kbTTS.IkbTTSSynth.Progress
+    Friend Event Progress(ByVal obj As kbTextToSpeech.kbTTSProgressInfo) Implements kbTextToSpeech.IkbTTSSynth.Progress
 
     ''' <summary>
     ''' Both engines write into the same stream, so their audio is appended in speaking order.
     ''' </summary>
-    Public Sub SetOutput(ByRef OutStream As System.IO.Stream) Implements kbTTS.IkbTTSSynth.SetOutput
+    Public Sub SetOutput(ByRef OutStream As System.IO.Stream) Implements kbTextToSpeech.IkbTTSSynth.SetOutput
         Me.OutStream = OutStream
         tts1.SetOutput(OutStream)
         tts2.SetOutput(OutStream)
     End Sub
 
-    Public Function SetVoice(ByVal VoiceString As String) As Boolean Implements kbTTS.IkbTTSSynth.SetVoice
+    Public Function SetVoice(ByVal VoiceString As String) As Boolean Implements kbTextToSpeech.IkbTTSSynth.SetVoice
         MsgBox(VoiceString)
 
         Dim voices() As String = Split(VoiceString, "|")
@@ -120,18 +138,18 @@ Friend Class kbTTSmixer
         ' Expects "prefix:name|prefix:name". The prefix is 5 or 6 characters long. Any other
         ' prefix leaves that engine unchanged, and fewer than two parts throws.
         If voices(0).StartsWith(".NET:") Then
-            tts1 = New kbTTS.kbTTSDotNet
+            tts1 = New kbTextToSpeech.kbTTSDotNet
             tts1.SetVoice(voices(0).Substring(5))
         ElseIf voices(0).StartsWith("SAPI5:") Then
-            tts1 = New kbTTS.kbTTSSpeechLib
+            tts1 = New kbTextToSpeech.kbTTSSpeechLib
             tts1.SetVoice(voices(0).Substring(6))
         End If
 
         If voices(1).StartsWith(".NET:") Then
-            tts2 = New kbTTS.kbTTSDotNet
+            tts2 = New kbTextToSpeech.kbTTSDotNet
             tts2.SetVoice(voices(1).Substring(5))
         ElseIf voices(1).StartsWith("SAPI5:") Then
-            tts2 = New kbTTS.kbTTSSpeechLib
+            tts2 = New kbTextToSpeech.kbTTSSpeechLib
             tts2.SetVoice(voices(1).Substring(6))
         End If
 
@@ -142,9 +160,9 @@ Friend Class kbTTSmixer
 
     End Function
 
-    Public ReadOnly Property Status() As kbTTS.kbTTSStatus Implements kbTTS.IkbTTSSynth.Status
+    Public ReadOnly Property Status() As kbTextToSpeech.kbTTSStatus Implements kbTextToSpeech.IkbTTSSynth.Status
         Get
-            Return kbTTS.kbTTSStatus.Idle
+            Return If(ttsI = 1, tts1, tts2).Status
         End Get
     End Property
 
@@ -162,7 +180,7 @@ Friend Class kbTTSmixer
     End Sub
 
     ' Visual Basic теперь добавляет код, чтобы он правильно реализовывал шаблон высвобождаемого класса.
-    Public Sub Dispose() Implements kbTTS.IkbTTSSynth.Dispose
+    Public Sub Dispose() Implements kbTextToSpeech.IkbTTSSynth.Dispose
         ' Не изменяйте этот код. Поместите код очистки выше в код Dispose(ByVal disposing As Boolean).
         Dispose(True)
         GC.SuppressFinalize(Me)

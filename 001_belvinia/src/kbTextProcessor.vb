@@ -110,8 +110,8 @@ Class kbTextProcessor
                                                   ' DictNumeric runs.
                                                   If Proj.Stat.dictNum And Proj.Stat.DictNumR Then tmpstr = RepRoman(tmpstr)
                                                   If Proj.Stat.dictNum Then tmpstr = DictNumeric(tmpstr)
-                                                  b.Prompt = New kbTTS.TTSprompt
-                                                  An.AnalyseString(tmpstr, b.Prompt)
+                                                  b.PromptT = New kbTTS.TTSprompt
+                                                  An.AnalyseString(tmpstr, b.PromptT)
                                               End Sub)
             '-----2------
         Catch ex As OperationCanceledException
@@ -123,7 +123,7 @@ Class kbTextProcessor
         ' Numbering happens after the parallel loop, in block order, so hyperlink indices run from
         ' 0 across the whole project regardless of thread timing.
         For Each block In Proj.Blocks
-            For Each l In block.Prompt
+            For Each l In block.PromptT
                 If l.NodeType = kbTTS.TTSprompt.NodeType.hyperlink Then
                     DirectCast(l, kbTTS.TTSprompt.NodeHyperlink).index = i
                     i += 1
@@ -148,13 +148,13 @@ Class kbTextProcessor
             ' its block.
             For Each block In Proj.Blocks
                 tmpprompt.Add(New kbTTS.TTSprompt.NodeBlock)
-                For Each p In block.Prompt
+                For Each p In block.PromptT
                     tmpprompt.Add(p)
                 Next
-                block.Prompt.Clear()
+                block.PromptT.Clear()
             Next
             Dim BS As Integer = Settings.Dic.ProcessBufferSize
-            Dim tlen As Long = tmpprompt.Length
+            Dim tlen As Long = tmpprompt.ProcessBuffersLength
             ' Sizes the buffers so their count is a multiple of the thread count. With 100000
             ' chars, a setting of 16384 and 4 threads: td = 6.1, then Int(6.1 / 4 + 1) * 4 = 8, so
             ' BS = 12500.
@@ -262,7 +262,7 @@ Class kbTextProcessor
                 If cnode.NodeType = kbTTS.TTSprompt.NodeType.block Then
                     bindex += 1
                 Else
-                    If bindex >= 0 Then Proj.Blocks(bindex).Prompt.Add(cnode)
+                    If bindex >= 0 Then Proj.Blocks(bindex).PromptT.Add(cnode)
                 End If
             Next
             Proj.Stat.DictHash = CurDictHash
@@ -277,10 +277,10 @@ Class kbTextProcessor
                                                        If po.CancellationToken.IsCancellationRequested Then Return
                                                        Dim b As kbProject.kbProjectBlock = Proj.Blocks(bi)
                                                        Dim Tprom As New kbTTS.TTSprompt
-                                                       For Each n As kbTTS.TTSprompt.Node In b.Prompt
+                                                       For Each n As kbTTS.TTSprompt.Node In b.PromptT
                                                            An.PuncPauses(n, Tprom)
                                                        Next
-                                                       b.Prompt = Tprom
+                                                       b.PromptT = Tprom
                                                    End Sub)
         Catch ex As OperationCanceledException
             Return

@@ -34,7 +34,7 @@ Friend Class testMIX
         ttsm.OutStream = WO
     End Sub
 
-    Private Sub ttsm_Progress(ByVal e As belvinia.kbTTS.kbTTSProgressInfo) Handles ttsm.Progress
+    Private Sub ttsm_Progress(ByVal e As belvinia.kbTextToSpeech.kbTTSProgressInfo) Handles ttsm.Progress
         Me.Text = e.Position & " / " & e.Length & "  [" & e.AudioLength.ToString & "]"
     End Sub
 End Class

@@ -147,16 +147,16 @@ Namespace Nomad.Archive.SevenZip
             Dim s = stream.BaseStream
             Dim isFormat As Boolean
             Select Case format
-                Case KnownSevenZipFormat.Zip : isFormat = Zip.ZipArchive.IsZipFile(s)
-                Case KnownSevenZipFormat.Rar : isFormat = Rar.RarArchive.IsRarFile(s)
-                Case Else : isFormat = SevenZip.SevenZipArchive.IsSevenZipFile(s)
+                Case KnownSevenZipFormat.Zip : isFormat = Global.SharpCompress.Archives.Zip.ZipArchive.IsZipFile(s)
+                Case KnownSevenZipFormat.Rar : isFormat = Global.SharpCompress.Archives.Rar.RarArchive.IsRarFile(s)
+                Case Else : isFormat = Global.SharpCompress.Archives.SevenZip.SevenZipArchive.IsSevenZipFile(s)
             End Select
             s.Position = 0
             If Not isFormat Then Return 1
             Select Case format
-                Case KnownSevenZipFormat.Zip : archive = Zip.ZipArchive.Open(s)
-                Case KnownSevenZipFormat.Rar : archive = Rar.RarArchive.Open(s)
-                Case Else : archive = SevenZip.SevenZipArchive.Open(s)
+                Case KnownSevenZipFormat.Zip : archive = Global.SharpCompress.Archives.Zip.ZipArchive.Open(s)
+                Case KnownSevenZipFormat.Rar : archive = Global.SharpCompress.Archives.Rar.RarArchive.Open(s)
+                Case Else : archive = Global.SharpCompress.Archives.SevenZip.SevenZipArchive.Open(s)
             End Select
             Me.stream = stream
             entries = archive.Entries.ToList()

@@ -183,7 +183,8 @@ Namespace StubSpeech
             Dim wav = RunTool(j, "espeak-ng", args, Text.Encoding.UTF8.GetBytes(j.Text))
             If j.Cancelled Then Return 0
             Dim rawFmt = " -r " & j.Hz & " -e " & If(j.Bits = 8, "unsigned", "signed") & " -b " & j.Bits & " -c " & j.Channels
-            Dim pcm = RunTool(j, "sox", "-V1 -t wav - -t raw" & rawFmt & " -", wav)
+            ' Text with nothing to say gives no WAV at all.
+            Dim pcm = If(wav.Length = 0, wav, RunTool(j, "sox", "-V1 -t wav - -t raw" & rawFmt & " -", wav))
             If j.Cancelled Then Return 0
 
             Dim output = j.Output

@@ -43,22 +43,18 @@ Namespace System.Speech.Synthesis
         Public ReadOnly Property CharacterCount As Integer
         ''' <summary>Audio time already produced when the word starts.</summary>
         Public ReadOnly Property AudioPosition As TimeSpan
-        Public ReadOnly Property Text As String
-        Friend Sub New(position As Integer, count As Integer, audio As TimeSpan, text As String)
+        Friend Sub New(position As Integer, count As Integer, audio As TimeSpan)
             CharacterPosition = position
             CharacterCount = count
             AudioPosition = audio
-            Me.Text = text
         End Sub
     End Class
 
     ''' <summary>Cancelled, Error, and the Prompt as UserState.</summary>
     Public Class SpeakCompletedEventArgs
         Inherits ComponentModel.AsyncCompletedEventArgs
-        Public ReadOnly Property Prompt As Prompt
         Friend Sub New(prompt As Prompt, cancelled As Boolean, err As Exception)
             MyBase.New(err, cancelled, prompt)
-            Me.Prompt = prompt
         End Sub
     End Class
 
@@ -153,7 +149,7 @@ Namespace System.Speech.Synthesis
         End Sub
 
         Private Sub EngineWord(job As EspeakJob, position As Integer, length As Integer, bytePosition As Long, audioPosition As TimeSpan)
-            Dim e As New SpeakProgressEventArgs(position, length, audioPosition, job.Text.Substring(position, length))
+            Dim e As New SpeakProgressEventArgs(position, length, audioPosition)
             Raise(Sub() RaiseEvent SpeakProgress(Me, e))
         End Sub
 

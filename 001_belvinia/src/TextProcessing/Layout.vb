@@ -18,10 +18,10 @@ Namespace belvinia.TextProcessing
             If Settings Is Nothing Then Settings = SettingsContainer.Settings
 
             ' The inline tag format is chosen whenever XMLLayout is off, whatever the API. SSML is
-            ' chosen only for SAPI4.
+            ' chosen only for the .NET API.
             If Not Settings.TTS.XMLLayout Then
                 Return New LayoutELAN()
-            ElseIf Settings.TTS.API = kbSettings.enAPILayer.SAPI4 Then
+            ElseIf Settings.TTS.API = kbTextToSpeech.kbTTSApi.DotNET Then
                 Return New LayoutSSML()
             Else
                 Return New LayoutXML()
@@ -127,9 +127,9 @@ Namespace belvinia.TextProcessing
         End Function
 
         Protected Function GetStyle() As kbTextToSpeech.SpeechStyle
-            Dim res As New kbTextToSpeech.SpeechStyle
+            Dim res As New kbTextToSpeech.SpeechStyle(Nothing)
 
-            Dim rel As New kbTextToSpeech.SpeechStyle, processed As New HashSet(Of kbTextToSpeech.SpeechStyleID)
+            Dim rel As New kbTextToSpeech.SpeechStyle(Nothing), processed As New HashSet(Of kbTextToSpeech.SpeechStyleID)
 
             ' Walks the stack from bottom to top, so the most recently pushed absolute style
             ' decides the base speed, pitch, silences and announcements. IDs missing from the

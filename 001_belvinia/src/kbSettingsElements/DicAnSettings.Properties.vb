@@ -347,6 +347,26 @@ Partial Class DicAnSettings
         End Set
     End Property
     ''' <summary>
+    ''' Whether the analyser shows the context window of the selected word.
+    ''' </summary>
+    Private _ShowContext As Boolean = False
+    Public Event ShowContextChanged As EventHandler
+    Public Property ShowContext As Boolean
+        Get
+            RequestCallback(Me, "ShowContext")
+            Return _ShowContext
+        End Get
+        Set(ByVal value As Boolean)
+            If SettingsContainer.IsDirty(value, _ShowContext) Then
+                _ShowContext = value
+                RaiseEvent ShowContextChanged(Me, New EventArgs)
+                ChangedCallback(Me, "ShowContext")
+            Else
+                _ShowContext = value
+            End If
+        End Set
+    End Property
+    ''' <summary>
     ''' The default has one name and one pattern, each followed by Chr(9), a tab, so the string ends
     ''' in a tab. The backslashes in \b stay single because VB does not escape them. {2,} and {1,5}
     ''' are regex repeat counts, not VB syntax.

@@ -18,6 +18,7 @@ Friend Interface IkbTTSSynth
 	Sub SpeakSync(ByVal TextToSpeak As String, ByVal IsXML As Boolean)
 
 	Event Complete As CompleteEventHandler
+	Event Progress As ProgressEventHandler
 
 	''' <summary>
 	''' ByRef means the implementation may reassign the caller's stream variable.

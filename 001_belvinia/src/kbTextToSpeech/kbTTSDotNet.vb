@@ -48,7 +48,7 @@ Namespace belvinia.kbTextToSpeech
         End Property
 
         Public Event Complete As IkbTTSSynth.CompleteEventHandler Implements IkbTTSSynth.Complete
-        Friend Event Progress As IkbTTSSynth.ProgressEventHandler
+        Friend Event Progress As IkbTTSSynth.ProgressEventHandler Implements IkbTTSSynth.Progress
         Private _voice As String
         Public Function GetVoices() As String() Implements IkbTTSSynth.GetVoices
             If SettingsContainer.Settings.TTS.TroubleShootDisableDotNetManaged Then Return (New String() {})

@@ -54,7 +54,7 @@ Friend Class kbTTSSpeechLib
 
     Private WithEvents tts As SpeechLib.SpVoice
 
-    Friend Event Progress As IkbTTSSynth.ProgressEventHandler
+    Friend Event Progress As IkbTTSSynth.ProgressEventHandler Implements IkbTTSSynth.Progress
     Dim _fmt As kbTTSFMT
     ''' <summary>
     ''' Read once and kept in _fmt. If the output type is not in Slformats, it stays 16000 Hz, 16

@@ -120,7 +120,7 @@ Class WordAnalyser
         Sub()
             Dim partitions As Dictionary(Of List(Of WordAnalyse.word), Draft) = PartitionWords(words, threadpool, priority, reservecores)
             If monitorprogress = True Then
-                _progress = New PartitionedProgressStatus(partitions)
+                _progress = New PartitionedProgressStatus With {.PartitialProgress = New Collections.Concurrent.ConcurrentBag(Of WeightedProgressStatus)(partitions.Values.Select(Function(d) d.Progress))}
             End If
 
             Threading.Tasks.Parallel.ForEach(partitions.Keys,
