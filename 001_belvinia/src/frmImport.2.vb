@@ -85,7 +85,7 @@ Partial Friend Class frmImport
     End Sub
     Private Sub validateblocknames(p As kbProject)
         For Each b In p.Blocks
-            For Each tag In kbTags.AllTags
+            For Each tag As String In kbTags.AllTags
                 b.Name = Replace(b.Name, tag, "", , , CompareMethod.Text)
             Next
             b.Name = Trim(b.Name)

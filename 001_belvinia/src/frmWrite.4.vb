@@ -561,11 +561,11 @@ Partial Friend Class frmWrite
         End If
     End Sub
 
-    Private Sub ListView1_DrawColumnHeader(sender As Object, e As System.Windows.Forms.DrawListViewColumnHeaderEventArgs)
+    Private Sub ListView1_DrawColumnHeader(sender As Object, e As System.Windows.Forms.DrawListViewColumnHeaderEventArgs) Handles ListView1.DrawColumnHeader
         e.DrawDefault = True
     End Sub
 
-    Private Sub ListView1_DrawItem(sender As Object, e As System.Windows.Forms.DrawListViewItemEventArgs)
+    Private Sub ListView1_DrawItem(sender As Object, e As System.Windows.Forms.DrawListViewItemEventArgs) Handles ListView1.DrawItem
         e.DrawDefault = False
     End Sub
 End Class

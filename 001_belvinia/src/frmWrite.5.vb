@@ -7,13 +7,13 @@ Namespace belvinia
 Partial Friend Class frmWrite
     Inherits System.Windows.Forms.Form
 
-    Dim LibF As New List(Of kbProject)
+    Dim LibF As IList(Of kbProject) = New List(Of kbProject)
     Dim LibSel As New List(Of String)
 
     Private WithEvents TextProcessor As New TextProcessing.ProjectProcessorManager(Me)
 
     Dim pQueue As New Dictionary(Of String, WriteTask)
-    Dim OpenQ As New Queue(Of String)
+    Friend OpenQ As New Queue(Of String)
     Dim WrittenStat As New List(Of String())
     Dim menuFixed As Boolean = 0
     Dim SortRev As Boolean = False

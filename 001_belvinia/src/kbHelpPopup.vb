@@ -8,7 +8,7 @@ Namespace belvinia
 ''' resource, in this shape:
 ''' <code>
 ''' &lt;help&gt;
-'''   &lt;topic key="bookinfo" title="Title"&gt;Text, plain or RTF&lt;/topic&gt;
+'''   &lt;topic keyword="bookinfo" title="Title"&gt;Text, plain or RTF&lt;/topic&gt;
 ''' &lt;/help&gt;
 ''' </code>
 ''' With SetToolTips each control with a topic and no tooltip of its own gets the topic's title
@@ -38,9 +38,9 @@ Friend Class kbHelpPopup
             ' Without readable topics the popup simply has nothing to show.
             Return
         End Try
-        For Each n As XmlNode In doc.SelectNodes("/help/topic[@key]")
+        For Each n As XmlNode In doc.SelectNodes("/help/topic[@keyword]")
             Dim title As XmlAttribute = n.Attributes("title")
-            topics(n.Attributes("key").Value) = {If(title Is Nothing, "", title.Value), n.InnerText.Trim}
+            topics(n.Attributes("keyword").Value) = {If(title Is Nothing, "", title.Value), n.InnerText.Trim}
         Next
         If SetToolTips AndAlso tt IsNot Nothing Then SetTips(frm)
     End Sub

@@ -4,9 +4,9 @@ Imports System.Net
 Namespace belvinia
 ''' <summary>
 ''' Collects the hyperlinks met while a book is written and writes them to a page beside the
-''' audio files. The page is the string resource linkshtml: its %links% marks where the list
-''' goes, its other tags (%T% book, %a% author …) are filled by the tag replacer. Each link is
-''' one list item numbered as it is announced (index + 1).
+''' audio files. The page is the string resource linkshtml: its %links% marks where the
+''' numbered list goes, its other tags (%T% book, %a% author …) are filled by the tag replacer.
+''' Each link is numbered as it is announced (index + 1).
 ''' </summary>
 Friend Class kbHyperLinksWriter
     Friend Class Link
@@ -32,11 +32,12 @@ Friend Class kbHyperLinksWriter
     End Sub
 
     Public Sub WriteHTML(ByVal FileName As String, ByVal TagReplacer As kbTagReplacer)
-        Dim list As New System.Text.StringBuilder
+        Dim list As New System.Text.StringBuilder("<ol>" & vbCrLf)
         For Each l As Link In Links
             Dim t As String = If(String.IsNullOrWhiteSpace(l.text), l.href, l.text)
             list.AppendLine(String.Format("<li value=""{0}""><a href=""{1}"">{2}</a></li>", l.index + 1, WebUtility.HtmlEncode(l.href), WebUtility.HtmlEncode(t)))
         Next
+        list.Append("</ol>")
         Dim page As String = My.Resources.linkshtml
         If TagReplacer IsNot Nothing Then page = TagReplacer.ReplaceTags(page)
         File.WriteAllText(FileName, page.Replace("%links%", list.ToString), System.Text.Encoding.UTF8)

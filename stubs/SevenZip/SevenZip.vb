@@ -1,4 +1,4 @@
-' Stand-in for Nomad.Archive.SevenZip (the COM interfaces of the 7-Zip library, which load 7z.dll):
+' Stand-in for Nomad.Archive.SevenZip (the COM interfaces of the native archive library 7z.dll):
 ' only the members 001's ArchiveExtractor calls. The work is handed on to the SharpCompress
 ' package, which reads zip, 7z and rar archives.
 

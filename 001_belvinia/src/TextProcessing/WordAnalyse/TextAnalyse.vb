@@ -12,6 +12,17 @@ Friend Class word
     Public fIndex As Integer
     Public Property DicResult As String
     Public Visible As TriState = TriState.Unknown
+    ''' <summary>
+    ''' The text last analysed and the start of each occurrence of the word in it (frmDicAnContext
+    ''' shows them); kx is the form that is highlighted there.
+    ''' </summary>
+    Public Text As String
+    Public Indices As New List(Of Integer)
+    Public ReadOnly Property kx As String
+        Get
+            Return kr
+        End Get
+    End Property
 
     Private _DicState As TriState = TriState.Unknown
 

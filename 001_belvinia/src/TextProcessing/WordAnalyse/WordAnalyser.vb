@@ -142,6 +142,8 @@ Namespace belvinia.TextProcessing.WordAnalyse
 					wh.isName = isn
 					ht.Add(m.Value, wh)
 				End If
+				If wh.Text IsNot t Then wh.Text = t : wh.Indices.Clear()
+				wh.Indices.Add(m.Index)
 			Next
 
 			_words.Clear()
