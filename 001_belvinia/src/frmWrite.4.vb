@@ -161,7 +161,7 @@ Partial Friend Class frmWrite
         cmenuLib.OwnerItem = Nothing
         cmenuHeader.OwnerItem = Nothing
         kbStats.Load()
-        lmStartEnd.DropDown = Nothing
+        lmStartEnd.DropDownItems.Clear()
         lmStartEnd.Text = "Выбрать блоки для записи"
         lmStartEnd.ShortcutKeyDisplayString = "Ctrl+Shift+W"
         AddHandler lmStartEnd.Click, AddressOf btnWriteProj_Click

@@ -151,7 +151,7 @@ Friend Class frmhlppopup
         hctmr.Start()
     End Sub
 
-    Private WithEvents hctmr As Windows.Forms.Timer
+    Private WithEvents hctmr As New Windows.Forms.Timer
     Private Sub HideCaret(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles hctmr.Tick
         hctmr.Stop()
         If rHelpText IsNot Nothing Then Pinvoke.HideCaret(rHelpText.Handle)

@@ -72,7 +72,25 @@ Friend Class kbHelpPopup
         If c Is Nothing Then Return
         If tt IsNot Nothing Then tt.Hide(frm)
         Dim popup As New frmhlppopup
-        popup.ShowHlp(frm, c.RectangleToScreen(c.ClientRectangle), t(0), t(1))
+        popup.ShowHlp(frm, c.RectangleToScreen(c.ClientRectangle), t(0), ToRtf(t(1)))
     End Sub
+
+    ''' <summary>
+    ''' Plain text is handed to the popup as RTF, with every character beyond ASCII written as
+    ''' \u, so no text box reads it in a code page of its own.
+    ''' </summary>
+    Private Shared Function ToRtf(ByVal s As String) As String
+        If s.StartsWith("{\rtf") Then Return s
+        Dim sb As New System.Text.StringBuilder("{\rtf1\ansi ")
+        For Each ch As Char In s.Replace(vbCrLf, vbLf)
+            Select Case ch
+                Case "\"c, "{"c, "}"c : sb.Append("\"c).Append(ch)
+                Case ChrW(10) : sb.Append("\par ")
+                Case Else
+                    If AscW(ch) < 128 Then sb.Append(ch) Else sb.Append("\u" & CShort(AscW(ch) - If(AscW(ch) > 32767, 65536, 0)) & "?")
+            End Select
+        Next
+        Return sb.Append("}").ToString
+    End Function
 End Class
 End Namespace

@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Net
 
 Namespace belvinia
 ''' <summary>
@@ -31,11 +30,15 @@ Friend Class kbHyperLinksWriter
         Links.Add(New Link With {.href = href, .text = text, .index = index})
     End Sub
 
+    Private Shared Function Escape(ByVal s As String) As String
+        Return s.Replace("&", "&amp;").Replace("<", "&lt;").Replace(">", "&gt;").Replace("""", "&quot;")
+    End Function
+
     Public Sub WriteHTML(ByVal FileName As String, ByVal TagReplacer As kbTagReplacer)
         Dim list As New System.Text.StringBuilder("<ol>" & vbCrLf)
         For Each l As Link In Links
             Dim t As String = If(String.IsNullOrWhiteSpace(l.text), l.href, l.text)
-            list.AppendLine(String.Format("<li value=""{0}""><a href=""{1}"">{2}</a></li>", l.index + 1, WebUtility.HtmlEncode(l.href), WebUtility.HtmlEncode(t)))
+            list.AppendLine(String.Format("<li value=""{0}""><a href=""{1}"">{2}</a></li>", l.index + 1, Escape(l.href), Escape(t)))
         Next
         list.Append("</ol>")
         Dim page As String = My.Resources.linkshtml

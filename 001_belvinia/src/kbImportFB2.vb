@@ -84,7 +84,8 @@ Friend Class kbImportFB2
                     For Each c As XmlNode In sec.ChildNodes
                         If c.LocalName <> "title" Then sb.Append(" ").Append(c.InnerText.Trim)
                     Next
-                    notes(sec.Attributes("id").Value) = sb.ToString.Trim
+                    ' fb2notepost ends the note itself, so its own closing dots go.
+                    notes(sec.Attributes("id").Value) = sb.ToString.Trim.TrimEnd("."c)
                 Next
             End If
         Next

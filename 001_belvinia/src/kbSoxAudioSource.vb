@@ -137,7 +137,8 @@ Friend Class kbSoxAudioSource
 
     Public ReadOnly Property AudioPos As Single
         Get
-            Return _pos / FMT.ABPS
+            ' _pos counts sample frames.
+            Return _pos / FMT.Hz
         End Get
     End Property
 

@@ -151,6 +151,11 @@ Friend Class kbSoxAudioSourceCrossfade
                 If nxt IsNot Nothing Then _curFile = f : RaiseEvent NextTrack(f)
             End If
             Dim want As Integer = count - done
+            If nxt Is Nothing AndAlso FadeTime > 0 AndAlso cur.AudioLen > FadeTime Then
+                ' Reads stop where the fade starts, so the next track comes in on time.
+                Dim toFade As Long = CLng((cur.AudioLen - FadeTime - cur.AudioPos) * FMT.Hz) * frame
+                If toFade >= frame AndAlso toFade < want Then want = CInt(toFade)
+            End If
             Dim got As Integer = ReadFull(cur, buffer, offset + done, want)
             If nxt IsNot Nothing AndAlso got > 0 Then
                 Dim got2 As Integer = ReadFull(nxt, tmp, 0, got)

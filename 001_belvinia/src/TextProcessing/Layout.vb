@@ -18,10 +18,10 @@ Namespace belvinia.TextProcessing
             If Settings Is Nothing Then Settings = SettingsContainer.Settings
 
             ' The inline tag format is chosen whenever XMLLayout is off, whatever the API. SSML is
-            ' chosen only for the .NET API.
+            ' chosen only for SAPI4.
             If Not Settings.TTS.XMLLayout Then
                 Return New LayoutELAN()
-            ElseIf Settings.TTS.API = kbTextToSpeech.kbTTSApi.DotNET Then
+            ElseIf Settings.TTS.API = kbSettings.enAPILayer.SAPI4 Then
                 Return New LayoutSSML()
             Else
                 Return New LayoutXML()
