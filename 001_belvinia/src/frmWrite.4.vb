@@ -277,7 +277,7 @@ Partial Friend Class frmWrite
                 ListView1.Items(i).Selected = True
                 ListView1.Items(i).EnsureVisible()
             Else
-                ListView1.Items(i).Selected = False
+                If ListView1.SelectedIndices.Contains(i) Then ListView1.Items(i).Selected = False
             End If
         Next
         LibColumnResizer.Auto = True

@@ -518,7 +518,7 @@ Partial Friend Class frmWrite
         aa.ShutDown = 0
     End Sub
 
-    Private Sub mmExit_Click(sender As Object, e As EventArgs)
+    Private Sub mmExit_Click(sender As Object, e As EventArgs) Handles mmExit.Click
         Me.Close()
     End Sub
 

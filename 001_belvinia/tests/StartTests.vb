@@ -1,0 +1,68 @@
+Imports belvinia
+Imports belvinia.kbTextToSpeech
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' The start as the user sees it: the program's own entry (My.MyApplication) reads the settings
+''' from the data folder under the user's application data (Mono takes it from XDG_CONFIG_HOME),
+''' goes through its start-up steps and opens frmWrite, whose library list shows the projects of
+''' the data folder's Lib\.
+''' </summary>
+Public Class StartTests
+
+    <Fact>
+    Public Sub StartsFromSettingsToMainWindowWithLibrary()
+        Dim config As String = Path.Combine(Path.GetTempPath(), "BelviNia.Tests." & Guid.NewGuid().ToString("N"))
+        Dim oldConfig As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", config)
+        Try
+            ' A data folder from an earlier run: settings naming a voice espeak-ng has (so the
+            ' start shows no voice message) and one project, saved by the program's own classes.
+            Dim data As String = Path.Combine(config, "BelviNia", "2.1.1.0")
+            Directory.CreateDirectory(Path.Combine(data, "Lib"))
+            Dim voice As String = kbTTSDotNet.CachedVoices.Last()
+            Dim saved As New kbSettings
+            saved.TTS.Engine = "nope"
+            SettingsContainer.SaveSettings(saved, Path.Combine(data, "settings.xml"))
+            Dim project As New kbProject
+            project.Info.Name = "Проверочная книга"
+            project.Info.Author = "Автор"
+            project.Blocks.Add("Глава 1", "Текст первой главы.")
+            project.Save()
+
+            ' Under the test runner the exe folder is the runner's, where the program's own files
+            ' are missing: the check lists them and the user goes on. Once frmWrite is up, its
+            ' library rows are read and it is closed, which ends the program.
+            Dim listSize As Integer = -1, row As String = Nothing, ticks As Integer = 0
+            Dim timer As New Timer With {.Interval = 200}
+            AddHandler timer.Tick,
+                Sub()
+                    ticks += 1
+                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                        If TypeOf f Is frmCheckProgrammFiles Then Console.WriteLine("DBG check: " & DirectCast(f, frmCheckProgrammFiles).TextBox1.Text) : DirectCast(f, frmCheckProgrammFiles).btnContinue.PerformClick()
+                        If TypeOf f Is frmWrite AndAlso f.Visible Then
+                            Dim lv As ListView = DirectCast(f, frmWrite).ListView1
+                            listSize = lv.VirtualListSize
+                            If listSize > 0 Then row = String.Join("|", lv.Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))
+                            timer.Stop()
+                            f.Close()
+                        End If
+                    Next
+                    ' Something else waits for an answer: end the program so the test fails.
+                    If ticks > 25 Then timer.Stop() : Application.Exit()
+                End Sub
+            timer.Start()
+            Global.My.MyApplication.Main(New String() {})
+
+            Console.WriteLine("DBG ticks=" & ticks & " size=" & listSize & " row=" & row & " voice=" & voice & " app=" & kbDataFolder.appPath & " dirs=" & String.Join(",", Directory.GetDirectories(data)))
+            Assert.Equal(voice, SettingsContainer.Settings.TTS.Engine)
+            Assert.Equal(1, listSize)
+            Assert.Contains("Проверочная книга|Автор", row)
+        Finally
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", oldConfig)
+            If Directory.Exists(config) Then Directory.Delete(config, True)
+        End Try
+    End Sub
+
+End Class
