@@ -6,5 +6,11 @@ Namespace belvinia
 ''' </summary>
 Friend Class frmUninstall
     Inherits WindowsApplication1.frmUninstall
+
+    Public Sub New()
+        ' The uninstaller's own search knows only the older unversioned layout; it is handed the
+        ' data folder this program found.
+        _appPath = ScanAppFolder()
+    End Sub
 End Class
 End Namespace

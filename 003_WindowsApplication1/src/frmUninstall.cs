@@ -6,7 +6,7 @@ namespace WindowsApplication1
 {
     public partial class frmUninstall
     {
-        private string _appPath;
+        protected string _appPath;
 
         public frmUninstall()
         {
