@@ -8,7 +8,7 @@ Partial Friend Class frmDiced
 
 
 
-    Private Sub dicList_RetrieveVirtualItem(ByVal sender As Object, ByVal e As System.Windows.Forms.RetrieveVirtualItemEventArgs)
+    Private Sub dicList_RetrieveVirtualItem(ByVal sender As Object, ByVal e As System.Windows.Forms.RetrieveVirtualItemEventArgs) Handles dicList.RetrieveVirtualItem
         ' Guards against the list asking for rows beyond dicEd, for example while VirtualListSize
         ' is still larger than the filtered list.
         If e.ItemIndex > dicEd.Count - 1 Then Return
@@ -47,7 +47,7 @@ Partial Friend Class frmDiced
     End Sub
 
     Private Sub dicList_SearchForVirtualItem(
-       ByVal sender As Object, ByVal e As System.Windows.Forms.SearchForVirtualItemEventArgs)
+       ByVal sender As Object, ByVal e As System.Windows.Forms.SearchForVirtualItemEventArgs) Handles dicList.SearchForVirtualItem
         ' The search wraps from the end back to 0 and stops after one full cycle. No match, or an
         ' exception, leaves e.Index unset.
         Dim ix As Integer = e.StartIndex
@@ -69,7 +69,7 @@ Partial Friend Class frmDiced
         End Try
     End Sub
 
-    Private Sub dicList_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub dicList_SelectedIndexChanged(sender As Object, e As EventArgs) Handles dicList.SelectedIndexChanged
         ' Autosave is off while the controls are filled, because their change handlers call
         ' SaveRule and would otherwise write a half-loaded rule back into dicEdB. It is restored
         ' at endsel on every path.
@@ -391,7 +391,7 @@ endsel:
     End Sub
 
 
-    Private Sub filterDelayTimer_Tick(sender As Object, e As EventArgs)
+    Private Sub filterDelayTimer_Tick(sender As Object, e As EventArgs) Handles filterDelayTimer.Tick
         filterDelayTimer.Enabled = False
         FilterList()
     End Sub

@@ -312,7 +312,6 @@ Partial Friend Class frmWrite
 #Region "Подготовка текста"
 
     Private Sub TextProcessor_ProgressUpdate(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextProcessor.ProgressUpdate
-        Console.WriteLine("DBG progress " & TextProcessor.Key & " " & TextProcessor.Progress.Progress)
         Dim p As kbProject = Nothing
         If kbLibrary.Libb.TryGetValue(TextProcessor.Key, p) Then
             p.Progress = TextProcessor.Progress.Progress * 100
@@ -326,8 +325,6 @@ Partial Friend Class frmWrite
     ''' </summary>
     Private Sub TextProcessor_ProcessComplete(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextProcessor.ProcessComplete
         Dim key As String = TextProcessor.Key
-        Console.WriteLine("DBG complete " & key & " libb=" & String.Join("|", kbLibrary.Libb.Keys.ToArray))
-        Try
         Dim pr As kbProject = TextProcessor.Task.Proj
         Try
             pr.Save()
@@ -343,9 +340,6 @@ Partial Friend Class frmWrite
         End If
         FillLib()
         DiQ()
-        Catch ex As Exception
-        Console.WriteLine("DBG ex " & ex.ToString)
-        End Try
     End Sub
 
 #End Region

@@ -18,12 +18,12 @@ Public Class StartTests
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", config)
         Try
             ' A data folder from an earlier run: settings naming a voice espeak-ng has (so the
-            ' start shows no voice message) and one project, saved by the program's own classes.
+            ' start asks nothing about voices) and one project, saved by the program's own classes.
             Dim data As String = Path.Combine(config, "BelviNia", "2.1.1.0")
             Directory.CreateDirectory(Path.Combine(data, "Lib"))
             Dim voice As String = kbTTSDotNet.CachedVoices.Last()
             Dim saved As New kbSettings
-            saved.TTS.Engine = "nope"
+            saved.TTS.Engine = voice
             SettingsContainer.SaveSettings(saved, Path.Combine(data, "settings.xml"))
             Dim project As New kbProject
             project.Info.Name = "Проверочная книга"
@@ -31,17 +31,21 @@ Public Class StartTests
             project.Blocks.Add("Глава 1", "Текст первой главы.")
             project.Save()
 
-            ' Under the test runner the exe folder is the runner's, where the program's own files
-            ' are missing: the check lists them and the user goes on. Once frmWrite is up, its
-            ' library rows are read and it is closed, which ends the program.
-            Dim listSize As Integer = -1, row As String = Nothing, ticks As Integer = 0
+            ' Under the test runner the exe folder (Application.StartupPath) is the runner's, which
+            ' lacks the program's own files: the file check lists them and the user goes on. Any
+            ' other question is noted and closed. Once frmWrite is up, its library rows are read
+            ' and it is closed, which ends the program.
+            Dim listSize As Integer = -1, row As String = Nothing, questions As New List(Of String)
             Dim timer As New Timer With {.Interval = 200}
             AddHandler timer.Tick,
                 Sub()
-                    ticks += 1
                     For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                        If TypeOf f Is frmCheckProgrammFiles Then Console.WriteLine("DBG check: " & DirectCast(f, frmCheckProgrammFiles).TextBox1.Text) : DirectCast(f, frmCheckProgrammFiles).btnContinue.PerformClick()
-                        If TypeOf f Is frmWrite AndAlso f.Visible Then
+                        If TypeOf f Is frmCheckProgrammFiles Then
+                            DirectCast(f, frmCheckProgrammFiles).btnContinue.PerformClick()
+                        ElseIf f.Modal Then
+                            questions.Add(f.GetType().Name & ": " & f.Text)
+                            f.Close()
+                        ElseIf TypeOf f Is frmWrite AndAlso f.Visible Then
                             Dim lv As ListView = DirectCast(f, frmWrite).ListView1
                             listSize = lv.VirtualListSize
                             If listSize > 0 Then row = String.Join("|", lv.Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))
@@ -49,16 +53,17 @@ Public Class StartTests
                             f.Close()
                         End If
                     Next
-                    ' Something else waits for an answer: end the program so the test fails.
-                    If ticks > 25 Then timer.Stop() : Application.Exit()
                 End Sub
             timer.Start()
+            ' A copy of the program the user runs at the same time would take the start as its
+            ' second instance: this one runs on its own.
+            GetType(Global.My.MyApplication).BaseType.GetProperty("IsSingleInstance", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(Global.My.MyProject.Application, False)
             Global.My.MyApplication.Main(New String() {})
 
-            Console.WriteLine("DBG ticks=" & ticks & " size=" & listSize & " row=" & row & " voice=" & voice & " app=" & kbDataFolder.appPath & " dirs=" & String.Join(",", Directory.GetDirectories(data)))
+            Assert.Empty(questions)
             Assert.Equal(voice, SettingsContainer.Settings.TTS.Engine)
             Assert.Equal(1, listSize)
-            Assert.Contains("Проверочная книга|Автор", row)
+            Assert.StartsWith("Проверочная книга|Автор|", row)
         Finally
             Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", oldConfig)
             If Directory.Exists(config) Then Directory.Delete(config, True)
