@@ -9,8 +9,9 @@ Namespace belvinia
 ''' </summary>
 Friend Class frmUpdate
 
-    ''' <summary>Address of the update notice; any address the web client reads (http, file).</summary>
-    Friend Shared UpdateInfoUrl As String = "http://tts-audiobooks.example/belvinia/update.txt"
+    ''' <summary>Address of the update notice; any address the web client reads (http, file). The
+    ''' update server can't be had here: it is the stand-in notice beside the exe (stubs/update.txt).</summary>
+    Friend Shared UpdateInfoUrl As String = IO.Path.Combine(Application.StartupPath, "update.txt")
 
     Private DownloadPage As String
 
