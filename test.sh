@@ -2,6 +2,7 @@
 # Builds every part and test project of BelviNia.sln, then runs each test assembly with
 # xunit's console runner under Xvfb and Mono, and prints one closing line "N passed, N failed".
 cd "$(dirname "$0")"
+export HOME="${HOME:-/root}"
 export MONO_IOMAP=all
 export PATH="$PWD/stubs:$PATH"
 export NUGET_PACKAGES="${NUGET_PACKAGES:-$HOME/.nuget/packages}"
