@@ -1,29 +1,15 @@
 Namespace belvinia
 ''' <summary>
-''' Report of a speech engine failure (kbTextToSpeech.Initialize.ShowErr). The user goes on
-''' without the voice or ends the program; the caller reads ExitApp after ShowErr returns.
+''' Report of a speech engine failure (kbTextToSpeech.Initialize.ShowErr): the error report with
+''' its own heading. The user goes on without the voice or ends the program; the caller reads
+''' ExitApp after ShowErr returns.
 ''' </summary>
 Friend Class frmTTSError
+    Inherits frmMyError
 
-    ''' <summary>True when the user chose to exit.</summary>
-    Friend ExitApp As Boolean = False
-
-    Friend Sub ShowErr(ByVal text As String, ByVal context As String, ByVal time As Date)
-        ExitApp = False
-        lContext.Text = context & "   " & time.ToString
-        TextBox1.Text = text
-        TextBox1.Select(0, 0)
-        ShowDialog()
-    End Sub
-
-    Private Sub btnContinue_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnContinue.Click
-        ExitApp = False
-        Close()
-    End Sub
-
-    Private Sub btnExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExit.Click
-        ExitApp = True
-        Close()
+    Public Sub New()
+        Label1.Text = "Ошибка речевого синтезатора. Проверьте установленные голоса и настройки синтеза речи."
+        Text = "BelviNia - ошибка синтеза речи"
     End Sub
 
 End Class

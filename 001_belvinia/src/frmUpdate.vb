@@ -28,7 +28,7 @@ Friend Class frmUpdate
     End Sub
 
     Private Shared Function ReadNotice() As String
-        Using wc As New System.Net.WebClient
+        Using wc As New WebClient
             wc.Encoding = System.Text.Encoding.UTF8
             Return wc.DownloadString(UpdateInfoUrl)
         End Using

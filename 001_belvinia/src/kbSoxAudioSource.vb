@@ -137,8 +137,7 @@ Friend Class kbSoxAudioSource
 
     Public ReadOnly Property AudioPos As Single
         Get
-            ' _pos counts sample frames.
-            Return _pos / FMT.Hz
+            Return _pos / FMT.ABPS
         End Get
     End Property
 
