@@ -13,61 +13,48 @@ Public Class StartTests
 
     <Fact>
     Public Sub StartsFromSettingsToMainWindowWithLibrary()
-        Dim config As String = Path.Combine(Path.GetTempPath(), "BelviNia.Tests." & Guid.NewGuid().ToString("N"))
-        Dim oldConfig As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
-        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", config)
-        Try
-            ' A data folder from an earlier run: settings naming a voice espeak-ng has (so the
-            ' start asks nothing about voices) and one project, saved by the program's own classes.
-            Dim data As String = Path.Combine(config, "BelviNia", "2.1.1.0")
-            Directory.CreateDirectory(Path.Combine(data, "Lib"))
-            Dim voice As String = kbTTSDotNet.CachedVoices.Last()
-            Dim saved As New kbSettings
-            saved.TTS.Engine = voice
-            SettingsContainer.SaveSettings(saved, Path.Combine(data, "settings.xml"))
-            Dim project As New kbProject
-            project.Info.Name = "Проверочная книга"
-            project.Info.Author = "Автор"
-            project.Blocks.Add("Глава 1", "Текст первой главы.")
-            project.Save()
+        ' A data folder from an earlier run with one project, saved by the program's own classes.
+        TestData.DataFolder()
+        TestData.ClearLibrary()
+        Dim project As New kbProject
+        project.Info.Name = "Проверочная книга"
+        project.Info.Author = "Автор"
+        project.Blocks.Add("Глава 1", "Текст первой главы.")
+        project.Save()
 
-            ' Under the test runner the exe folder (Application.StartupPath) is the runner's, which
-            ' lacks the program's own files: the file check lists them and the user goes on. Any
-            ' other question is noted and closed. Once frmWrite is up, its library rows are read
-            ' and it is closed, which ends the program.
-            Dim listSize As Integer = -1, row As String = Nothing, questions As New List(Of String)
-            Dim timer As New Timer With {.Interval = 200}
-            AddHandler timer.Tick,
-                Sub()
-                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                        If TypeOf f Is frmCheckProgrammFiles Then
-                            DirectCast(f, frmCheckProgrammFiles).btnContinue.PerformClick()
-                        ElseIf f.Modal Then
-                            questions.Add(f.GetType().Name & ": " & f.Text)
-                            f.Close()
-                        ElseIf TypeOf f Is frmWrite AndAlso f.Visible Then
-                            Dim lv As ListView = DirectCast(f, frmWrite).ListView1
-                            listSize = lv.VirtualListSize
-                            If listSize > 0 Then row = String.Join("|", lv.Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))
-                            timer.Stop()
-                            f.Close()
-                        End If
-                    Next
-                End Sub
-            timer.Start()
-            ' A copy of the program the user runs at the same time would take the start as its
-            ' second instance: this one runs on its own.
-            GetType(Global.My.MyApplication).BaseType.GetProperty("IsSingleInstance", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(Global.My.MyProject.Application, False)
-            Global.My.MyApplication.Main(New String() {})
+        ' Under the test runner the exe folder (Application.StartupPath) is the runner's, which
+        ' lacks the program's own files: the file check lists them and the user goes on. Any
+        ' other question is noted and closed. Once frmWrite is up, its library rows are read
+        ' and it is closed, which ends the program.
+        Dim listSize As Integer = -1, row As String = Nothing, questions As New List(Of String)
+        Dim timer As New Timer With {.Interval = 200}
+        AddHandler timer.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                    If TypeOf f Is frmCheckProgrammFiles Then
+                        DirectCast(f, frmCheckProgrammFiles).btnContinue.PerformClick()
+                    ElseIf f.Modal Then
+                        questions.Add(f.GetType().Name & ": " & f.Text)
+                        f.Close()
+                    ElseIf TypeOf f Is frmWrite AndAlso f.Visible Then
+                        Dim lv As ListView = DirectCast(f, frmWrite).ListView1
+                        listSize = lv.VirtualListSize
+                        If listSize > 0 Then row = String.Join("|", lv.Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))
+                        timer.Stop()
+                        f.Close()
+                    End If
+                Next
+            End Sub
+        timer.Start()
+        ' A copy of the program the user runs at the same time would take the start as its
+        ' second instance: this one runs on its own.
+        GetType(Global.My.MyApplication).BaseType.GetProperty("IsSingleInstance", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(Global.My.MyProject.Application, False)
+        Global.My.MyApplication.Main(New String() {})
 
-            Assert.Empty(questions)
-            Assert.Equal(voice, SettingsContainer.Settings.TTS.Engine)
-            Assert.Equal(1, listSize)
-            Assert.StartsWith("Проверочная книга|Автор|", row)
-        Finally
-            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", oldConfig)
-            If Directory.Exists(config) Then Directory.Delete(config, True)
-        End Try
+        Assert.Empty(questions)
+        Assert.Equal(kbTTSDotNet.CachedVoices.Last(), SettingsContainer.Settings.TTS.Engine)
+        Assert.Equal(1, listSize)
+        Assert.StartsWith("Проверочная книга|Автор|", row)
     End Sub
 
 End Class
