@@ -13,6 +13,7 @@ Friend Class Pinvoke
     Private Declare Function HideCaretW Lib "user32.dll" Alias "HideCaret" (ByVal hWnd As IntPtr) As Boolean
     Private Declare Function GetForegroundWindowW Lib "user32.dll" Alias "GetForegroundWindow" () As IntPtr
     Private Declare Function IsPwrHibernateAllowedW Lib "powrprof.dll" Alias "IsPwrHibernateAllowed" () As Boolean
+    Private Declare Function SetSuspendStateW Lib "powrprof.dll" Alias "SetSuspendState" (ByVal Hibernate As Boolean, ByVal ForceCritical As Boolean, ByVal DisableWakeEvent As Boolean) As Boolean
 
     Private Shared NoUser32 As Boolean = Environment.OSVersion.Platform <> PlatformID.Win32NT
 
@@ -64,6 +65,19 @@ Friend Class Pinvoke
             Return IsPwrHibernateAllowedW()
         Catch ex As Exception When TypeOf ex Is DllNotFoundException OrElse TypeOf ex Is EntryPointNotFoundException
             Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Suspends or hibernates the system (frmShutDown). Where powrprof is missing the same call is
+    ''' handed to rundll32.exe on PATH (here the stand-in in stubs/, which only records it).
+    ''' </summary>
+    Public Shared Function SetSuspendState(ByVal Hibernate As Boolean, ByVal ForceCritical As Boolean, ByVal DisableWakeEvent As Boolean) As Boolean
+        Try
+            Return SetSuspendStateW(Hibernate, ForceCritical, DisableWakeEvent)
+        Catch ex As Exception When TypeOf ex Is DllNotFoundException OrElse TypeOf ex Is EntryPointNotFoundException
+            Process.Start("rundll32.exe", "powrprof.dll,SetSuspendState " & If(Hibernate, 1, 0) & "," & If(ForceCritical, 1, 0) & "," & If(DisableWakeEvent, 1, 0))
+            Return True
         End Try
     End Function
 End Class

@@ -84,8 +84,10 @@ Public NotInheritable Class ThreadPool
             Loop Until Threads(i).Join(1000)
         Next
         ' This flag must be cleared again, or threads started next by UpdateThreads would exit at
-        ' once.
+        ' once; with no count left, the next UpdateThreads starts them instead of touching the
+        ' ended ones.
         _exit = False
+        maxthreads = 0
     End Sub
     Friend Shared Sub ShutDownAllregistred()
         For Each pp As ThreadPool In RegistredPools.Values

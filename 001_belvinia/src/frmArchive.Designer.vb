@@ -34,6 +34,7 @@ Partial Class frmArchive
         Me.bUp = New System.Windows.Forms.Button()
         Me.Button2 = New System.Windows.Forms.Button()
         Me.Button1 = New System.Windows.Forms.Button()
+        Me.chkCombine = New System.Windows.Forms.CheckBox()
         Me.SuspendLayout()
         '
         'btnCancel
@@ -67,11 +68,21 @@ Partial Class frmArchive
         Me.ListView1.Location = New System.Drawing.Point(0, 0)
         Me.ListView1.MultiSelect = False
         Me.ListView1.Name = "ListView1"
-        Me.ListView1.Size = New System.Drawing.Size(438, 409)
+        Me.ListView1.Size = New System.Drawing.Size(438, 386)
         Me.ListView1.SmallImageList = Me.ImageList1
         Me.ListView1.TabIndex = 2
         Me.ListView1.UseCompatibleStateImageBehavior = False
         Me.ListView1.View = System.Windows.Forms.View.Details
+        '
+        'chkCombine
+        '
+        Me.chkCombine.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.chkCombine.AutoSize = True
+        Me.chkCombine.Location = New System.Drawing.Point(4, 391)
+        Me.chkCombine.Name = "chkCombine"
+        Me.chkCombine.TabIndex = 11
+        Me.chkCombine.Text = "Объединить отмеченные файлы в один проект"
+        Me.chkCombine.UseVisualStyleBackColor = True
         '
         'ColumnHeader1
         '
@@ -134,6 +145,7 @@ Partial Class frmArchive
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
         Me.CancelButton = Me.btnCancel
         Me.ClientSize = New System.Drawing.Size(438, 450)
+        Me.Controls.Add(Me.chkCombine)
         Me.Controls.Add(Me.bDown)
         Me.Controls.Add(Me.bUp)
         Me.Controls.Add(Me.Button2)
@@ -159,5 +171,6 @@ Partial Class frmArchive
     Friend WithEvents bUp As System.Windows.Forms.Button
     Friend WithEvents Button2 As System.Windows.Forms.Button
     Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents chkCombine As System.Windows.Forms.CheckBox
 End Class
 End Namespace

@@ -26,7 +26,8 @@ Friend Class frmCmdEdit
     End Sub
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
-        File.WriteAllText(CmdFile, TextBox1.Text, System.Text.Encoding.Default)
+        ' No byte-order mark: the command interpreter would take it for the file's first command.
+        File.WriteAllBytes(CmdFile, System.Text.Encoding.Default.GetBytes(TextBox1.Text))
         Close()
     End Sub
 

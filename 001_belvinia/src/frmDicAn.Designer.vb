@@ -28,6 +28,8 @@ Partial Class frmDicAn
         Me.tFindRoots = New System.Windows.Forms.ToolStripButton()
         Me.tHide = New System.Windows.Forms.ToolStripButton()
         Me.tExc = New System.Windows.Forms.ToolStripButton()
+        Me.tContext = New System.Windows.Forms.ToolStripButton()
+        Me.tToDic = New System.Windows.Forms.ToolStripButton()
         Me.Panel1 = New System.Windows.Forms.Panel()
         Me.ListView1 = New System.Windows.Forms.ListView()
         Me.chWord = New System.Windows.Forms.ColumnHeader()
@@ -41,7 +43,7 @@ Partial Class frmDicAn
         'ToolStrip1
         '
         Me.ToolStrip1.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
-        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tPresets, Me.tPattern, Me.tAnalyse, Me.tDicRefresh, Me.tFindRoots, Me.tHide, Me.tExc})
+        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tPresets, Me.tPattern, Me.tAnalyse, Me.tDicRefresh, Me.tFindRoots, Me.tHide, Me.tExc, Me.tContext, Me.tToDic})
         Me.ToolStrip1.Location = New System.Drawing.Point(0, 0)
         Me.ToolStrip1.Name = "ToolStrip1"
         Me.ToolStrip1.Size = New System.Drawing.Size(560, 25)
@@ -96,6 +98,21 @@ Partial Class frmDicAn
         Me.tExc.Text = "Исключения"
         Me.tExc.ToolTipText = "Редактировать список исключений"
         '
+        'tContext
+        '
+        Me.tContext.CheckOnClick = True
+        Me.tContext.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
+        Me.tContext.Name = "tContext"
+        Me.tContext.Text = "Контекст"
+        Me.tContext.ToolTipText = "Показывать выбранное слово в тексте"
+        '
+        'tToDic
+        '
+        Me.tToDic.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
+        Me.tToDic.Name = "tToDic"
+        Me.tToDic.Text = "В словарь"
+        Me.tToDic.ToolTipText = "Добавить выбранное слово правилом в редактор словарей (или двойной щелчок)"
+        '
         'Panel1
         '
         Me.Panel1.Controls.Add(Me.ListView1)
@@ -146,7 +163,7 @@ Partial Class frmDicAn
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(560, 420)
+        Me.ClientSize = New System.Drawing.Size(700, 420)
         Me.Controls.Add(Me.Panel1)
         Me.Controls.Add(Me.lStatus)
         Me.Controls.Add(Me.ToolStrip1)
@@ -170,6 +187,8 @@ Partial Class frmDicAn
     Friend WithEvents tFindRoots As System.Windows.Forms.ToolStripButton
     Friend WithEvents tHide As System.Windows.Forms.ToolStripButton
     Friend WithEvents tExc As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tContext As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tToDic As System.Windows.Forms.ToolStripButton
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
     Friend WithEvents ListView1 As System.Windows.Forms.ListView
     Friend WithEvents chWord As System.Windows.Forms.ColumnHeader

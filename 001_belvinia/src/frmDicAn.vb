@@ -7,12 +7,15 @@ Namespace belvinia
 ''' words, or the matches of a preset pattern), checked against the dictionaries so the words
 ''' still missing from them can be found. Words listed in excwords.txt (data folder) are hidden;
 ''' "Исключения" edits that list (frmDicAnExcEd). With "Однокоренные" on, the words sharing a
-''' root with the selected one are listed below.
+''' root with the selected one are listed below. Once a text is analysed its words are checked
+''' against the dictionaries: the words no rule covers keep the plain colour. "Контекст" shows the
+''' selected word in the text (frmDicAnContext); "В словарь" makes a rule of it in frmDiced.
 ''' </summary>
 Friend Class frmDicAn
 
     Friend WithEvents Analyser As TextProcessing.WordAnalyse.WordAnalyser
     Private LastText As String = ""
+    Private ctx As frmDicAnContext
 
     Public Sub New()
         InitializeComponent()
@@ -20,6 +23,7 @@ Friend Class frmDicAn
         LoadExceptions()
         Analyser.Filter.HideExc = True
         FillPresets()
+        tContext.Checked = Settings.DicAn.ShowContext
     End Sub
 
     Private ReadOnly Property ExcFile As String
@@ -135,16 +139,64 @@ Friend Class frmDicAn
         tLinked.Text = sb.ToString
     End Sub
 
+    Private Sub Analyser_AnalyseComplete(ByVal sender As Object, ByVal e As System.EventArgs) Handles Analyser.AnalyseComplete
+        tDicRefresh_Click(tDicRefresh, e)
+    End Sub
+
     Private Sub ListView1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView1.SelectedIndexChanged
+        ShowWordContext()
         If Not tFindRoots.Checked OrElse ListView1.SelectedItems.Count = 0 Then Exit Sub
         Analyser.findLinked(CType(ListView1.SelectedItems(0).Tag, word), "", True)
     End Sub
 
-    ''' <summary>Checks the listed words against the active dictionaries.</summary>
+    ''' <summary>
+    ''' Checks the listed words against the active dictionaries, read again, so rules saved in the
+    ''' editor since count.
+    ''' </summary>
     Private Sub tDicRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tDicRefresh.Click
         If Analyser.Words.Count = 0 Then Exit Sub
         lStatus.Text = "Проверка по словарям..."
+        Analyser.Cancel()
+        For Each w As word In Analyser.Words
+            w.DicResult = Nothing
+            w.DicState = TriState.Unknown
+        Next
+        Analyser.Dic.Load(TextProcessing.Dictionary.DicConfig.DicFiles(TextProcessing.Dictionary.DicConfig.DicGroup.Dictionary))
         Analyser.CheckDic()
+    End Sub
+
+    Private Sub tContext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tContext.Click
+        Settings.DicAn.ShowContext = tContext.Checked
+        If tContext.Checked Then
+            ShowWordContext()
+        ElseIf ctx IsNot Nothing Then
+            ctx.Close()
+        End If
+    End Sub
+
+    ''' <summary>The selected word in the analysed text, while "Контекст" is on.</summary>
+    Private Sub ShowWordContext()
+        If Not Settings.DicAn.ShowContext OrElse ListView1.SelectedItems.Count = 0 Then Exit Sub
+        Dim w As word = CType(ListView1.SelectedItems(0).Tag, word)
+        If w.Indices.Count = 0 Then Exit Sub
+        If ctx Is Nothing OrElse ctx.IsDisposed Then
+            ctx = New frmDicAnContext
+            AddHandler ctx.FormClosed, Sub() tContext.Checked = Settings.DicAn.ShowContext
+            ctx.Show(Me)
+        End If
+        ctx.word = w
+    End Sub
+
+    ''' <summary>
+    ''' Takes the selected word into the dictionary editor as a new rule "word=word" of the
+    ''' dictionary open there, after its selected rule; the stress is then placed in the editor.
+    ''' </summary>
+    Private Sub tToDic_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tToDic.Click, ListView1.DoubleClick
+        If ListView1.SelectedItems.Count = 0 Then Exit Sub
+        Dim w As word = CType(ListView1.SelectedItems(0).Tag, word)
+        If Not frmDiced.Visible Then frmDiced.Show()
+        frmDiced.addRule(w.kr, w.kr, False)
+        frmDiced.Activate()
     End Sub
 
     Private Sub tAnalyse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tAnalyse.Click

@@ -48,7 +48,10 @@ Public Class frmDicAnContext
                 i = value
             End If
             ' Indices holds start positions, for example 10 with kx "Hall" gives range 10 to 14.
-            Dim r = FastColoredTextBox1.GetRange(word.Indices(i), word.Indices(i) + word.kx.Length)
+            ' They count in the analysed text, whose line breaks are vbCrLf; the box counts a line
+            ' break as Environment.NewLine ("\n" under Mono), so the start is taken in that form.
+            Dim st As Integer = word.Text.Substring(0, word.Indices(i)).Replace(vbCrLf, Environment.NewLine).Length
+            Dim r = FastColoredTextBox1.GetRange(st, st + word.kx.Length)
             r.SetStyle(1)
             FastColoredTextBox1.DoRangeVisible(r, True)
 

@@ -114,7 +114,7 @@ endsel:
         cAutoSave.Checked = backAutoSave
     End Sub
 
-    Private Sub CheckCaseSens_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckCaseSens_CheckedChanged(sender As Object, e As EventArgs) Handles CheckCaseSens.CheckedChanged
         If CheckCaseSens.Checked Then CheckCaseSens.ImageIndex = 4 Else CheckCaseSens.ImageIndex = 5
 
         If Not CheckRegEx.Checked And cAutoSave.Checked Then SaveRule()
@@ -182,7 +182,7 @@ endsel:
         AutoSpeak.Checked = backAutoSpeak
     End Sub
 
-    Private Sub btnAddRule_MouseClick(sender As Object, e As MouseEventArgs)
+    Private Sub btnAddRule_MouseClick(sender As Object, e As MouseEventArgs) Handles btnAddRule.MouseClick
         Dim ix As Integer
 
         ix = rIndex
@@ -215,7 +215,7 @@ endsel:
         End Select
     End Sub
 
-    Private Sub sbtnSaveRule_Click(sender As Object, e As EventArgs)
+    Private Sub sbtnSaveRule_Click(sender As Object, e As EventArgs) Handles sbtnSaveRule.Click
         SaveRule()
     End Sub
 
@@ -233,7 +233,7 @@ endsel:
         FilterList()
         dicList.Update()
     End Sub
-    Private Sub btnDelRule_Click(sender As Object, e As EventArgs)
+    Private Sub btnDelRule_Click(sender As Object, e As EventArgs) Handles btnDelRule.Click
         Dim i As Integer
         If Not (rIndex < dicEdB.Count And rIndex >= 0) Then Exit Sub
 
@@ -254,7 +254,7 @@ endsel:
         FilterList()
     End Sub
 
-    Private Sub TextBox2_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub TextBox2_KeyDown(sender As Object, e As KeyEventArgs) Handles TextBox2.KeyDown
         Select Case e.KeyData
             Case Keys.Insert
                 ' Insert types "<" and Alt+Insert types ">" at the caret. Ctrl+Space speaks the
@@ -268,14 +268,14 @@ endsel:
         End Select
     End Sub
 
-    Private Sub TextResult_MouseEnter(sender As Object, e As EventArgs)
+    Private Sub TextResult_MouseEnter(sender As Object, e As EventArgs) Handles TextBox2.MouseEnter
         If Not CheckHover.Checked Then Exit Sub
         TextRuleHot = True
         TextBox2.Cursor = Cursors.Hand
         TextBox2.Tag = TextBox2.Text
         TextBox2.Select()
     End Sub
-    Private Sub TextResult_MouseMove(sender As Object, e As MouseEventArgs)
+    Private Sub TextResult_MouseMove(sender As Object, e As MouseEventArgs) Handles TextBox2.MouseMove
         If Not TextRuleHot Then Exit Sub
         Dim ix As Integer = TextBox2.GetCharIndexFromPosition(e.Location)
         Dim mix, mdelta As Integer
@@ -311,7 +311,7 @@ endsel:
         TextBox2.SelectionStart = mix : TextBox2.SelectionLength = 1
     End Sub
 
-    Private Sub TextResult_MouseLeave(sender As Object, e As EventArgs)
+    Private Sub TextResult_MouseLeave(sender As Object, e As EventArgs) Handles TextBox2.MouseLeave
         If Not CheckHover.Checked Then Exit Sub
         TextRuleHot = False
         ' Leaving without a click discards the hover preview.
@@ -319,20 +319,20 @@ endsel:
         TextBox2.Cursor = Cursors.IBeam
     End Sub
 
-    Private Sub TextResult_MouseClick(sender As Object, e As MouseEventArgs)
+    Private Sub TextResult_MouseClick(sender As Object, e As MouseEventArgs) Handles TextBox2.MouseClick
         If Not CheckHover.Checked Then Exit Sub
         ' A click commits the preview into Tag. A right click first turns every "<" into ">".
         If e.Button = Windows.Forms.MouseButtons.Right Then TextBox2.Text = TextBox2.Text.Replace("<"c, ">"c)
         TextBox2.Tag = TextBox2.Text
     End Sub
 
-    Private Sub TextBox2_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TextBox2_TextChanged(sender As Object, e As EventArgs) Handles TextBox2.TextChanged
         If Not cAutoSave.Checked Then Exit Sub
         ' This also fires for hover previews, so with autosave on each mouse move writes the rule.
         SaveRule()
     End Sub
 
-    Private Sub Button3_Click(sender As Object, e As EventArgs)
+    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
         Dim ct As Integer
         Dim word As String = tbPattern
         Dim curdep As Integer
@@ -358,7 +358,7 @@ endsel:
         tbPattern = word
     End Sub
 
-    Private Sub Button2_Click(sender As Object, e As EventArgs)
+    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
         ' Tag records which button started the current speech. Pressing the same button again
         ' stops it; pressing the other one starts new speech.
         If kbTextToSpeech.SpeakTest.Speaking And Button2.Tag = 1 Then
@@ -372,7 +372,7 @@ endsel:
         TextBox2.Focus()
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs)
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         If kbTextToSpeech.SpeakTest.Speaking And Button1.Tag = 1 Then
             kbTextToSpeech.SpeakTest.Shutup()
         Else
@@ -438,7 +438,7 @@ endsel:
     Private Sub ToolStripFilter_Resize(sender As Object, e As EventArgs)
 
     End Sub
-    Private Sub ToolSave_Click(sender As Object, e As EventArgs)
+    Private Sub ToolSave_Click(sender As Object, e As EventArgs) Handles ToolSave.Click
         If Len(comboDic.SelectedItem) = 0 Then Exit Sub
 
         Dim path As String
@@ -489,7 +489,7 @@ endsel:
         Return Not reses
     End Function
 
-    Private Sub ToolStripFilter_updatebuttons(sender As Object, e As EventArgs)
+    Private Sub ToolStripFilter_updatebuttons(sender As Object, e As EventArgs) Handles MyBase.Load
         tFilterIgnoreCase.Checked = Settings.DicEd.FilterICase
         tFilterNegative.Checked = Settings.DicEd.FilterNegative
         tFilterRegEx.Checked = Settings.DicEd.FilterRegEx
@@ -501,7 +501,7 @@ endsel:
         tFilterSearchIn.Enabled = True
     End Sub
 
-    Private Sub ToolStripButton2_Click(sender As Object, e As EventArgs)
+    Private Sub ToolStripButton2_Click(sender As Object, e As EventArgs) Handles ToolSelectDic.Click
         UnSaved()
         frmDicSelect.ShowDialog(Me)
         If Not fillDicList("") Then
@@ -514,7 +514,7 @@ endsel:
     Private Sub comboDic_Click(sender As Object, e As EventArgs)
     End Sub
 
-    Private Sub ToolMetaD_Click(sender As Object, e As EventArgs)
+    Private Sub ToolMetaD_Click(sender As Object, e As EventArgs) Handles ToolMetaD.Click
         UnSaved()
         showMeta()
     End Sub
@@ -579,7 +579,7 @@ endsel:
 
     End Sub
 
-    Private Sub ToolNew_Click(sender As Object, e As EventArgs)
+    Private Sub ToolNew_Click(sender As Object, e As EventArgs) Handles ToolNew.Click
         UnSaved()
         Dim fn As String = InputBox("Введите имя нового словаря", "Новый словарь")
         If String.IsNullOrEmpty(fn) Then Exit Sub
@@ -588,8 +588,9 @@ endsel:
         ' Creates an empty file. Close releases the stream that File.Create returns.
         IO.File.Create(appPath() & "\Dic\" & fn).Close()
 
-        ' The new file is appended to the comma-separated list of dictionaries.
-        Settings.Dic.dicfiles = Settings.Dic.dicfiles & "," & fn
+        ' The new file is appended to the comma-separated list of dictionaries; "*" already takes
+        ' in every file of the folder.
+        If Settings.Dic.dicfiles <> "*" Then Settings.Dic.dicfiles = Settings.Dic.dicfiles & "," & fn
         If Not fillDicList(fn) Then
             Close()
             Exit Sub
@@ -600,7 +601,7 @@ endsel:
 
     End Sub
 
-    Private Sub ToolOpen_Click(sender As Object, e As EventArgs)
+    Private Sub ToolOpen_Click(sender As Object, e As EventArgs) Handles ToolOpen.Click
         UnSaved()
         Dim fn As String
 
@@ -618,7 +619,7 @@ endsel:
 
     End Sub
 
-    Private Sub CheckRegEx_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckRegEx_CheckedChanged(sender As Object, e As EventArgs) Handles CheckRegEx.CheckedChanged
         CheckRegexHL.Enabled = CheckRegEx.Checked And Not CheckComment.Checked
         If CheckRegEx.Checked Then
             CheckCaseSens.Enabled = CheckRegEx.Enabled

@@ -137,14 +137,14 @@ Partial Friend Class frmDiced
         If CheckRegEx.Checked And CheckCaseSens.Enabled Then CheckCaseSens.Checked = Not tbPattern.StartsWith("(?i)")
     End Sub
 
-    Private Sub AutoSpeak_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub AutoSpeak_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles AutoSpeak.CheckedChanged
         SettingsContainer.Settings.DicEd.AutoSpeak = AutoSpeak.Checked
     End Sub
 
     Private Sub AutoSpeak_Click(ByVal sender As Object, ByVal e As System.EventArgs)
     End Sub
 
-    Private Sub ToolStripButton2_Click_1(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton2_Click_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripButton2.Click
         frmDicTest.Show()
         HLDicTest(sender, e)
     End Sub
@@ -156,7 +156,7 @@ Partial Friend Class frmDiced
         If e.Button = Windows.Forms.MouseButtons.Right Then filterText.Text = ""
     End Sub
 
-    Private Sub Button4_MouseUp(sender As Object, e As MouseEventArgs)
+    Private Sub Button4_MouseUp(sender As Object, e As MouseEventArgs) Handles Button4.MouseUp
         Dim sc As Char
         ' Right click or Alt inserts ">", left click inserts "<", and other buttons do nothing.
         If e.Button = Windows.Forms.MouseButtons.Right Or My.Computer.Keyboard.AltKeyDown Then
@@ -178,7 +178,7 @@ Partial Friend Class frmDiced
         End Try
     End Sub
 
-    Private Sub Button5_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Button5_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCopyPat.Click
         Dim s = tbPattern
         ' Only one asterisk is removed from each end, so "**ab*" gives "*ab".
         If s.StartsWith("*") Then s = s.Substring(1)
@@ -186,7 +186,7 @@ Partial Friend Class frmDiced
         TextBox2.Text = s
     End Sub
 
-    Private Sub CheckHover_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckHover_CheckedChanged(sender As Object, e As EventArgs) Handles CheckHover.CheckedChanged
         If CheckHover.Checked Then
             TextBox2.Cursor = Cursors.Hand
         Else
@@ -197,7 +197,7 @@ Partial Friend Class frmDiced
     Private Sub tSendTo_Click(sender As Object, e As EventArgs)
     End Sub
 
-    Private Sub tSendTo_DropDownItemClicked(sender As Object, e As ToolStripItemClickedEventArgs)
+    Private Sub tSendTo_DropDownItemClicked(sender As Object, e As ToolStripItemClickedEventArgs) Handles tSendTo.DropDownItemClicked
         If dicList.SelectedIndices.Count <= 0 Then Exit Sub
         ' With this button checked, only the rule's target file changes. The old and new files are
         ' both marked changed.
@@ -206,13 +206,13 @@ Partial Friend Class frmDiced
             For Each R In dicList.SelectedIndices
                 I = dicEd(R)
                 DicChanged(I.DicFile)
-                I.DicFile = kbDataFolder.appPath("") & "\dic\" & e.ClickedItem.Text
+                I.DicFile = kbDataFolder.appPath("") & "\Dic\" & e.ClickedItem.Text
                 DicChanged(I.DicFile)
             Next
         Else
             ' Otherwise each rule text is appended directly to the chosen file and the rule is
             ' removed from this editor.
-            Dim outFilePath As String = kbDataFolder.appPath("") & "\dic\" & e.ClickedItem.Text
+            Dim outFilePath As String = kbDataFolder.appPath("") & "\Dic\" & e.ClickedItem.Text
             Dim appndr = New Appender(outFilePath)
             Dim I As ruleElement
             For Each R In dicList.SelectedIndices
@@ -230,7 +230,7 @@ Partial Friend Class frmDiced
         End If
     End Sub
 
-    Private Sub tSendTo_DropDownOpening(sender As Object, e As EventArgs)
+    Private Sub tSendTo_DropDownOpening(sender As Object, e As EventArgs) Handles tSendTo.DropDownOpening
         ' The menu is rebuilt on every opening, so it always matches the current dictionary list,
         ' minus the open dictionary.
         tSendTo.DropDownItems.Clear()
@@ -248,7 +248,7 @@ Partial Friend Class frmDiced
         Next
     End Sub
 
-    Private Sub tMultiSelect_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub tMultiSelect_CheckedChanged(sender As Object, e As EventArgs) Handles tMultiSelect.CheckedChanged
         Dim v As Boolean = tMultiSelect.Checked
         ' In multi-select mode the second panel is collapsed.
         SplitContainer2.Panel2Collapsed = v
@@ -301,7 +301,7 @@ Partial Friend Class frmDiced
         Clipboard.SetText(sb.ToString())
     End Sub
 
-    Private Sub tCopy_Click(sender As Object, e As EventArgs) Handles rmCopy.Click
+    Private Sub tCopy_Click(sender As Object, e As EventArgs) Handles rmCopy.Click, tCopy.Click
 
 
         If DicTb.Visible Then DicTBCopy() : Exit Sub
@@ -319,7 +319,7 @@ Partial Friend Class frmDiced
         End Try
     End Sub
 
-    Private Sub tCut_Click(sender As Object, e As EventArgs) Handles rmCut.Click
+    Private Sub tCut_Click(sender As Object, e As EventArgs) Handles rmCut.Click, tCut.Click
         If DicTb.Visible Then DicTBCut() : Exit Sub
         Dim Rtext As String
         Dim sb = New Text.StringBuilder
@@ -366,7 +366,7 @@ Partial Friend Class frmDiced
     End Sub
 
 
-    Private Sub tPaste_Click(sender As Object, e As EventArgs) Handles rmPaste.Click
+    Private Sub tPaste_Click(sender As Object, e As EventArgs) Handles rmPaste.Click, tPaste.Click
         If (DicTb.Visible) Then DicTb.SelectedText = Clipboard.GetText() : Exit Sub
         Dim rArray As String()
         Try
@@ -452,7 +452,7 @@ Partial Friend Class frmDiced
     ''' Sort alphabetically in ascending key order. Regex and simple rules share the "1-" tag, so
     ''' they interleave. Orphan comments ("2-") follow all rules of their file.
     ''' </summary>
-    Private Sub tSortA_Click(sender As Object, e As EventArgs)
+    Private Sub tSortA_Click(sender As Object, e As EventArgs) Handles tSortA.Click
         Dim newDicEd As New SortedList(Of String, ruleElement)
         Dim PreComment As Integer
         For Each I As ruleElement In dicEdB
@@ -467,7 +467,7 @@ Partial Friend Class frmDiced
                     If rw.RuleType = ruleElement.RuleElementType.RegEx Then
                         pstring = rw.DicFile & "1-" & rw.Replacement.Replace("<", "").Replace(">", "") & "'"
                     ElseIf rw.RuleType = ruleElement.RuleElementType.Simple Then
-                        pstring = I.Pattern
+                        pstring = rw.Pattern
                         If pstring.StartsWith("*") Then pstring = pstring.Substring(1)
                         If pstring.EndsWith("*") Then pstring = pstring.Substring(0, pstring.Length - 1)
 

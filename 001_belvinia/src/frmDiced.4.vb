@@ -4,7 +4,7 @@ Namespace belvinia
 Partial Friend Class frmDiced
     Inherits System.Windows.Forms.Form
 
-    Private Sub tSortT_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub tSortT_Click(sender As System.Object, e As System.EventArgs) Handles tSortT.Click
         Dim newList As New SortedList(Of String, ruleElement)
         Dim key As Integer
         For Each r As ruleElement In dicEdB
@@ -97,7 +97,7 @@ Partial Friend Class frmDiced
         FilterList()
     End Sub
 
-    Private Sub ToolStripButton3_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub ToolStripButton3_Click(sender As System.Object, e As System.EventArgs) Handles tRoots.Click
         ' Asks before the analyser's existing word list is cleared. Answering No leaves it
         ' untouched.
         If frmDicAn.Analyser IsNot Nothing AndAlso frmDicAn.Analyser.Words.Count > 0 Then
@@ -254,7 +254,7 @@ Partial Friend Class frmDiced
 
     End Sub
 
-    Private Sub ToolStripFilter_SizeChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub ToolStripFilter_SizeChanged(sender As System.Object, e As System.EventArgs) Handles ToolStripFilter.SizeChanged
         Dim sw As Integer = ToolStripFilter.Bounds.Width - ToolStripFilter.Padding.Horizontal - 1 ' substituting the fixed right-margin where I can't see it (0, 0 and -1 work)
         For Each item As ToolStripItem In ToolStripFilter.Items
             If item.Visible Or item.IsOnOverflow Then sw = sw - (item.Width + item.Margin.Horizontal)
@@ -268,7 +268,7 @@ Partial Friend Class frmDiced
 
     End Sub
 
-    Private Sub cAutoSave_CheckedChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub cAutoSave_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles cAutoSave.CheckedChanged
         ' Auto-save and filter auto-copy exclude each other: turning one on turns the other off.
         If cAutoSave.Checked Then
             tFilterAutoCopy.Checked = False
@@ -291,7 +291,7 @@ Partial Friend Class frmDiced
         SettingsContainer.Settings.DicEd.FilterCopy = tFilterAutoCopy.Checked
     End Sub
 
-    Private Sub dicList_MouseDoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs)
+    Private Sub dicList_MouseDoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles dicList.MouseDoubleClick
         If e.Button <> Windows.Forms.MouseButtons.Left Then Exit Sub
         Dim sel As ListViewItem = dicList.GetItemAt(e.X, e.Y)
         If sel Is Nothing Then Exit Sub
@@ -365,11 +365,11 @@ Partial Friend Class frmDiced
 
     End Sub
 
-    Private Sub btnCopyPat_MouseEnter(sender As Object, e As System.EventArgs)
+    Private Sub btnCopyPat_MouseEnter(sender As Object, e As System.EventArgs) Handles btnCopyPat.MouseEnter
         btnCopyPat.Image = PictureBox1.Image : btnCopyPat.Text = ""
     End Sub
 
-    Private Sub btnCopyPat_MouseLeave(sender As Object, e As System.EventArgs)
+    Private Sub btnCopyPat_MouseLeave(sender As Object, e As System.EventArgs) Handles btnCopyPat.MouseLeave
         btnCopyPat.Image = Nothing : btnCopyPat.Text = "="
     End Sub
 

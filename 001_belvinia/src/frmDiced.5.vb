@@ -39,7 +39,7 @@ Partial Friend Class frmDiced
 
     End Sub
 
-    Private Sub lERR_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub lERR_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lERR.Click
         lERR.Visible = False
     End Sub
 
@@ -366,11 +366,11 @@ Partial Friend Class frmDiced
         End If
     End Sub
 
-    Private Sub SplitContainer2_SplitterMoved(ByVal sender As System.Object, ByVal e As System.Windows.Forms.SplitterEventArgs)
+    Private Sub SplitContainer2_SplitterMoved(ByVal sender As System.Object, ByVal e As System.Windows.Forms.SplitterEventArgs) Handles SplitContainer2.SplitterMoved
         userSplit2 = True
     End Sub
 
-    Private Sub cPatternAutoSize_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cPatternAutoSize_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cPatternAutoSize.CheckedChanged
         cPatternAutoSize.ImageKey = If(cPatternAutoSize.Checked, "size_height_16_checked.png", "size_height_16.png")
 
     End Sub

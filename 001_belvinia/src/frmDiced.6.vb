@@ -205,11 +205,33 @@ Partial Friend Class frmDiced
     End Sub
 
     Private Sub frmDiced_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' The window and the editor as frmDiced_FormClosed left them.
+        Settings.Forms.frmDiced.Apply(Me)
+        dicList.Font = Settings.DicEd.Font
+        FastColoredTextBox1.Font = Settings.DicEd.Font2 : DicTb.Font = Settings.DicEd.Font2
+        AutoSpeak.Checked = Settings.DicEd.AutoSpeak
+        cPatternAutoSize.Checked = Settings.DicEd.PatternAutoSize
+        tFilterAutoCopy.Checked = Settings.DicEd.FilterCopy
+        If Settings.DicEd.FilterAlign <> FilterAlignment.Top Then ToolStripFilter.Dock = DockStyle.Bottom : dicList.Top = 28
+        RegexHL.SettingString = Settings.DicEd.HlPattern : DicHL.SettingString = Settings.DicEd.HlTextMode
+        Try
+            SplitContainer1.SplitterDistance = CInt(SplitContainer1.Width * Settings.DicEd.PatternResultSplitter)
+        Catch ex As ArgumentException
+        End Try
+        tVoice.DropDown = kbTextToSpeech.SpeakTest.SpeakTestSettingsMenu
+        fPresetLoad()
         If Not fillDicList(Settings.DicEd.DicFile) Then BeginInvoke(New MethodInvoker(AddressOf Close))
     End Sub
 
     Private Sub frmDiced_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         UnSaved()
+    End Sub
+
+    Private Sub frmDiced_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        Settings.Forms.frmDiced.Save(Me)
+        Settings.DicEd.Font = dicList.Font
+        Settings.DicEd.PatternAutoSize = cPatternAutoSize.Checked
+        Settings.DicEd.PatternResultSplitter = CSng(SplitContainer1.SplitterDistance / Math.Max(1, SplitContainer1.Width))
     End Sub
 
 End Class

@@ -108,7 +108,7 @@ Partial Friend Class frmImport
         imp.Import(FileName)
         ' Only the first result becomes the current project, while all results are named and
         ' cleaned below.
-        If imp.Result.Count > 0 Then proJ = imp.Result.Item(0)
+        proJ = If(imp.Result.Count > 0, imp.Result.Item(0), New kbProject)
         For Each project In imp.Result
             ' A name is guessed when it is blank or the clipboard placeholder.
             If project.Info.Name = "clipboardtmp" OrElse String.IsNullOrWhiteSpace(project.Info.Name) Then TryGetName(project)

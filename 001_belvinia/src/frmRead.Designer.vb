@@ -20,54 +20,43 @@ Partial Class frmRead
 
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.components = New System.ComponentModel.Container()
-        Me.SplitContainer1 = New System.Windows.Forms.SplitContainer()
-        Me.ListBox1 = New System.Windows.Forms.ListBox()
         Me.TextBox1 = New System.Windows.Forms.TextBox()
+        Me.btnPrev = New System.Windows.Forms.Button()
         Me.btnPlay = New System.Windows.Forms.Button()
         Me.btnStop = New System.Windows.Forms.Button()
-        Me.tmrNext = New System.Windows.Forms.Timer(Me.components)
-        CType(Me.SplitContainer1, System.ComponentModel.ISupportInitialize).BeginInit()
-        Me.SplitContainer1.Panel1.SuspendLayout()
-        Me.SplitContainer1.Panel2.SuspendLayout()
-        Me.SplitContainer1.SuspendLayout()
+        Me.btnNext = New System.Windows.Forms.Button()
         Me.SuspendLayout()
-        '
-        'SplitContainer1
-        '
-        Me.SplitContainer1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
-            Or System.Windows.Forms.AnchorStyles.Left) Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.SplitContainer1.Location = New System.Drawing.Point(12, 12)
-        Me.SplitContainer1.Name = "SplitContainer1"
-        Me.SplitContainer1.Panel1.Controls.Add(Me.ListBox1)
-        Me.SplitContainer1.Panel2.Controls.Add(Me.TextBox1)
-        Me.SplitContainer1.Size = New System.Drawing.Size(576, 340)
-        Me.SplitContainer1.SplitterDistance = 180
-        Me.SplitContainer1.TabIndex = 0
-        '
-        'ListBox1
-        '
-        Me.ListBox1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.ListBox1.IntegralHeight = False
-        Me.ListBox1.Name = "ListBox1"
-        Me.ListBox1.TabIndex = 0
         '
         'TextBox1
         '
-        Me.TextBox1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TextBox1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.TextBox1.HideSelection = False
+        Me.TextBox1.Location = New System.Drawing.Point(12, 12)
         Me.TextBox1.Multiline = True
         Me.TextBox1.Name = "TextBox1"
         Me.TextBox1.ReadOnly = True
         Me.TextBox1.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
-        Me.TextBox1.TabIndex = 1
+        Me.TextBox1.Size = New System.Drawing.Size(576, 340)
+        Me.TextBox1.TabIndex = 0
+        '
+        'btnPrev
+        '
+        Me.btnPrev.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.btnPrev.Location = New System.Drawing.Point(12, 362)
+        Me.btnPrev.Name = "btnPrev"
+        Me.btnPrev.Size = New System.Drawing.Size(40, 25)
+        Me.btnPrev.TabIndex = 1
+        Me.btnPrev.Text = "<<"
+        Me.btnPrev.UseVisualStyleBackColor = True
         '
         'btnPlay
         '
         Me.btnPlay.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.btnPlay.Location = New System.Drawing.Point(12, 362)
+        Me.btnPlay.Location = New System.Drawing.Point(58, 362)
         Me.btnPlay.Name = "btnPlay"
         Me.btnPlay.Size = New System.Drawing.Size(95, 25)
-        Me.btnPlay.TabIndex = 1
+        Me.btnPlay.TabIndex = 2
         Me.btnPlay.Text = "Читать"
         Me.btnPlay.UseVisualStyleBackColor = True
         '
@@ -75,42 +64,44 @@ Partial Class frmRead
         '
         Me.btnStop.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.btnStop.Enabled = False
-        Me.btnStop.Location = New System.Drawing.Point(113, 362)
+        Me.btnStop.Location = New System.Drawing.Point(159, 362)
         Me.btnStop.Name = "btnStop"
         Me.btnStop.Size = New System.Drawing.Size(95, 25)
-        Me.btnStop.TabIndex = 2
+        Me.btnStop.TabIndex = 3
         Me.btnStop.Text = "Стоп"
         Me.btnStop.UseVisualStyleBackColor = True
         '
-        'tmrNext
+        'btnNext
         '
-        Me.tmrNext.Interval = 300
+        Me.btnNext.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.btnNext.Location = New System.Drawing.Point(260, 362)
+        Me.btnNext.Name = "btnNext"
+        Me.btnNext.Size = New System.Drawing.Size(40, 25)
+        Me.btnNext.TabIndex = 4
+        Me.btnNext.Text = ">>"
+        Me.btnNext.UseVisualStyleBackColor = True
         '
         'frmRead
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(600, 399)
+        Me.Controls.Add(Me.btnNext)
         Me.Controls.Add(Me.btnStop)
         Me.Controls.Add(Me.btnPlay)
-        Me.Controls.Add(Me.SplitContainer1)
+        Me.Controls.Add(Me.btnPrev)
+        Me.Controls.Add(Me.TextBox1)
         Me.MinimumSize = New System.Drawing.Size(400, 300)
         Me.Name = "frmRead"
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "BelviNia - чтение"
-        Me.SplitContainer1.Panel1.ResumeLayout(False)
-        Me.SplitContainer1.Panel2.ResumeLayout(False)
-        Me.SplitContainer1.Panel2.PerformLayout()
-        CType(Me.SplitContainer1, System.ComponentModel.ISupportInitialize).EndInit()
-        Me.SplitContainer1.ResumeLayout(False)
         Me.ResumeLayout(False)
+        Me.PerformLayout()
 
     End Sub
-    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
-    Friend WithEvents ListBox1 As System.Windows.Forms.ListBox
     Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents btnPrev As System.Windows.Forms.Button
     Friend WithEvents btnPlay As System.Windows.Forms.Button
     Friend WithEvents btnStop As System.Windows.Forms.Button
-    Friend WithEvents tmrNext As System.Windows.Forms.Timer
+    Friend WithEvents btnNext As System.Windows.Forms.Button
 End Class
 End Namespace

@@ -40,10 +40,13 @@ Friend Class frmShutDown
                 Case SDAction.ShutDown
                     Process.Start("shutdown", "/s /t 00 /c ""BelviNia - выключение компьютера по окончании записи""")
                 Case SDAction.Suspend
-                    Application.SetSuspendState(PowerState.Suspend, True, True)
+                    Pinvoke.SetSuspendState(False, True, True)
                 Case SDAction.Hibernate
-                    Application.SetSuspendState(PowerState.Hibernate, True, True)
+                    Pinvoke.SetSuspendState(True, True, True)
             End Select
+            ' Closed first, so the modal loop ends and gives the owner back its input (Mono leaves it
+            ' disabled when the dialog is only disposed).
+            Close()
             Me.Dispose()
         Else
             Label2.Text = (30 - Int(sp.TotalSeconds)) & " секунд..."
@@ -53,6 +56,7 @@ Friend Class frmShutDown
 
     Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
         Timer1.Enabled = False
+        Close()
         Me.Dispose()
     End Sub
 End Class

@@ -329,7 +329,7 @@ Partial Friend Class frmWrite
         ListView1_SelectedIndexChanged(ListView1, New System.EventArgs)
     End Sub
 
-    Friend Sub tDelete_Click(sender As Object, e As System.EventArgs) Handles tDelete.ButtonClick
+    Friend Sub tDelete_Click(sender As Object, e As System.EventArgs) Handles tDelete.ButtonClick, lmDelete.Click
         If ListView1.SelectedIndices.Count = 0 Then Exit Sub
         Dim select_next As Integer = 1
         Dim next_to_sel As Integer = ListView1.SelectedIndices(0) + select_next
@@ -384,7 +384,7 @@ Partial Friend Class frmWrite
 
     End Sub
 
-    Friend Sub tOptions_Click(sender As Object, e As System.EventArgs) Handles tOptions.ButtonClick
+    Friend Sub tOptions_Click(sender As Object, e As System.EventArgs) Handles tOptions.ButtonClick, mmSettings.Click
         ' An options window that is already visible is brought forward instead of shown again.
         If frmOptions IsNot Nothing AndAlso frmOptions.Visible Then
             frmOptions.Activate()
@@ -396,7 +396,7 @@ Partial Friend Class frmWrite
         frmOptions.ReturnForm = Me
     End Sub
 
-    Private Sub ListView1_ColumnClick(sender As Object, e As System.Windows.Forms.ColumnClickEventArgs)
+    Private Sub ListView1_ColumnClick(sender As Object, e As System.Windows.Forms.ColumnClickEventArgs) Handles ListView1.ColumnClick
         ' A column with an empty Tag or a Tag of -1 cannot be used for sorting.
         If String.IsNullOrEmpty(ListView1.Columns(e.Column).Tag) Then Exit Sub
         Dim bSel As Integer = ListView1.Columns(e.Column).Tag
@@ -490,7 +490,7 @@ Partial Friend Class frmWrite
     End Sub
 
 
-    Friend Sub ListView1_DragDrop(sender As Object, e As System.Windows.Forms.DragEventArgs)
+    Friend Sub ListView1_DragDrop(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles ListView1.DragDrop
         Me.Activate()
         Dim sFormats As String() = kbImport.SupportedFormatExtensions
         Dim bFiles As New List(Of String)
@@ -537,7 +537,7 @@ Partial Friend Class frmWrite
         End If
     End Sub
 
-    Friend Sub ListView1_DragEnter(sender As Object, e As System.Windows.Forms.DragEventArgs)
+    Friend Sub ListView1_DragEnter(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles ListView1.DragEnter
         ' Bit 2 of KeyState is the right mouse button. DragDrop reads the stored flag to decide
         ' whether to show the drop menu.
         RightDrop = (e.KeyState And 2) = 2

@@ -108,11 +108,11 @@ Partial Friend Class frmWrite
 
 #Region "Редактор словарей"
 
-    Private Sub tmSelctDic_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmSelctDic.Click
+    Private Sub tmSelctDic_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmSelctDic.Click, mmDicList.Click
         My.Forms.frmDicSelect.ShowDialog(Me)
     End Sub
 
-    Private Sub ToolStripButton3_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tDicEditor.ButtonClick
+    Private Sub ToolStripButton3_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tDicEditor.ButtonClick, mmDiced.Click
         My.Forms.frmDiced.Show()
         My.Forms.frmDiced.Activate()
     End Sub
@@ -287,7 +287,7 @@ Partial Friend Class frmWrite
 #End Region
 
 
-    Private Sub tReadMe_Click(sender As Object, e As EventArgs) Handles tReadMe.Click
+    Private Sub tReadMe_Click(sender As Object, e As EventArgs) Handles tReadMe.Click, mmReadMe.Click
         Try
             Diagnostics.Process.Start(Application.StartupPath & "\readme.htm")
         Catch ex As Exception
@@ -305,7 +305,7 @@ Partial Friend Class frmWrite
 
     End Sub
 
-    Private Sub cmauto_DropDownOpening(sender As Object, e As EventArgs)
+    Private Sub cmauto_DropDownOpening(sender As Object, e As EventArgs) Handles tAutomation.DropDownOpening, mmAutomation.DropDownOpening
         If aa.ShutDown = 0 And aa.RunCmd = 0 And Not aa.ShowMsg Then tAutoNope.Checked = 1 : tAutoNope.Font = New Font(tAutoNope.Font, FontStyle.Bold Or FontStyle.Underline) Else tAutoNope.Checked = 0 : tAutoNope.Font = New Font(tAutoNope.Font, FontStyle.Regular)
         If aa.ShowMsg Then aaMessage.Checked = 1 : aaMessage.Font = New Font(aaMessage.Font, FontStyle.Bold Or FontStyle.Underline) Else aaMessage.Checked = 0 : aaMessage.Font = New Font(aaMessage.Font, FontStyle.Regular)
 
@@ -331,11 +331,11 @@ Partial Friend Class frmWrite
         End If
     End Sub
 
-    Private Sub aaShutDownSub_DropDownItemClicked(sender As Object, e As ToolStripItemClickedEventArgs)
+    Private Sub aaShutDownSub_DropDownItemClicked(sender As Object, e As ToolStripItemClickedEventArgs) Handles aaShutDownSub.DropDownItemClicked
         aa.ShutDown = e.ClickedItem.Tag
     End Sub
 
-    Private Sub aaShutDownSub_DropDownOpening(sender As Object, e As EventArgs)
+    Private Sub aaShutDownSub_DropDownOpening(sender As Object, e As EventArgs) Handles aaShutDownSub.DropDownOpening
         For Each itm As ToolStripMenuItem In aaShutDownSub.DropDownItems
             If itm.Tag = aa.ShutDown Then
                 itm.Checked = 1
@@ -347,7 +347,7 @@ Partial Friend Class frmWrite
         Next
     End Sub
 
-    Private Sub aaRunSub_DropDownItemClicked(sender As Object, e As ToolStripItemClickedEventArgs)
+    Private Sub aaRunSub_DropDownItemClicked(sender As Object, e As ToolStripItemClickedEventArgs) Handles aaRunSub.DropDownItemClicked
         ' Items without a Tag leave the current command unchanged. Choice 4 also opens the command
         ' editor, owned by this form.
         If Not e.ClickedItem.Tag Is Nothing Then aa.RunCmd = e.ClickedItem.Tag
@@ -357,7 +357,7 @@ Partial Friend Class frmWrite
         End If
     End Sub
 
-    Private Sub aaRunSub_DropDownOpening(sender As Object, e As EventArgs)
+    Private Sub aaRunSub_DropDownOpening(sender As Object, e As EventArgs) Handles aaRunSub.DropDownOpening
         ' The dropdown may hold items other than menu items, and menu items without a Tag. Both
         ' are skipped.
         For Each itm1 In aaRunSub.DropDownItems
@@ -377,7 +377,7 @@ Partial Friend Class frmWrite
         Next
     End Sub
 
-    Private Sub btnStop_ButtonClick(sender As Object, e As EventArgs)
+    Private Sub btnStop_ButtonClick(sender As Object, e As EventArgs) Handles btnStop.ButtonClick, mmStop.Click
         ' WriteStopAction 0 asks each time, 1 stops at once and deletes unfinished files, and 2
         ' waits for active writes to finish. Cancel in the question leaves writing running.
         Select Case SettingsContainer.Settings.Library.WriteStopAction
@@ -395,23 +395,23 @@ Partial Friend Class frmWrite
         End Select
     End Sub
 
-    Private Sub tStopForced_Click(sender As Object, e As EventArgs)
+    Private Sub tStopForced_Click(sender As Object, e As EventArgs) Handles tStopForced.Click
         StopWrite(True)
 
     End Sub
 
-    Private Sub tStopWait_Click(sender As Object, e As EventArgs)
+    Private Sub tStopWait_Click(sender As Object, e As EventArgs) Handles tStopWait.Click
 
         StopWrite(False)
     End Sub
 
-    Private Sub tStopDefMenu_DropDownItemClicked(sender As Object, e As ToolStripItemClickedEventArgs)
+    Private Sub tStopDefMenu_DropDownItemClicked(sender As Object, e As ToolStripItemClickedEventArgs) Handles tStopDefMenu.DropDownItemClicked
         ' Menu entries without a Tag do not change the stored default.
         If e.ClickedItem.Tag Is Nothing Then Exit Sub
         SettingsContainer.Settings.Library.WriteStopAction = e.ClickedItem.Tag
     End Sub
 
-    Private Sub tStopDefMenu_DropDownOpening(sender As Object, e As EventArgs)
+    Private Sub tStopDefMenu_DropDownOpening(sender As Object, e As EventArgs) Handles tStopDefMenu.DropDownOpening
 
         For Each itm As ToolStripMenuItem In tStopDefMenu.DropDownItems
             If itm.Tag = SettingsContainer.Settings.Library.WriteStopAction Then
@@ -429,7 +429,7 @@ Partial Friend Class frmWrite
         tClipBoardPaste.Enabled = Clipboard.ContainsText
     End Sub
 
-    Private Sub colMenu_Opening(sender As Object, e As CancelEventArgs)
+    Private Sub colMenu_Opening(sender As Object, e As CancelEventArgs) Handles cmenuHeader.Opening
         mShowAuthor.Checked = SettingsContainer.Settings.Library.ShowAuthor
         mShowSeq.Checked = SettingsContainer.Settings.Library.ShowSequence
         mLibOwnerDraw.Checked = SettingsContainer.Settings.Library.AdvDraw
@@ -438,17 +438,17 @@ Partial Friend Class frmWrite
 
     End Sub
 
-    Private Sub mShowAuthor_Click(sender As Object, e As EventArgs)
+    Private Sub mShowAuthor_Click(sender As Object, e As EventArgs) Handles mShowAuthor.Click
         SettingsContainer.Settings.Library.ShowAuthor = Not SettingsContainer.Settings.Library.ShowAuthor
         updCol()
     End Sub
 
-    Private Sub mShowSeq_Click(sender As Object, e As EventArgs)
+    Private Sub mShowSeq_Click(sender As Object, e As EventArgs) Handles mShowSeq.Click
         SettingsContainer.Settings.Library.ShowSequence = Not SettingsContainer.Settings.Library.ShowSequence
         updCol()
     End Sub
 
-    Private Sub tChangeLog_Click(sender As Object, e As EventArgs)
+    Private Sub tChangeLog_Click(sender As Object, e As EventArgs) Handles tChangeLog.Click, mmChangeLog.Click
         Try
             Diagnostics.Process.Start(Application.StartupPath & "\changelog.txt")
         Catch ex As Exception
@@ -498,7 +498,7 @@ Partial Friend Class frmWrite
         End If
     End Sub
 
-    Private Sub aaMessage_Click(sender As Object, e As EventArgs)
+    Private Sub aaMessage_Click(sender As Object, e As EventArgs) Handles aaMessage.Click
         aa.ShowMsg = 1
     End Sub
 
@@ -512,7 +512,7 @@ Partial Friend Class frmWrite
         ToolStrip1.ShowItemToolTips = 1
     End Sub
 
-    Private Sub tAutoNope_Click(sender As Object, e As EventArgs)
+    Private Sub tAutoNope_Click(sender As Object, e As EventArgs) Handles tAutoNope.Click
         aa.ShowMsg = 0
         aa.RunCmd = 0
         aa.ShutDown = 0
@@ -533,7 +533,7 @@ Partial Friend Class frmWrite
 
     End Sub
 
-    Private Sub mmOptions_DropDownOpening(sender As Object, e As EventArgs) Handles tOptions.DropDownOpening
+    Private Sub mmOptions_DropDownOpening(sender As Object, e As EventArgs) Handles tOptions.DropDownOpening, mmOptions.DropDownOpening
         mmShowMenu.Checked = MenuStrip1.Visible
         mmShowToolBar.Checked = ToolStrip1.Visible
         mmShowFilter.Checked = SearchTextBoxHost.Visible
@@ -546,13 +546,13 @@ Partial Friend Class frmWrite
         mmShowStat.Checked = Not SplitContainer1.Panel2Collapsed
     End Sub
 
-    Private Sub mmShowMenu_Click(sender As Object, e As EventArgs)
+    Private Sub mmShowMenu_Click(sender As Object, e As EventArgs) Handles mmShowMenu.Click
         MenuStrip1.Visible = Not MenuStrip1.Visible
         ' If both bars end up hidden, the menu is shown again.
         If Not (MenuStrip1.Visible Or ToolStrip1.Visible) Then MenuStrip1.Visible = True
     End Sub
 
-    Private Sub mmShowToolBar_Click(sender As Object, e As EventArgs)
+    Private Sub mmShowToolBar_Click(sender As Object, e As EventArgs) Handles mmShowToolBar.Click
         ToolStrip1.Visible = Not ToolStrip1.Visible
         If Not (MenuStrip1.Visible Or ToolStrip1.Visible) Then MenuStrip1.Visible = True
     End Sub
@@ -566,7 +566,7 @@ Partial Friend Class frmWrite
 
     End Sub
 
-    Private Sub mmWrite_DropDownOpening(sender As Object, e As EventArgs)
+    Private Sub mmWrite_DropDownOpening(sender As Object, e As EventArgs) Handles mmWrite.DropDownOpening
         mmStop.Enabled = btnStop.Enabled
         mmStartWrite.Enabled = btnWriteProj.Enabled
 

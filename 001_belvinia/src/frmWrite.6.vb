@@ -86,7 +86,7 @@ Partial Friend Class frmWrite
     Private Sub mmFile_Click(sender As Object, e As EventArgs)
     End Sub
 
-    Private Sub mmFile_DropDownOpening(sender As Object, e As EventArgs)
+    Private Sub mmFile_DropDownOpening(sender As Object, e As EventArgs) Handles mmFile.DropDownOpening
         ' Combining is offered only when exactly one project is selected.
         mmOpenCombine.Enabled = (ListView1.SelectedIndices.Count = 1)
     End Sub
@@ -260,7 +260,7 @@ Partial Friend Class frmWrite
     ''' <summary>
     ''' Only holding Shift while the menu opens shows the debug item, because tmp is always False.
     ''' </summary>
-    Private Sub mmInfo_DropDownOpening(sender As Object, e As EventArgs)
+    Private Sub mmInfo_DropDownOpening(sender As Object, e As EventArgs) Handles mmInfo.DropDownOpening
         Dim tmp = False
         DbgToolStripMenuItem.Visible = tmp Or My.Computer.Keyboard.ShiftKeyDown
 

@@ -141,7 +141,7 @@ Partial Friend Class frmWrite
     ''' <summary>
     ''' Asks for book files and imports them one after another (OpenQueued).
     ''' </summary>
-    Friend Sub tOpenFile_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tOpenFile.ButtonClick, mmOpen.Click
+    Friend Sub tOpenFile_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tOpenFile.ButtonClick, mmOpen.Click, OpenfileToolStripMenuItem.Click
         Using dlg As New OpenFileDialog
             dlg.Title = "Открыть книгу"
             dlg.Filter = kbImport.SupportedFormatDialogMask
@@ -343,6 +343,99 @@ Partial Friend Class frmWrite
     End Sub
 
 #End Region
+
+    ''' <summary>
+    ''' "Обработать текст": the selected projects are prepared again (DiQ), their prompts rebuilt
+    ''' from the current dictionaries; the library shows the progress and then Ready.
+    ''' </summary>
+    Private Sub lmCleradDicCache_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lmCleradDicCache.Click
+        For Each i As Integer In ListView1.SelectedIndices
+            Dim p As kbProject = LibF(i)
+            If TextProcessor.IsBusy AndAlso p.FullFileName.ToLower = TextProcessor.Key.ToLower Then TextProcessor.Cancel()
+            p.Stat.Ready = False
+            p.status = kbProject.ProjectStatus.Init
+        Next
+        DiQ()
+    End Sub
+
+    ''' <summary>
+    ''' The window hidden in the tray (frmWrite_SizeChanged) comes back: a double click on the
+    ''' tray icon or its menu item "Развернуть".
+    ''' </summary>
+    Private Sub TrayIcon_MouseDoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TrayIcon.MouseDoubleClick, trayMainForm.Click
+        If WindowState = FormWindowState.Minimized Then WindowState = FormWindowState.Normal
+        Activate()
+    End Sub
+
+    ''' <summary>
+    ''' Dictionary analysis of the selected projects' text, as frmImport's Button6 does for the
+    ''' book being imported: frmDicAn opens over the dictionary editor.
+    ''' </summary>
+    Private Sub lmDicAn_Click(sender As Object, e As EventArgs) Handles tmDicAn.Click, lmDicAn.Click
+        Dim sb As New System.Text.StringBuilder
+        For Each i As Integer In ListView1.SelectedIndices
+            sb.Append(kbProject.LoadProj(LibF(i).FullFileName, True).Blocks.Text)
+        Next
+        If sb.Length = 0 Then Exit Sub
+        If Not frmDicAn.Visible Then
+            frmDiced.Show()
+            frmDicAn.Show(frmDiced)
+        End If
+        frmDicAn.DictAnalyze(sb.ToString)
+    End Sub
+
+    ''' <summary>
+    ''' Asks for book files and adds their text to the selected project, as the right-button
+    ''' drop's "append" does (rdAppend_Click).
+    ''' </summary>
+    Private Sub tOpenFileCombine_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tOpenFileCombine.Click, mmOpenCombine.Click
+        If ListView1.SelectedIndices.Count <> 1 Then Exit Sub
+        Using dlg As New OpenFileDialog
+            dlg.Title = tOpenFileCombine.Text
+            dlg.Filter = kbImport.SupportedFormatDialogMask
+            dlg.Multiselect = True
+            If Not String.IsNullOrEmpty(Settings.LastDir) AndAlso Directory.Exists(Settings.LastDir) Then dlg.InitialDirectory = Settings.LastDir
+            If dlg.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then Exit Sub
+            Settings.LastDir = Path.GetDirectoryName(dlg.FileName)
+            dropbunch = dlg.FileNames.ToList
+        End Using
+        rdAppend_Click(sender, e)
+    End Sub
+
+    ''' <summary>
+    ''' A right click on a project row opens the project menu, elsewhere in the list the column
+    ''' menu the designer gives it; the project menu puts the column menu back when it closes.
+    ''' </summary>
+    Private Sub ListView1_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles ListView1.MouseDown
+        If e.Button = MouseButtons.Right AndAlso ListView1.GetItemAt(e.X, e.Y) IsNot Nothing Then ListView1.ContextMenuStrip = cmenuLib
+    End Sub
+
+    ''' <summary>
+    ''' The project menu, on a row or as the Проект drop-down, offers what the selection allows;
+    ''' with nothing selected it stays closed.
+    ''' </summary>
+    Private Sub cmenuLib_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles cmenuLib.Opening
+        ListView1_SelectedIndexChanged(ListView1, EventArgs.Empty)
+        lmDelete.Enabled = tDelete.Enabled
+        e.Cancel = ListView1.SelectedIndices.Count = 0
+    End Sub
+
+    Private Sub cmenuLib_Closed(ByVal sender As Object, ByVal e As ToolStripDropDownClosedEventArgs) Handles cmenuLib.Closed
+        ListView1.ContextMenuStrip = cmenuHeader
+        ' The menu is Проект's drop-down too: as frmWrite_Load does, it is left with no owner item,
+        ' so on a row it opens as a menu of its own.
+        cmenuLib.OwnerItem = Nothing
+    End Sub
+
+    ''' <summary>О программе: the program's name and version.</summary>
+    Private Sub mmAbout_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mmAbout.Click, btnHelp.ButtonClick
+        MessageBox.Show(Me, My.Application.Info.ProductName & " " & My.Application.Info.Version.ToString, mmAbout.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
+    End Sub
+
+    ''' <summary>The update check the user asks for: it also says when there is nothing new.</summary>
+    Private Sub tAutoUpdate_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tAutoUpdate.Click, mmUpdate.Click
+        frmUpdate.CheckUpdate(Me, False)
+    End Sub
 
 End Class
 End Namespace

@@ -4,9 +4,9 @@ Imports System.Text
 Namespace belvinia
 ''' <summary>
 ''' Picks the importer for a book file by its extension and lists the formats the import form
-''' and the library accept. Plain text (.txt), FictionBook (.fb2) and HTML (.htm, .html) are read
-''' here; projects (.xml, .xml.gz) are listed too but have no importer, since the import form
-''' loads them itself.
+''' and the library accept. Plain text (.txt), FictionBook (.fb2), HTML (.htm, .html) and the
+''' book files in archives (.zip, .7z, .rar) are read here; projects (.xml, .xml.gz) are listed
+''' too but have no importer, since the import form loads them itself.
 ''' </summary>
 Friend Class kbImport
     ''' <summary>
@@ -28,6 +28,8 @@ Friend Class kbImport
                 p.Info.Created = Now
                 p.Info.Modified = Now
                 Load(FileName, p)
+                ' A file with no text makes no project (frmImport.ImportSuccess needs a block).
+                If p.Blocks.Count > 0 AndAlso String.IsNullOrWhiteSpace(p.Blocks.Text) Then Throw New InvalidDataException("В файле нет текста.")
                 Result.Add(p)
             Catch ex As Exception
                 If ShowErrors Then MessageBox.Show(OwnerForm, String.Format("Не удалось импортировать файл ""{0}"":{1}{2}", FileName, vbCrLf, ex.Message), "BelviNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -62,6 +64,7 @@ Friend Class kbImport
         New Format With {.Ext = {".txt"}, .Description = "Текст", .Create = Function() New kbImportTXT},
         New Format With {.Ext = {".fb2"}, .Description = "FictionBook", .Create = Function() New kbImportFB2},
         New Format With {.Ext = {".htm", ".html"}, .Description = "HTML", .Create = Function() New kbImportHTML},
+        New Format With {.Ext = {".zip", ".7z", ".rar"}, .Description = "Архив", .Create = Function() New kbImportArchive},
         New Format With {.Ext = {".xml", ".gz"}, .Description = "Проект BelviNia", .Create = Nothing}}
 
     ''' <summary>

@@ -210,17 +210,17 @@ Friend Class ProjectProcessor
           If emptylinecount = 0 Then _
             .Add(New Token.Style With {.rd = kbTextToSpeech.SpeechStyleID.Narration, .Active = False, .Index = pr.Length})
 
-          ' The NewLine token is placed at the line break. AppendLine adds vbCrLf on Windows,
-          ' which matches the +2 in the progress step.
+          ' The NewLine token is placed at the line break and covers the two characters of
+          ' vbCrLf, as does the +2 in the progress step.
           .Add(New Token.NewLine With {.Index = pr.Length})
-          pr.AppendLine()
+          pr.Append(vbCrLf)
           If emptylinecount = 1 Then .Add(New Token.Punctuation With {.PunctuationMark = "emptyline", .Index = pr.Length})
           CType(.Progress, Progress.CountdownProgressStatus).Value += s.Length + 2
         Next
 
         .Add(New Token.Style With {.rd = kbTextToSpeech.SpeechStyleID.Block, .Active = False, .Index = pr.Length})
         .Add(New Token.NewLine With {.Index = pr.Length})
-        pr.AppendLine()
+        pr.Append(vbCrLf)
         ' Cancellation is checked once per block. Returning here logs nothing and leaves Ready and
         ' DictHash unchanged.
         If cancelToken.IsCancellationRequested Then Return

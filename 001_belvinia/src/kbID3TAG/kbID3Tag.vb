@@ -224,8 +224,9 @@ Namespace belvinia.kbID3TAG
                     Dim tmp(511) As Byte ' padding
                     bw.Write(tmp)
                 End If
-                ' Position is read before seeking back, so it is the end of the padding.
-                Dim TagData() As Byte = taglen(CInt(MS.Position))
+                ' Position is read before seeking back, so it is the end of the padding. The tag
+                ' size leaves out the 10-byte header.
+                Dim TagData() As Byte = taglen(CInt(MS.Position) - 10)
                 bw.Seek(6, SeekOrigin.Begin)
                 bw.Write(TagData)
                 bw.Close()

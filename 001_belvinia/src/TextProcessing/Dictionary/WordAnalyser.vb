@@ -164,7 +164,7 @@ Class WordAnalyser
             tx = New Token.Text With {.re = w.kr, .Index = s.Length}
             s.Append(w.kr)
             p.Add(New Token.NewLine With {.Index = s.Length})
-            s.AppendLine()
+            s.Append(vbCrLf)
             wordhold.Add(w, tx)
         Next
 

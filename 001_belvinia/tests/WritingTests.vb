@@ -1,0 +1,172 @@
+Imports belvinia
+Imports belvinia.kbSettingsElements
+
+''' <summary>
+''' Writing audio books from the main window: each test saves a small project of its own, shows
+''' frmWrite over the shared data folder with the project selected and drives it through the
+''' handlers its menus and buttons call; the files go through the program's lame stand-in
+''' (enc\lame.exe beside the program) into a fresh output folder.
+''' </summary>
+Public Class WritingTests
+
+    Private Shared Function ShowLibrary(ParamArray chapters As String()) As frmWrite
+        TestData.ClearLibrary()
+        ' Main windows closed before (by other tests) stay subscribed to the library's updates.
+        GetType(kbLibrary).GetField("LibUpdatedEvent", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, Nothing)
+        kbLibrary.UpdateLib()
+        ' The dictionary folders the start creates.
+        Directory.CreateDirectory(Path.Combine(TestData.DataFolder(), "Dic", "1"))
+        Directory.CreateDirectory(Path.Combine(TestData.DataFolder(), "Dic", "2"))
+        With SettingsContainer.Settings
+            .Write.OutputFolder = Path.Combine(Path.GetTempPath(), "BelviNia.Writing." & Guid.NewGuid().ToString("N"))
+            .Write.AutoAction = "False|0|0"
+            .Audio.Codec = Codec.Lame
+            .Audio.MP3.LameExe = Path.Combine(Path.GetDirectoryName(GetType(frmWrite).Assembly.Location), "enc", "lame.exe")
+            .Audio.WriteThreads = 1
+        End With
+        Dim p As New kbProject
+        p.Info.Name = "Сказка"
+        p.Info.Author = "Автор"
+        For i As Integer = 0 To chapters.Length - 1
+            p.Blocks.Add("Глава " & (i + 1), chapters(i))
+        Next
+        p.pEndBlock = chapters.Length - 1
+        p.Save()
+        Dim f As New frmWrite
+        f.Show()
+        Assert.True(WaitFor(Function() f.ListView1.VirtualListSize = 1))
+        f.ListView1.Items(0).Selected = True
+        Return f
+    End Function
+
+    ''' <summary>Stops what is still written (no question on closing) and closes the window.</summary>
+    Private Shared Sub CloseLibrary(ByVal f As frmWrite)
+        f.StopWrite(True)
+        f.Close()
+    End Sub
+
+    Private Shared Function WaitFor(ByVal done As Func(Of Boolean)) As Boolean
+        Dim until As Date = Now.AddSeconds(60)
+        While Not done() AndAlso Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+        Return done()
+    End Function
+
+    Private Shared Function Chapter(ByVal n As Integer) As String
+        Return Path.Combine(SettingsContainer.Settings.Write.OutputFolder, "Автор - Сказка", n & " - Глава " & n & ".mp3")
+    End Function
+
+    Private Shared Function Run(ByVal exe As String, ByVal args As String) As String
+        Using p As Process = Process.Start(New ProcessStartInfo(exe, args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim s As String = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return s.Trim()
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub PreparesSelectedProjectAgain()
+        Dim f As frmWrite = ShowLibrary("Жил-был кот.")
+        Try
+            Dim key As String = kbLibrary.Libb.Keys.Single()
+            Assert.True(WaitFor(Function() kbLibrary.Libb(key).status = kbProject.ProjectStatus.Ready))
+            Dim saved As Date = File.GetLastWriteTimeUtc(key)
+
+            f.lmCleradDicCache.PerformClick()
+
+            Assert.False(kbLibrary.Libb(key).Stat.Ready)
+            Assert.True(WaitFor(Function() kbLibrary.Libb(key).status = kbProject.ProjectStatus.Ready))
+            Assert.True(kbLibrary.Libb(key).Stat.Ready)
+            Assert.True(File.GetLastWriteTimeUtc(key) > saved)
+        Finally
+            CloseLibrary(f)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A two-chapter project written to MP3: a file a chapter named from the patterns, with ID3v2
+    ''' (title first) and ID3v1 tags, a playlist, and audio sox reads back that is longer for the
+    ''' longer chapter.
+    ''' </summary>
+    <Fact>
+    Public Sub WritesChaptersToMp3()
+        Dim f As frmWrite = ShowLibrary("Жил-был кот.", "Однажды кот пошёл гулять в лес и встретил там ежа. Они подружились и вместе пили чай до самого вечера.")
+        Try
+            f.btnWriteProj_Click(f.btnWriteProj, EventArgs.Empty)
+            Assert.True(WaitFor(Function() File.Exists(Chapter(2)) AndAlso Not f.btnStop.Enabled))
+
+            Dim folder As String = Path.GetDirectoryName(Chapter(1))
+            Assert.Equal(2, Directory.GetFiles(folder, "*.mp3").Length)
+            Assert.True(File.Exists(Path.Combine(folder, "Автор - Сказка.m3u")))
+            For n As Integer = 1 To 2
+                Dim bytes As Byte() = File.ReadAllBytes(Chapter(n))
+                Assert.Equal("ID3", Text.Encoding.ASCII.GetString(bytes, 0, 3))
+                ' The tag's size (after its 10-byte header) leads to the first MPEG frame.
+                Assert.Equal(&HFF, bytes(10 + (CInt(bytes(6)) << 21 Or CInt(bytes(7)) << 14 Or CInt(bytes(8)) << 7 Or bytes(9))))
+                Assert.Equal("TAG", Text.Encoding.ASCII.GetString(bytes, bytes.Length - 128, 3))
+                Assert.Contains("Глава " & n, Text.Encoding.GetEncoding(1251).GetString(bytes, 0, 200))
+            Next
+            Dim len1 As Double = Double.Parse(Run("sox", "--i -D """ & Chapter(1) & """"), Globalization.CultureInfo.InvariantCulture)
+            Dim len2 As Double = Double.Parse(Run("sox", "--i -D """ & Chapter(2) & """"), Globalization.CultureInfo.InvariantCulture)
+            Assert.InRange(len1, 0.5, len2 - 1)
+        Finally
+            CloseLibrary(f)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A forced stop while the second of three chapters is written: the finished first file
+    ''' stays, the unfinished one is deleted, the rest of the queue is dropped and the project is
+    ''' no longer writing.
+    ''' </summary>
+    <Fact>
+    Public Sub ForcedStopDeletesUnfinishedFile()
+        Dim text As String = String.Concat(Enumerable.Repeat("Однажды кот пошёл гулять в лес и встретил там ежа. ", 40))
+        Dim f As frmWrite = ShowLibrary("Жил-был кот.", text, text)
+        Try
+            f.btnWriteProj_Click(f.btnWriteProj, EventArgs.Empty)
+            Assert.True(WaitFor(Function() File.Exists(Chapter(1)) AndAlso Not f.ListStat.Items.ContainsKey(Chapter(1))))
+
+            f.tStopForced.PerformClick()
+
+            Assert.False(f.btnStop.Enabled)
+            Assert.True(File.Exists(Chapter(1)))
+            Assert.False(File.Exists(Chapter(2)))
+            Assert.False(File.Exists(Chapter(3)))
+            Assert.Equal(kbProject.ProjectStatus.Ready, kbLibrary.Libb.Values.Single().status)
+        Finally
+            CloseLibrary(f)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The finish action "run auto.cmd": chosen in the menu, the command file saved in its editor,
+    ''' then run after writing with the output folder, the book's folder and its playlist.
+    ''' </summary>
+    <Fact>
+    Public Sub RunsAutoCmdWhenWritingFinishes()
+        Dim f As frmWrite = ShowLibrary("Жил-был кот.")
+        Dim cmd As String = Path.Combine(TestData.DataFolder(), "auto.cmd"), result As String = cmd & ".out"
+        Try
+            File.WriteAllText(cmd, "")
+            Run("chmod", "+x """ & cmd & """")
+            f.aaRunCmd.PerformClick()
+            Dim editor As frmCmdEdit = Application.OpenForms.OfType(Of frmCmdEdit).Single()
+            editor.TextBox1.Text = "#!/bin/sh" & vbLf & "printf '%s\n' ""$1"" ""$2"" ""$3"" > """ & result & """" & vbLf
+            editor.btnSave.PerformClick()
+
+            f.btnWriteProj_Click(f.btnWriteProj, EventArgs.Empty)
+            Assert.True(WaitFor(Function() File.Exists(result) AndAlso File.ReadAllLines(result).Length = 3))
+
+            Dim folder As String = Path.GetDirectoryName(Chapter(1))
+            Assert.Equal({SettingsContainer.Settings.Write.OutputFolder, folder, folder & "\Автор - Сказка.m3u"}, File.ReadAllLines(result))
+        Finally
+            CloseLibrary(f)
+            SettingsContainer.Settings.Write.AutoAction = "False|0|0"
+            File.Delete(cmd)
+        End Try
+    End Sub
+
+End Class
