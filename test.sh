@@ -15,7 +15,10 @@ passed=0; failed=0; rc=0
 for dll in */tests/bin/Debug/net48/*.Tests.dll; do
     [ -f "$dll" ] || continue
     xml="$HOME/$(basename "$dll").xml"
-    timeout 1200 xvfb-run -a mono "$runner" "$dll" -noshadow -parallel none -xml "$xml" || rc=1
+    # The runner runs from the test folder, which holds the program's own files (SoX\, enc\, Dic\ …):
+    # the code finds them beside the exe (Application.StartupPath), as in the program.
+    cp -n "$(dirname "$runner")"/* "$(dirname "$dll")"/
+    timeout 1200 xvfb-run -a mono "$(dirname "$dll")/xunit.console.exe" "$dll" -noshadow -parallel none -xml "$xml" || rc=1
     if [ -f "$xml" ]; then
         p=$(grep -o '<assembly [^>]*' "$xml" | grep -o ' passed="[0-9]*"' | grep -o '[0-9]*')
         f=$(grep -o '<assembly [^>]*' "$xml" | grep -o ' failed="[0-9]*"' | grep -o '[0-9]*')

@@ -187,7 +187,7 @@ Partial Friend Class frmOptions
             .TTS.TTSAudioFormat.Hz = CInt(Val(ComboFmt.Text))
             .TTS.TTSAudioFormat.Ch = If(ComboFmt.Text.EndsWith("STEREO"), 2, 1)
             .Images.thumbQuality = CInt(Val(ThumbQ.Text))
-            .Audio.SoX.Mixer.Gain = djGain.Value / 100.0F
+            If djGain.Value <> CInt(.Audio.SoX.Mixer.Gain * 100) Then .Audio.SoX.Mixer.Gain = djGain.Value / 100.0F
             .Audio.SoX.Resample.Frequency = CInt(Val(vResample.Text))
             .Audio.SoX.Channels.Value = If(vStereo.Checked, 2, 1)
             .Audio.SoX.Equalizer.Enabled = SoxEQcontrol1.pEnabled
@@ -214,21 +214,12 @@ Partial Friend Class frmOptions
     End Function
 
     ''' <summary>
-    ''' Nothing when the chosen encoder's program exists, else the message refusing the settings:
-    ''' an empty LAME path means enc\lame.exe beside the program, an empty custom encoder path is
-    ''' refused.
+    ''' Nothing unless the custom encoder is chosen and its program is not there, else the message
+    ''' refusing the settings (LAME falls back to enc\lame.exe beside the program, see lame_exe).
     ''' </summary>
     Private Function EncoderError() As String
-        Dim f As String
-        Select Case Settings.Audio.Codec
-            Case kbSettingsElements.Codec.Lame
-                f = Settings.Audio.MP3.LameExe
-                If String.IsNullOrEmpty(f) Then f = Path.Combine(Application.StartupPath, "enc\lame.exe")
-            Case kbSettingsElements.Codec.Custom
-                f = Settings.Audio.Custom.EXE
-            Case Else
-                Return Nothing
-        End Select
+        If Settings.Audio.Codec <> kbSettingsElements.Codec.Custom Then Return Nothing
+        Dim f As String = Settings.Audio.Custom.EXE
         If Not String.IsNullOrEmpty(f) AndAlso File.Exists(f) Then Return Nothing
         Return "Не найден исполняемый файл аудиокодека:" & vbCrLf & """" & f & """" & vbCrLf & "Укажите путь к файлу кодека."
     End Function

@@ -536,6 +536,8 @@ Partial Friend Class frmWrite
     End Sub
 
     Friend Sub frmWrite_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        ' The library's event is shared: a closed window must not go on preparing its projects.
+        RemoveHandler kbLibrary.LibUpdated, AddressOf LibUpdated
         SettingsContainer.SaveSettings()
         ClearTempDir()
         WebClient.ClearOldCache()

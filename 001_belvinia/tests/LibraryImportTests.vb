@@ -188,16 +188,8 @@ Public Class LibraryImportTests
         Assert.Contains(w.lAuthor, w.ListView1.Columns.Cast(Of ColumnHeader))
     End Sub
 
-    ''' <summary>
-    ''' The main window and the import dialog are closed after each test, once the text of the
-    ''' library's projects is prepared (closing the window stops the preparation's threads).
-    ''' </summary>
+    ''' <summary>The main window and the import dialog are closed after each test.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
-        Dim until As Date = Now.AddSeconds(20)
-        While Now < until AndAlso kbLibrary.Libb.Values.Any(Function(p) p.status = kbProject.ProjectStatus.Preparing OrElse p.status = kbProject.ProjectStatus.Init AndAlso Not p.Stat.Ready)
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        End While
         For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) TypeOf x Is frmImport OrElse TypeOf x Is frmWrite).ToArray
             f.Close()
         Next

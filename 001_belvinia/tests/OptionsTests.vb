@@ -135,8 +135,8 @@ Public Class OptionsTests
     End Sub
 
     ''' <summary>
-    ''' The page refuses an encoder whose program is missing: an empty or wrong custom encoder path,
-    ''' a LAME path to no file. Nothing is saved then, and the window stays open.
+    ''' The page refuses a custom encoder whose program is missing (an empty or wrong path).
+    ''' Nothing is saved then, and the window stays open.
     ''' </summary>
     <Fact>
     Public Sub EncoderPathThatIsEmptyOrMissingIsRefused()
@@ -150,16 +150,12 @@ Public Class OptionsTests
                     Assert.False(f.IsDisposed)
                     Assert.Equal(kbSettingsElements.Codec.Lame, Saved().Audio.Codec)
                 Next
-                f.cCodec.SelectedIndex = 0
-                f.LamePearamControl1.LameExe = Path.Combine(TestData.DataFolder(), "нет.exe")
-                f.btnApply.PerformClick()
-                Assert.NotEqual(f.LamePearamControl1.LameExe, SettingsContainer.Settings.Audio.MP3.LameExe)
-                Assert.Equal(3, boxes.Count)
+                Assert.Equal(2, boxes.Count)
 
                 f.cCodec.SelectedIndex = 2
                 f.Customparam_control1.exefile = Path.Combine(TestData.DataFolder(), "lame.exe")
                 f.btnOK.PerformClick()
-                Assert.Equal(3, boxes.Count)
+                Assert.Equal(2, boxes.Count)
                 Assert.Equal(kbSettingsElements.Codec.Custom, Saved().Audio.Codec)
             End Sub)
     End Sub
