@@ -68,14 +68,16 @@ Public Class HelpUpdateTests
         Assert.StartsWith("Не удалось получить сведения об обновлениях.", CheckFromMenu("<html>Not found</html>"))
     End Sub
 
-    ''' <summary>Shows the report through Report and answers it by Answer; gives the report's text.</summary>
+    ''' <summary>
+    ''' Shows the report through Report and answers it by Answer (each report, when the start of the
+    ''' program has joined the handlers too); gives the report's text.
+    ''' </summary>
     Private Shared Function Answered(ByVal Report As Action, ByVal Answer As Action(Of frmMyError)) As String
         Dim shown As String = Nothing
         Using timer As New Timer With {.Interval = 100}
             AddHandler timer.Tick,
                 Sub()
                     For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(r) r.Visible AndAlso r.Modal).ToArray()
-                        timer.Stop()
                         If TypeOf f Is frmMyError Then
                             shown = DirectCast(f, frmMyError).TextBox1.Text
                             Answer(f)
@@ -138,6 +140,7 @@ Public Class HelpUpdateTests
                 GetType(Form).GetMethod("OnHelpButtonClicked", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(fi, {New ComponentModel.CancelEventArgs})
                 Dim at As Drawing.Point = fi.PointToClient(c.PointToScreen(New Drawing.Point(3, 3)))
                 GetType(Control).GetMethod("OnMouseDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(fi, {New MouseEventArgs(MouseButtons.Left, 1, at.X, at.Y, 0)})
+                fi.Capture = False ' as the button's release does
             Next
             Dim popups As String() = Application.OpenForms.OfType(Of frmhlppopup).Select(Function(p) p.rHelpText.Text).ToArray()
             ' A user reads the popup before it goes: its caret timer has run out by then.

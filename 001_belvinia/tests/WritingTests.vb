@@ -117,6 +117,41 @@ Public Class WritingTests
     End Sub
 
     ''' <summary>
+    ''' The DSP chain through sox with background music from the mixer's playlist: the chapter is
+    ''' written through SoX\sox.exe beside the program, its cue sheet names the music track, and
+    ''' the music's tone ends the file.
+    ''' </summary>
+    <Fact>
+    Public Sub WritesThroughDspChainWithBackgroundMusic()
+        Dim f As frmWrite = ShowLibrary("Жил-был кот.")
+        Dim music As String = Path.Combine(TestData.DataFolder(), "music.wav")
+        Run("sox", "-n -r 22050 -c 1 """ & music & """ synth 20 sine 330")
+        With SettingsContainer.Settings.Audio
+            .EnableDSP = True
+            .SoX.Mixer.Enabled = True
+            .SoX.Mixer.CueLog = True
+            .SoX.Mixer.PLayList = music
+        End With
+        Try
+            f.btnWriteProj_Click(f.btnWriteProj, EventArgs.Empty)
+            Assert.True(WaitFor(Function() File.Exists(Chapter(1)) AndAlso Not f.btnStop.Enabled))
+
+            Assert.Contains("music.wav", File.ReadAllText(Path.ChangeExtension(Chapter(1), "cue"), Text.Encoding.Default))
+            ' Rough frequency of the last half second, where the music plays on after the voice.
+            Dim stat As String = Run("sh", "-c ""sox '" & Chapter(1) & "' -n trim -0.5 stat 2>&1""")
+            Dim hz As Integer = Integer.Parse(stat.Split({vbLf}, StringSplitOptions.None).Single(Function(l) l.StartsWith("Rough")).Split(":"c)(1).Trim())
+            Assert.InRange(hz, 250, 420)
+        Finally
+            CloseLibrary(f)
+            With SettingsContainer.Settings.Audio
+                .EnableDSP = False
+                .SoX.Mixer.Enabled = False
+                .SoX.Mixer.PLayList = ""
+            End With
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' A forced stop while the second of three chapters is written: the finished first file
     ''' stays, the unfinished one is deleted, the rest of the queue is dropped and the project is
     ''' no longer writing.
