@@ -139,7 +139,7 @@ Public Class OptionsTests
     ''' Nothing is saved then, and the window stays open.
     ''' </summary>
     <Fact>
-    Public Sub EncoderPathThatIsEmptyOrMissingIsRefused()
+    Public Sub CustomEncoderPathThatIsEmptyOrMissingIsRefused()
         WithOptions(
             Sub(f, boxes)
                 SettingsContainer.SaveSettings()

@@ -39,10 +39,11 @@ Public Class WritingTests
         Return f
     End Function
 
-    ''' <summary>Stops what is still written (no question on closing) and closes the window.</summary>
+    ''' <summary>Stops what is still written (no question on closing), closes the window and removes the output.</summary>
     Private Shared Sub CloseLibrary(ByVal f As frmWrite)
         f.StopWrite(True)
         f.Close()
+        If Directory.Exists(SettingsContainer.Settings.Write.OutputFolder) Then Directory.Delete(SettingsContainer.Settings.Write.OutputFolder, True)
     End Sub
 
     Private Shared Function WaitFor(ByVal done As Func(Of Boolean)) As Boolean
