@@ -11,8 +11,6 @@ Public Class WritingTests
 
     Private Shared Function ShowLibrary(ParamArray chapters As String()) As frmWrite
         TestData.ClearLibrary()
-        ' Main windows closed before (by other tests) stay subscribed to the library's updates.
-        GetType(kbLibrary).GetField("LibUpdatedEvent", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, Nothing)
         kbLibrary.UpdateLib()
         ' The dictionary folders the start creates.
         Directory.CreateDirectory(Path.Combine(TestData.DataFolder(), "Dic", "1"))
