@@ -1,8 +1,9 @@
 Namespace belvinia
 ''' <summary>
 ''' Chapter search of the import dialog: splits the owner's project (a frmImport) into blocks at
-''' the lines matched by the patterns, optionally cutting long chapters by size or part count
-''' (kbChapterSplitter). The same values are the automatic split on import
+''' the lines matched by the ticked patterns, optionally cutting long chapters by size or part
+''' count (kbChapterSplitter). It starts from the import settings (ChapterSplitPatterns, SplitSize,
+''' SplitCount, SplitMinimum, SplitMode); Запомнить keeps them, and the automatic split on import
 ''' (Settings.Import.SplitAuto: size, parts, minimum size, mode, then one pattern per line).
 ''' </summary>
 Friend Class frmImportChapters
@@ -14,22 +15,31 @@ Friend Class frmImportChapters
     End Property
 
     Private Sub frmImportChapters_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim s As String() = Split(Settings.Import.SplitAuto, vbCrLf)
-        ' Values that are missing or unreadable keep the dialog's defaults.
-        Try
-            If s.Length > 0 AndAlso s(0).Length > 0 Then nSize.Value = CInt(s(0))
-            If s.Length > 1 AndAlso s(1).Length > 0 Then nParts.Value = CInt(s(1))
-            If s.Length > 2 AndAlso s(2).Length > 0 Then nMinSize.Value = CInt(s(2))
-            If s.Length > 3 AndAlso s(3).Length > 0 Then cMode.SelectedIndex = CInt(s(3))
-        Catch ex As Exception
-        End Try
-        If cMode.SelectedIndex < 0 Then cMode.SelectedIndex = 1
-        Dim pt As New System.Text.StringBuilder
-        For i As Integer = 4 To s.Length - 1
-            If Not String.IsNullOrEmpty(s(i)) Then pt.AppendLine(s(i))
+        With Settings.Import
+            nSize.Value = .SplitSize
+            nParts.Value = .SplitCount
+            nMinSize.Value = .SplitMinimum
+            cMode.SelectedIndex = .SplitMode
+            ListView1.Items.Clear()
+            For Each p As CheckedListItem(Of String) In .ChapterSplitPatterns
+                AddPattern(p.Value, p.Checked)
+            Next
+        End With
+        tPatterns.Clear()
+    End Sub
+
+    Private Sub AddPattern(pattern As String, checked As Boolean)
+        Dim it As ListViewItem = ListView1.Items.Add(pattern)
+        it.SubItems.Add("")
+        it.Checked = checked
+    End Sub
+
+    ''' <summary>The patterns typed in the box join the list, ticked.</summary>
+    Private Sub AddNewPatterns()
+        For Each line As String In tPatterns.Lines
+            If Not String.IsNullOrWhiteSpace(line) Then AddPattern(line, True)
         Next
-        tPatterns.Text = pt.ToString
-        ListView1.Items.Clear()
+        tPatterns.Clear()
     End Sub
 
     Private Function GetSplitter() As kbChapterSplitter
@@ -37,8 +47,9 @@ Friend Class frmImportChapters
         sp.size = nSize.Value
         sp.parts = nParts.Value
         sp.minsize = nMinSize.Value
-        For Each line As String In tPatterns.Lines
-            sp.Addpattern(line, "")
+        AddNewPatterns()
+        For Each it As ListViewItem In ListView1.Items
+            If it.Checked Then sp.Addpattern(it.Text, "")
         Next
         ' Without patterns the existing chapters are kept and only cut by size or parts.
         sp.keep = sp.RegexPatterns.Count = 0
@@ -54,26 +65,34 @@ Friend Class frmImportChapters
         f.fillList()
         f.txtUpdTimer.Enabled = True
         Cursor = Cursors.Default
-        ' How often each pattern matched, so the user sees which ones worked.
-        ListView1.BeginUpdate()
-        ListView1.Items.Clear()
-        For Each kv As KeyValuePair(Of String, Integer) In sp.MatchCount
-            ListView1.Items.Add(kv.Key).SubItems.Add(kv.Value.ToString)
+        ' How often each ticked pattern matched, so the user sees which ones worked.
+        For Each it As ListViewItem In ListView1.Items
+            it.SubItems(1).Text = If(sp.MatchCount.ContainsKey(it.Text), sp.MatchCount(it.Text).ToString, "")
         Next
-        ListView1.EndUpdate()
         lResult.Text = "Блоков: " & f.proJ.Blocks.Count
     End Sub
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
+        AddNewPatterns()
         Dim sb As New System.Text.StringBuilder
         sb.Append(CInt(nSize.Value)).Append(vbCrLf)
         sb.Append(CInt(nParts.Value)).Append(vbCrLf)
         sb.Append(CInt(nMinSize.Value)).Append(vbCrLf)
         sb.Append(cMode.SelectedIndex)
-        For Each line As String In tPatterns.Lines
-            If Not String.IsNullOrWhiteSpace(line) Then sb.Append(vbCrLf).Append(line)
-        Next
-        Settings.Import.SplitAuto = sb.ToString
+        With Settings.Import
+            ' A pattern emptied in the list is dropped.
+            .ChapterSplitPatterns.Clear()
+            For Each it As ListViewItem In ListView1.Items
+                If String.IsNullOrWhiteSpace(it.Text) Then Continue For
+                .ChapterSplitPatterns.Add(it.Checked, it.Text)
+                If it.Checked Then sb.Append(vbCrLf).Append(it.Text)
+            Next
+            .SplitSize = nSize.Value
+            .SplitCount = nParts.Value
+            .SplitMinimum = nMinSize.Value
+            .SplitMode = cMode.SelectedIndex
+            .SplitAuto = sb.ToString
+        End With
     End Sub
 
     Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click

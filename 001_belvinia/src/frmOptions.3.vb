@@ -100,6 +100,8 @@ Partial Friend Class frmOptions
                 Binder.Add(djPlaylist, "PlayList", .Mixer.PLayList)
                 Binder.Add(djPlaylist, "Shuffle", .Mixer.Shuffle)
                 Binder.Add(djPlaylist, "Xfade", .Mixer.CrossFade)
+                Binder.Add(djPlaylist, "SingleStream", .Mixer.SingleStream)
+                Binder.Add(djPlaylist, "CueLog", .Mixer.CueLog)
             End With
             With .Audio.VST
                 Binder.Add(VSTlistA, "PluginString", .VSTvoice)

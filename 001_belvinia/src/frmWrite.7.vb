@@ -427,6 +427,10 @@ Partial Friend Class frmWrite
         cmenuLib.OwnerItem = Nothing
     End Sub
 
+    Private Sub cmenuLib_Opened(ByVal sender As Object, ByVal e As EventArgs) Handles cmenuLib.Opened
+        FixMenu()
+    End Sub
+
     ''' <summary>О программе: the program's name and version.</summary>
     Private Sub mmAbout_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mmAbout.Click, btnHelp.ButtonClick
         MessageBox.Show(Me, My.Application.Info.ProductName & " " & My.Application.Info.Version.ToString, mmAbout.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)

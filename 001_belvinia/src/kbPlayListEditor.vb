@@ -45,6 +45,24 @@ Class kbPlayListEditor
         End Set
     End Property
 
+    Public Property SingleStream As Boolean
+        Get
+            Return tSingleStream.Checked
+        End Get
+        Set(ByVal value As Boolean)
+            tSingleStream.Checked = value
+        End Set
+    End Property
+
+    Public Property CueLog As Boolean
+        Get
+            Return tCUE.Checked
+        End Get
+        Set(ByVal value As Boolean)
+            tCUE.Checked = value
+        End Set
+    End Property
+
     Public Property Xfade As Single
         Get
             Return NumericUpDown1.Value
@@ -73,7 +91,7 @@ Class kbPlayListEditor
 
     Private Sub addPLS(p As String)
         Dim PLS = IO.File.ReadAllText(p, System.Text.Encoding.Default)
-        Dim SA = Split(PLS, vbNewLine)
+        Dim SA = PLS.Split({vbCrLf, vbLf}, StringSplitOptions.None)
         Dim R As New System.Text.RegularExpressions.Regex("File\d+=(?<fn>.+)", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
 
 
@@ -117,7 +135,7 @@ Class kbPlayListEditor
 
     Private Sub addm3u(p As String)
         Dim M3U = IO.File.ReadAllText(p, System.Text.Encoding.Default)
-        Dim SA = Split(M3U, vbNewLine)
+        Dim SA = M3U.Split({vbCrLf, vbLf}, StringSplitOptions.None)
 
         Dim folder = IO.Path.GetDirectoryName(p)
 

@@ -188,6 +188,34 @@ Public Class LibraryImportTests
         Assert.Contains(w.lAuthor, w.ListView1.Columns.Cast(Of ColumnHeader))
     End Sub
 
+    <Fact>
+    Public Sub ChapterSearchSplitsWithTheTickedPatternsAndKeepsThem()
+        Dim w As frmWrite = MainWindow()
+        w.OpenCmd({Book("Главы.txt", "Глава 1" & vbCrLf & "Жил-был кот." & vbCrLf & "Глава 2" & vbCrLf & "Кот ушёл." & vbCrLf & "Глава 3" & vbCrLf & "Кот вернулся.")})
+        Application.DoEvents()
+        Dim fi As frmImport = Global.My.MyProject.Forms.frmImport
+        fi.tchpSearch.PerformClick()
+        Dim ch As frmImportChapters = Global.My.MyProject.Forms.frmImportChapters
+        Try
+            ch.btnSplit.PerformClick()
+            Assert.Equal({"Глава 1", "Глава 2", "Глава 3"}, fi.proJ.Blocks.Select(Function(b) b.Name).ToArray)
+
+            ch.ListView1.Items(0).Checked = False
+            ch.btnSplit.PerformClick()
+            Assert.Equal(1, fi.proJ.Blocks.Count)
+            ch.btnSave.PerformClick()
+            Dim patterns As CheckedList(Of String) = SettingsContainer.Settings.Import.ChapterSplitPatterns
+            Assert.Equal({False, True, True, True, False, True, False}, patterns.Select(Function(p) p.Checked).ToArray)
+            Dim auto As String() = Split(SettingsContainer.Settings.Import.SplitAuto, vbCrLf)
+            Assert.Equal({"500", "4", "500", "0"}, auto.Take(4).ToArray)
+            Assert.Equal(patterns.Where(Function(p) p.Checked).Select(Function(p) p.Value).ToArray, auto.Skip(4).ToArray)
+        Finally
+            ch.Close()
+            SettingsContainer.Settings.Import.ChapterSplitPatterns(0).Checked = True
+            SettingsContainer.Settings.Import.SplitAuto = ""
+        End Try
+    End Sub
+
     ''' <summary>The main window and the import dialog are closed after each test.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) TypeOf x Is frmImport OrElse TypeOf x Is frmWrite).ToArray

@@ -160,4 +160,39 @@ Public Class OptionsTests
             End Sub)
     End Sub
 
+    <Fact>
+    Public Sub PlaylistSavedFromTheMixerPageLoadsBack()
+        Dim dir As String = Path.Combine(TestData.DataFolder(), "music")
+        Directory.CreateDirectory(dir)
+        Dim tracks As String() = {Path.Combine(dir, "b.wav"), Path.Combine(dir, "a.wav")}
+        For Each t As String In tracks : File.WriteAllText(t, "") : Next
+        Dim m3u As String = Path.Combine(dir, Guid.NewGuid().ToString("N") & ".m3u")
+        Using f As New frmOptions
+            f.Show()
+            f.djPlaylist.PlayList = String.Join(vbNewLine, tracks)
+            Using AnswerFileDialogs(m3u)
+                f.djPlaylist.tSave.PerformClick()
+                f.djPlaylist.PlayList = ""
+                f.djPlaylist.tLoad.PerformClick()
+            End Using
+            Assert.Equal(String.Join(vbNewLine, tracks), f.djPlaylist.PlayList)
+        End Using
+    End Sub
+
+    ''' <summary>While the result lives, each file dialog that opens is given fileName and confirmed, as a user types it.</summary>
+    Private Shared Function AnswerFileDialogs(fileName As String) As Timer
+        Const Hidden As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                   Dim dialog = TryCast(f.GetType().GetField("owner", Hidden)?.GetValue(f), FileDialog)
+                                   If dialog Is Nothing Then Continue For
+                                   DirectCast(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(dialog), ComboBox).Text = fileName
+                                   DirectCast(GetType(FileDialog).GetField("openSaveButton", Hidden).GetValue(dialog), Button).PerformClick()
+                               Next
+                           End Sub
+        t.Start()
+        Return t
+    End Function
+
 End Class

@@ -179,7 +179,7 @@ Namespace StubSpeech
 
         ''' <summary>Synthesizes the whole text, then writes it out in slices, raising Word as each word's share of the audio is reached.</summary>
         Private Function Run(j As EspeakJob) As Long
-            Dim args = "--stdout" & If(j.IsSsml, " -m", "") & If(j.Voice Is Nothing, "", " -v " & j.Voice.Language)
+            Dim args = "--stdout --stdin" & If(j.IsSsml, " -m", "") & If(j.Voice Is Nothing, "", " -v " & j.Voice.Language)
             Dim wav = RunTool(j, "espeak-ng", args, Text.Encoding.UTF8.GetBytes(j.Text))
             If j.Cancelled Then Return 0
             Dim rawFmt = " -r " & j.Hz & " -e " & If(j.Bits = 8, "unsigned", "signed") & " -b " & j.Bits & " -c " & j.Channels
