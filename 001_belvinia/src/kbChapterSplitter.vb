@@ -112,8 +112,8 @@ Class kbChapterSplitter
             Dim bls As New kbProject.kbProjectBlockList
             For Each bl In proj.Blocks
                 Dim part As Integer = 0
-                ' Splits on CRLF only. AppendLine restores the breaks between lines but not after
-                ' the last one.
+                ' Splits on CRLF only. The CRLF breaks go back between lines but not after the
+                ' last one.
                 Dim lines() As String = Split(bl.Text, vbCrLf)
                 sb.Clear()
                 ' A part count overrides size for each block. For example, 10001 / 4 = 2500.25,
@@ -124,7 +124,7 @@ Class kbChapterSplitter
                 If size < MinSize Then size = MinSize
                 For i = 0 To lines.Length - 1
                     If i < lines.Length - 1 Then
-                        sb.AppendLine(lines(i))
+                        sb.Append(lines(i)).Append(vbCrLf)
                     Else
                         sb.Append(lines(i))
                     End If

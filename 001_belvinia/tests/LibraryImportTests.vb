@@ -199,6 +199,8 @@ Public Class LibraryImportTests
         Try
             ch.btnSplit.PerformClick()
             Assert.Equal({"Глава 1", "Глава 2", "Глава 3"}, fi.proJ.Blocks.Select(Function(b) b.Name).ToArray)
+            ' The cut by size puts back the line breaks the text had.
+            Assert.Equal("Глава 1" & vbCrLf & "Жил-был кот." & vbCrLf, fi.proJ.Blocks(0).Text)
 
             ch.ListView1.Items(0).Checked = False
             ch.btnSplit.PerformClick()
