@@ -212,7 +212,7 @@ Partial Friend Class frmOptions
         a = a.Replace("%equalizer%", If(s.Equalizer.Enabled, s.Equalizer.Value, ""))
         a = a.Replace("%reverb%", If(s.Reverb.Enabled, s.Reverb.Value, ""))
         a = a.Replace("%outputgain%", If(s.OutGain.Enabled, "gain " & s.OutGain.Value, ""))
-        Return Join(a.Split({" "c, ControlChars.Cr, ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries), " ")
+        Return String.Join(" ", a.Split({" "c, ControlChars.Cr, ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries))
     End Function
 
     ''' <summary>

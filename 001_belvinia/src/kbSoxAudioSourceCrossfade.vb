@@ -45,21 +45,26 @@ Friend Class kbSoxAudioSourceCrossfade
         End Property
 
         Friend Sub Restart()
-            order.Clear()
+            SyncLock files
+                order.Clear()
+            End SyncLock
         End Sub
 
         ''' <summary>
-        ''' The next file of the round, or Nothing when the list is empty.
+        ''' The next file of the round, or Nothing when the list is empty. Writers that each have
+        ''' their own music source over one list take turns here.
         ''' </summary>
         Friend Function NextFile() As String
-            If files.Count = 0 Then Return Nothing
-            If order.Count = 0 Then
-                order.AddRange(files)
-                If Shuffle Then order = order.OrderBy(Function(x) rnd.Next).ToList
-            End If
-            Dim f As String = order(0)
-            order.RemoveAt(0)
-            Return f
+            SyncLock files
+                If files.Count = 0 Then Return Nothing
+                If order.Count = 0 Then
+                    order.AddRange(files)
+                    If Shuffle Then order = order.OrderBy(Function(x) rnd.Next).ToList
+                End If
+                Dim f As String = order(0)
+                order.RemoveAt(0)
+                Return f
+            End SyncLock
         End Function
     End Class
 

@@ -22,7 +22,7 @@ Public Class LibraryImportTests
         Dim html As String = Book("Море.html", "<html><head><title>Страница о море</title></head><body><p>Море было тихим.</p></body></html>")
 
         w.OpenCmd({txt, fb2, html})
-        Application.DoEvents()
+        ImportShown()
         ' The import dialog takes the queued files one after another, each saved with its button.
         For i As Integer = 1 To 3
             Assert.True(Global.My.MyProject.Forms.frmImport.Visible)
@@ -39,7 +39,7 @@ Public Class LibraryImportTests
         Dim w As frmWrite = MainWindow()
         Dim message As String = Nothing
         w.OpenCmd({Book("Полная.txt", "Текст."), Book("Пусто.txt", "")})
-        Application.DoEvents()
+        ImportShown()
         Using Answer(Function(f) If(f.Modal, Close(f, DialogResult.OK, message), False))
             Global.My.MyProject.Forms.frmImport.btnAdd.PerformClick()
         End Using
@@ -109,7 +109,7 @@ Public Class LibraryImportTests
                          Return True
                      End Function)
             w.OpenCmd({zip})
-            Application.DoEvents()
+            ImportShown()
         End Using
         Global.My.MyProject.Forms.frmImport.btnAdd.PerformClick()
         Global.My.MyProject.Forms.frmImport.btnAdd.PerformClick()
@@ -192,7 +192,7 @@ Public Class LibraryImportTests
     Public Sub ChapterSearchSplitsWithTheTickedPatternsAndKeepsThem()
         Dim w As frmWrite = MainWindow()
         w.OpenCmd({Book("Главы.txt", "Глава 1" & vbCrLf & "Жил-был кот." & vbCrLf & "Глава 2" & vbCrLf & "Кот ушёл." & vbCrLf & "Глава 3" & vbCrLf & "Кот вернулся.")})
-        Application.DoEvents()
+        ImportShown()
         Dim fi As frmImport = Global.My.MyProject.Forms.frmImport
         fi.tchpSearch.PerformClick()
         Dim ch As frmImportChapters = Global.My.MyProject.Forms.frmImportChapters
@@ -249,6 +249,15 @@ Public Class LibraryImportTests
         If w.ListView1.VirtualListSize > 0 Then w.ListView1.Items(0).Selected = True
         Return w
     End Function
+
+    ''' <summary>Lets the queued files reach the import dialog, which OpenCmd hands on with BeginInvoke.</summary>
+    Private Shared Sub ImportShown()
+        Dim until As Date = Now.AddSeconds(15)
+        While Not Global.My.MyProject.Forms.frmImport.Visible AndAlso Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+    End Sub
 
     ''' <summary>Title, author and series of each library row, in the list's order.</summary>
     Private Shared Function Rows(w As frmWrite) As String()

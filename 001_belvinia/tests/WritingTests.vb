@@ -116,26 +116,40 @@ Public Class WritingTests
     End Sub
 
     ''' <summary>
-    ''' The DSP chain through sox with background music from the mixer's playlist: the chapter is
-    ''' written through SoX\sox.exe beside the program, its cue sheet names the music track, and
-    ''' the music's tone ends the file.
+    ''' The DSP chain through sox with background music from the mixer's playlist, as the options
+    ''' page's OK leaves the settings with no SoX effect ticked: two chapters are written at once,
+    ''' each with its own music source over the one playlist, through SoX\sox.exe beside the
+    ''' program; each cue sheet names the music track with INDEX frames 00-74, and the music's tone
+    ''' ends the file.
     ''' </summary>
     <Fact>
     Public Sub WritesThroughDspChainWithBackgroundMusic()
-        Dim f As frmWrite = ShowLibrary("Жил-был кот.")
+        Dim f As frmWrite = ShowLibrary("Жил-был кот.", "Кот ушёл.")
         Dim music As String = Path.Combine(TestData.DataFolder(), "music.wav")
-        Run("sox", "-n -r 22050 -c 1 """ & music & """ synth 20 sine 330")
+        ' Shorter than a chapter, so the track starts again under it.
+        Run("sox", "-n -r 22050 -c 1 """ & music & """ synth 7 sine 330")
         With SettingsContainer.Settings.Audio
+            .WriteThreads = 2
             .EnableDSP = True
             .SoX.Mixer.Enabled = True
             .SoX.Mixer.CueLog = True
+            .SoX.Mixer.SingleStream = False
             .SoX.Mixer.PLayList = music
         End With
         Try
+            Using o As New frmOptions
+                o.Show()
+                o.btnOK.PerformClick()
+            End Using
             f.btnWriteProj_Click(f.btnWriteProj, EventArgs.Empty)
-            Assert.True(WaitFor(Function() File.Exists(Chapter(1)) AndAlso Not f.btnStop.Enabled))
+            Assert.True(WaitFor(Function() File.Exists(Chapter(2)) AndAlso Not f.btnStop.Enabled))
 
-            Assert.Contains("music.wav", File.ReadAllText(Path.ChangeExtension(Chapter(1), "cue"), Text.Encoding.Default))
+            For n As Integer = 1 To 2
+                Dim cue As String = File.ReadAllText(Path.ChangeExtension(Chapter(n), "cue"), Text.Encoding.Default)
+                Assert.Contains("music.wav", cue)
+                Dim frames As Integer() = Text.RegularExpressions.Regex.Matches(cue, "INDEX 01 \d+:\d\d:(\d\d)").Cast(Of Text.RegularExpressions.Match).Select(Function(m) CInt(m.Groups(1).Value)).ToArray
+                Assert.True(frames.Length > 1 AndAlso frames.All(Function(x) x < 75), cue)
+            Next
             ' Rough frequency of the last half second, where the music plays on after the voice.
             Dim stat As String = Run("sh", "-c ""sox '" & Chapter(1) & "' -n trim -0.5 stat 2>&1""")
             Dim hz As Integer = Integer.Parse(stat.Split({vbLf}, StringSplitOptions.None).Single(Function(l) l.StartsWith("Rough")).Split(":"c)(1).Trim())
@@ -143,8 +157,10 @@ Public Class WritingTests
         Finally
             CloseLibrary(f)
             With SettingsContainer.Settings.Audio
+                .WriteThreads = 1
                 .EnableDSP = False
                 .SoX.Mixer.Enabled = False
+                .SoX.Mixer.SingleStream = True
                 .SoX.Mixer.PLayList = ""
             End With
         End Try

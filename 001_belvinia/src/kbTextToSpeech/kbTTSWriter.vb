@@ -431,9 +431,9 @@ Namespace belvinia.kbTextToSpeech
 					que.WriteLine("  TRACK " & quetrack.ToString("00") & " AUDIO")
 					que.WriteLine("    TITLE " & Chr(34) & ff & Chr(34))
 					Dim sog As TimeSpan = WrittenLength
-					' Minutes come from TotalMinutes, so they can exceed 59. For example, 75 min
-					' 3.5 s gives "75:03:50".
-					que.WriteLine("    INDEX 01 " & Int(sog.TotalMinutes).ToString("00") & sog.ToString("\:ss\:ff"))
+					' Minutes come from TotalMinutes, so they can exceed 59; the last field is
+					' frames, 75 a second. For example, 75 min 3.5 s gives "75:03:37".
+					que.WriteLine("    INDEX 01 " & Int(sog.TotalMinutes).ToString("00") & sog.ToString("\:ss\:") & (sog.Milliseconds * 75 \ 1000).ToString("00"))
 				Catch ex As Exception
 				End Try
 			End Sub
