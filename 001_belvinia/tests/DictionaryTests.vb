@@ -35,14 +35,6 @@ Public Class DictionaryTests
         Return Path.Combine(folder, name)
     End Function
 
-    Private Shared Sub WaitFor(done As Func(Of Boolean))
-        Dim sw As Stopwatch = Stopwatch.StartNew()
-        While Not done() AndAlso sw.ElapsedMilliseconds < 15000
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        End While
-    End Sub
-
     ''' <summary>
     ''' Answers every modal window that comes up with the button giving result, as the user
     ''' would, and notes its title.
@@ -122,7 +114,7 @@ Public Class DictionaryTests
         an.Show()
         an.tPresets.SelectedIndex = 1
         an.DictAnalyze("Старый замок." & vbCrLf & "Высокая башня. Замок стоял.")
-        WaitFor(Function() an.Analyser.Words.Count > 0 AndAlso an.Analyser.Words.All(Function(w) w.DicState <> TriState.Unknown))
+        WaitFor(Function() an.Analyser.Words.Count > 0 AndAlso an.Analyser.Words.All(Function(w) w.DicState <> TriState.Unknown), 15)
         Dim words As Dictionary(Of String, word) = an.Analyser.Words.ToDictionary(Function(w) w.kr.ToLower)
         Assert.Equal(TriState.True, words("замок").DicState)
         Assert.Equal(TriState.False, words("башня").DicState)

@@ -33,18 +33,10 @@ Public Class HelpUpdateTests
                 End Sub
             timer.Start()
             fw.mmUpdate.PerformClick()
-            Pump(10, Function() answer IsNot Nothing)
+            WaitFor(Function() answer IsNot Nothing, 10)
         End Using
         Return answer
     End Function
-
-    Private Shared Sub Pump(ByVal Seconds As Double, Optional ByVal Done As Func(Of Boolean) = Nothing)
-        Dim until As Date = Now.AddSeconds(Seconds)
-        While Now < until AndAlso (Done Is Nothing OrElse Not Done())
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        End While
-    End Sub
 
     ''' <summary>The data folder with the dictionary folders the start makes, which the main window and frmImport read.</summary>
     Private Shared Function DataFolder() As String
@@ -144,9 +136,9 @@ Public Class HelpUpdateTests
             Next
             Dim popups As String() = Application.OpenForms.OfType(Of frmhlppopup).Select(Function(p) p.rHelpText.Text).ToArray()
             ' A user reads the popup before it goes: its caret timer has run out by then.
-            Pump(0.5)
+            WaitFor(Function() False, 0.5)
             For Each p As frmhlppopup In Application.OpenForms.OfType(Of frmhlppopup).ToArray() : p.Close() : Next
-            Pump(0.5)
+            WaitFor(Function() False, 0.5)
             Assert.Equal(2, popups.Length)
             Assert.Contains("Название, автор, серия", popups(0))
             Assert.Contains("Название книги, автор, серия", popups(0))

@@ -252,11 +252,7 @@ Public Class LibraryImportTests
 
     ''' <summary>Lets the queued files reach the import dialog, which OpenCmd hands on with BeginInvoke.</summary>
     Private Shared Sub ImportShown()
-        Dim until As Date = Now.AddSeconds(15)
-        While Not Global.My.MyProject.Forms.frmImport.Visible AndAlso Now < until
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        End While
+        WaitFor(Function() Global.My.MyProject.Forms.frmImport.Visible, 15)
     End Sub
 
     ''' <summary>Title, author and series of each library row, in the list's order.</summary>

@@ -34,11 +34,7 @@ Public Class ReadAloudTests
             f.btnPlay.PerformClick()
             ' Reading goes on by itself into the next chapter, at the pace of the audio the output
             ' device takes: "Два." and "Три." last over a second.
-            Dim until As Date = Now.AddSeconds(30)
-            Do Until f.TextBox1.SelectedText.Trim() = "Четыре." OrElse Now > until
-                Application.DoEvents()
-                Threading.Thread.Sleep(20)
-            Loop
+            WaitFor(Function() f.TextBox1.SelectedText.Trim() = "Четыре.", 30)
             Assert.Equal("Четыре.", f.TextBox1.SelectedText.Trim())
             Assert.InRange((Now - started).TotalSeconds, 0.8, 30)
             f.btnStop.PerformClick()

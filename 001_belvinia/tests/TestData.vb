@@ -31,4 +31,14 @@ Public Module TestData
             File.Delete(f)
         Next
     End Sub
+
+    ''' <summary>Lets the program's messages run until done holds or seconds have passed; gives done's last value.</summary>
+    Public Function WaitFor(ByVal done As Func(Of Boolean), Optional ByVal seconds As Double = 60) As Boolean
+        Dim until As Date = Now.AddSeconds(seconds)
+        While Not done() AndAlso Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+        Return done()
+    End Function
 End Module

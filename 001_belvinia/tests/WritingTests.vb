@@ -44,15 +44,6 @@ Public Class WritingTests
         If Directory.Exists(SettingsContainer.Settings.Write.OutputFolder) Then Directory.Delete(SettingsContainer.Settings.Write.OutputFolder, True)
     End Sub
 
-    Private Shared Function WaitFor(ByVal done As Func(Of Boolean)) As Boolean
-        Dim until As Date = Now.AddSeconds(60)
-        While Not done() AndAlso Now < until
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        End While
-        Return done()
-    End Function
-
     Private Shared Function Chapter(ByVal n As Integer) As String
         Return Path.Combine(SettingsContainer.Settings.Write.OutputFolder, "Автор - Сказка", n & " - Глава " & n & ".mp3")
     End Function
