@@ -18,7 +18,9 @@ for dll in */tests/bin/Debug/net48/*.Tests.dll; do
     # The runner runs from the test folder, which holds the program's own files (SoX\, enc\, Dic\ …):
     # the code finds them beside the exe (Application.StartupPath), as in the program.
     cp -n "$(dirname "$runner")"/* "$(dirname "$dll")"/
-    timeout 1200 xvfb-run -a mono "$(dirname "$dll")/xunit.console.exe" "$dll" -noshadow -parallel none -xml "$xml" || rc=1
+    # -noreset: a test process connects, leaves and connects again; Xvfb resets when its last
+    # client leaves, and under load the second connection came during the reset and was refused.
+    timeout 1200 xvfb-run -a -s "-screen 0 1280x1024x24 -noreset" mono "$(dirname "$dll")/xunit.console.exe" "$dll" -noshadow -parallel none -xml "$xml" || rc=1
     if [ -f "$xml" ]; then
         p=$(grep -o '<assembly [^>]*' "$xml" | grep -o ' passed="[0-9]*"' | grep -o '[0-9]*')
         f=$(grep -o '<assembly [^>]*' "$xml" | grep -o ' failed="[0-9]*"' | grep -o '[0-9]*')
