@@ -78,7 +78,8 @@ Partial Friend Class frmWrite
         End Using
         Dim r As Rectangle = e.Bounds
         r.Inflate(-2, -2)
-        Dim w As Integer = CInt(r.Width * Math.Min(100, Math.Max(0, p.Progress)) / 100)
+        ' Progress can be NaN (0 of 0 characters, or read while it is recounted): an empty bar.
+        Dim w As Integer = If(p.Progress > 0, CInt(r.Width * Math.Min(100, p.Progress) / 100), 0)
         e.Graphics.FillRectangle(Brushes.LightGreen, r.X, r.Y, w, r.Height)
         e.Graphics.DrawRectangle(Pens.Gray, r)
         TextRenderer.DrawText(e.Graphics, e.SubItem.Text, ListView1.Font, e.Bounds, If(sel AndAlso w = 0, htcol, ListView1.ForeColor), TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis)

@@ -189,7 +189,10 @@ Class kbAudioChain
         If SoxV IsNot Nothing Then SoxV.Close()
         If player IsNot Nothing Then player.Close()
         If fxpumpthread IsNot Nothing AndAlso fxpumpthread.IsAlive Then fxpumpthread.Abort()
-        If soxMix IsNot Nothing AndAlso Not soxMix.HasExited Then soxMix.Kill()
+        Try
+            If soxMix IsNot Nothing AndAlso Not soxMix.HasExited Then soxMix.Kill()
+        Catch ex As Exception
+        End Try
         If VST IsNot Nothing Then VST.Close()
         If WO IsNot Nothing Then WO.Close()
         MyBase.Close()

@@ -31,8 +31,12 @@ Friend Class kbSoxAudioSource
     End Property
 
     Public Overrides Sub Close()
-        ' Kills a SoX process that is still running rather than leaving it behind.
-        If Not sox Is Nothing Then If Not sox.HasExited Then sox.Kill()
+        ' Kills a SoX process that is still running rather than leaving it behind. One that exits
+        ' between HasExited and Kill makes Kill throw; it has ended, which is all Close asks.
+        Try
+            If Not sox Is Nothing Then If Not sox.HasExited Then sox.Kill()
+        Catch ex As Exception
+        End Try
         MyBase.Close()
     End Sub
 
