@@ -37,10 +37,16 @@ Public Class WritingTests
         Return f
     End Function
 
-    ''' <summary>Stops what is still written (no question on closing), closes the window and removes the output.</summary>
+    ''' <summary>
+    ''' Stops what is still written (no question on closing), closes the window and removes the
+    ''' output. The writer's 250 ms progress timer is still armed when a job ends: it is let run out
+    ''' first, as Mono's timer thread, aborted by the runner's unload while it sorts its timers,
+    ''' ends the whole test run.
+    ''' </summary>
     Private Shared Sub CloseLibrary(ByVal f As frmWrite)
         f.StopWrite(True)
         f.Close()
+        WaitFor(Function() False, 0.5)
         If Directory.Exists(SettingsContainer.Settings.Write.OutputFolder) Then Directory.Delete(SettingsContainer.Settings.Write.OutputFolder, True)
     End Sub
 
