@@ -8,6 +8,7 @@ Namespace belvinia
 Public Class ArchiveExtractor
     Private SevenZip As SevenZipFormat
     Private Archive As IInArchive
+    Private InStream As InStreamWrapper
 
     ''' <summary>
     ''' Initializes a new ArchiveExtractor
@@ -29,8 +30,13 @@ Public Class ArchiveExtractor
         End If
 
         Archive = SevenZip.CreateInArchive(SevenZipFormat.GetClassIdFromKnownFormat(ftype))
-        Dim InStream As New InStreamWrapper(File.OpenRead(ArchiveFileName))
-        Archive.Open(InStream, 32768, Nothing) ' open the archive.
+        InStream = New InStreamWrapper(File.OpenRead(ArchiveFileName))
+        Try
+            Archive.Open(InStream, 32768, Nothing) ' open the archive.
+        Catch
+            InStream.Dispose()
+            Throw
+        End Try
 
     End Sub
 
@@ -85,6 +91,7 @@ Public Class ArchiveExtractor
     ''' </summary>
     Public Sub Close()
         Archive.Close()
+        InStream.Dispose()
     End Sub
 
     ''' <summary>
