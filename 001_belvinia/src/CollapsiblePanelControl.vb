@@ -140,7 +140,7 @@ Class CollapsiblePanelControl
         ' --------------------------------------------------------------
         ' Draw the background including an elliptical rounded rectangle
         ' --------------------------------------------------------------
-        Dim p As Pen = New Pen(Color.FromKnownColor(KnownColor.ControlDark), 1)
+        Dim p As Pen = New Pen(bordercolor, 1)
         ' Let the elliptical arc span out from the corners
         Dim rcTopLeft As Rectangle = New Rectangle(rc.Left, rc.Top, RoundRadius * 2, RoundRadius * 2)
         ' rc.Right is exclusive, so arcs are placed against the last visible column, Right - 1.
@@ -165,8 +165,12 @@ Class CollapsiblePanelControl
         End If
 
         Dim hf As Font, sz As SizeF
-        ' Both brushes are built on the first paint and reused. Their gradient spans rows 0..hh as
-        ' they were at that time.
+        ' Both brushes are built on the first paint and reused, the footer brush being rebuilt when
+        ' PanelBackColor changes. Their gradient spans rows 0..hh as they were at that time.
+        If FooterBrush IsNot Nothing AndAlso FooterBrush.LinearColors(0).ToArgb() <> PanelBackColor.ToArgb() Then
+            FooterBrush.Dispose()
+            FooterBrush = Nothing
+        End If
         If HeaderBrush Is Nothing Then HeaderBrush = New Drawing2D.LinearGradientBrush(New Point(rc.Left, rc.Top), New Point(rc.Left, rc.Top + hh),
                                                                   Color.FromKnownColor(KnownColor.ControlLightLight),
                                                                   Color.FromKnownColor(KnownColor.ControlLight))
@@ -176,6 +180,7 @@ Class CollapsiblePanelControl
         g.FillPath(HeaderBrush, backgroundPath)
 
         ' Reset the path so that it defines the main panel body path.
+        Dim headerPath As Drawing2D.GraphicsPath = backgroundPath
         backgroundPath = New Drawing2D.GraphicsPath()
         ' Only the two bottom corner arcs, closed into one figure.
         backgroundPath.AddArc(New Rectangle(rc.Right - 1 - (rr * 2), rc.Bottom - 1 - (rr * 2), RoundRadius * 2, RoundRadius * 2), 0, 90) ' Bottom Right
@@ -195,9 +200,13 @@ Class CollapsiblePanelControl
             pathBorder.AddArc(New Rectangle(rc.Left, rc.Bottom - 1 - (rr * 2), RoundRadius * 2, RoundRadius * 2), 90, 90) ' Bottom Left
             pathBorder.CloseFigure()
             g.DrawPath(p, pathBorder)
+            pathBorder.Dispose()
         Else
-            g.DrawPath(p, backgroundPath)
+            g.DrawPath(p, headerPath)
         End If
+        p.Dispose()
+        headerPath.Dispose()
+        backgroundPath.Dispose()
 
         ' Now draw a little header image in the top left of the title
         If ImageList1 IsNot Nothing Then
