@@ -74,11 +74,11 @@ Class kbDialogAnalyse
         End Sub
     End Class
     ''' <summary>
-    ''' Lookbehind only, so Split cuts after the dash and its spaces and keeps them in the earlier
+    ''' Lookbehind plus a no-space lookahead, so Split cuts after the dash and all its spaces and keeps them in the earlier
     ''' part. For example, "— Hi, — he said." becomes "— Hi, — " and "he said.". A leading dash has
     ''' no punctuation before it and causes no cut.
     ''' </summary>
-    Private ReadOnly rxDialogBreak As New Regex("(?<=[\.,!\?:…]\ {1,2}[-–—]\ {1,2})")
+    Private ReadOnly rxDialogBreak As New Regex("(?<=[\.,!\?:…]\ {1,2}[-–—]\ {1,2})(?!\ )")
     ''' <summary>
     ''' A dialog line is up to 6 spaces, a dash, 1 or 2 spaces, up to 4 tags, then a capital Latin
     ''' or Cyrillic letter.
@@ -90,10 +90,10 @@ Class kbDialogAnalyse
 
     Private rgPunctuation As New Regex("…|\.|!|\?|,|;|:")
     ''' <summary>
-    ''' The match runs from a Latin letter through everything up to the next Cyrillic letter, so
-    ''' spaces, digits, tags and punctuation after a Latin word stay in the foreign span.
+    ''' The match runs from a Latin letter, not one of a tag name, through everything up to the next Cyrillic letter or tag, so
+    ''' spaces, digits and punctuation after a Latin word stay in the foreign span.
     ''' </summary>
-    Private rgBiLang As New Regex("[A-Za-z]+[^А-Яа-яЁё]*")
+    Private rgBiLang As New Regex("(?<![A-Za-z]|</?)[A-Za-z]+[^А-Яа-яЁё<]*")
     Private rgFormat As New Regex("<em>|</em>|<b>|</b>|<u>|</u>|<note>|</note>")
     Private rgImg As New Regex("<img>(\d+)</img>")
     Private rgHyperlink As New Regex("<a>[^<\r\n]+</a>|(?:ftp|file|https?):///?[^\s()]+")
@@ -110,7 +110,7 @@ Class kbDialogAnalyse
         Return xdoc
     End Function
     Sub AnalyseString(ByVal inpstring As String, ByVal b As kbTTS.TTSprompt)
-        Dim a() As String = Split(inpstring, vbCrLf)
+        Dim a() As String = Regex.Split(If(inpstring, ""), "\r\n|\r|\n")
         b.WriteStyle(kbTTS.SpeechStyleType.Block, True)
         Dim ds As New DialogStyleSelector
         Dim EmptyLineCount As Integer = 0
@@ -234,15 +234,15 @@ Class kbDialogAnalyse
     Private Sub WriteTextToNode(ByVal t As String, ByVal b As kbTTS.TTSprompt)
         Dim maxIdx As Integer
         ' CompareTo uses only Match.Index, so SortedSet keeps just the first added match per start
-        ' index. The AppendList order below therefore sets which type wins: Bilang, then Format,
-        ' Image, Hyperlink.
+        ' index. The AppendList order below therefore sets which type wins: Hyperlink, then Bilang,
+        ' Format, Image.
         Dim l As New SortedSet(Of KeyMatch)
+        KeyMatch.AppendList(l, rgHyperlink.Matches(t), MatchType.Hyperlink)
         If EnableBiLang Then
             KeyMatch.AppendList(l, rgBiLang.Matches(t), MatchType.Bilang)
         End If
         KeyMatch.AppendList(l, rgFormat.Matches(t), MatchType.Format)
         KeyMatch.AppendList(l, rgImg.Matches(t), MatchType.Image)
-        KeyMatch.AppendList(l, rgHyperlink.Matches(t), MatchType.Hyperlink)
 
         ' Without any matches the whole string is written as one text node.
         If l.Count = 0 Then b.WriteText(t) : Return
