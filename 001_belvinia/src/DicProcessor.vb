@@ -185,7 +185,9 @@ Friend Class DicProcessor
         If Group.HasFlag(DicGroup.PreProcess) Then
 
             'Preprocess
-            If (SettingsContainer.Settings.Dic.dicfilesPreprocess = "*") Or Group.HasFlag(DicGroup.IncludeDisabled) Then
+            If Not Directory.Exists(DicFolder(DicGroup.PreProcess)) Then
+                tmp = New String() {}
+            ElseIf (SettingsContainer.Settings.Dic.dicfilesPreprocess = "*") Or Group.HasFlag(DicGroup.IncludeDisabled) Then
                 tmp = Directory.GetFiles(DicFolder(DicGroup.PreProcess), "*.dic")
             Else
                 tmp = Split(SettingsContainer.Settings.Dic.dicfilesPreprocess, ",")
@@ -220,7 +222,9 @@ Friend Class DicProcessor
         If Group.HasFlag(DicGroup.PostProcess) Then
 
             'Postprocess
-            If (SettingsContainer.Settings.Dic.dicfilesPostprocess = "*") Or Group.HasFlag(DicGroup.IncludeDisabled) Then
+            If Not Directory.Exists(DicFolder(DicGroup.PostProcess)) Then
+                tmp = New String() {}
+            ElseIf (SettingsContainer.Settings.Dic.dicfilesPostprocess = "*") Or Group.HasFlag(DicGroup.IncludeDisabled) Then
                 tmp = Directory.GetFiles(DicFolder(DicGroup.PostProcess), "*.dic")
             Else
                 tmp = Split(SettingsContainer.Settings.Dic.dicfilesPostprocess, ",")
@@ -424,6 +428,7 @@ Friend Class DicProcessor
                 Dim tt As Integer = SettingsContainer.Settings.Performance.TextThreads
                 If tt < 1 Then tt = 1
                 If tt > 8 Then tt = 8   'actially 8 is way too much, but let it be here.
+                p.MaxDegreeOfParallelism = tt
                 Parallel.ForEach(Dic, p,
                     Sub(r As DicRule, ts As ParallelLoopState, l As Long)
                         Threading.Thread.CurrentThread.Priority = mtPriority
@@ -454,7 +459,7 @@ Friend Class DicProcessor
                                 End SyncLock
                             End If
                         Next
-                        Progress.RulesProcessed += 1
+                        Threading.Interlocked.Increment(Progress.RulesProcessed)
                     End Sub)
             End If
 
@@ -468,6 +473,7 @@ Friend Class DicProcessor
                             ms(j).Index = -1
                         Else
                             ms(i).Index = -1
+                            Exit For
                         End If
                     End If
                 Next
