@@ -275,12 +275,12 @@ Friend Class DicProcessor_multithreaded
         Dim dx As Integer = btIndex(1)
         Dim bblock As Integer = pbuff(idx).Length
         Dim pb As String = DicFunctions.tag2mark(pbuff(idx))
-        ProcessLen = ProcessLen + pb.Length
+        Interlocked.Add(ProcessLen, CLng(pb.Length))
         pb = DicPr.Dict(pb)
         pbuff(idx) = DicFunctions.mark2tag(pb)
 
         ' Adds the pre-substitution length to match gLen, which was measured before substitution.
-        cLen += bblock
+        Interlocked.Add(cLen, bblock)
         ' The slot is freed before signalling, so the dispatcher sees it idle when it wakes.
         DicBusy(dx) = False
         RaiseProgress()
