@@ -29,9 +29,7 @@ Class FIFOb
     End Property
 
     Public Overrides Sub Flush()
-        ' Moving the read pointer onto the write pointer drops all unread bytes.
-        fCount = 0
-        rP = wP
+        ' Written bytes are already visible to the reader; there is nothing to push and nothing is dropped.
     End Sub
 
     Public Overrides ReadOnly Property Length() As Long
@@ -152,6 +150,7 @@ Class FIFOb
 
     Public Overrides Sub Close()
         isClosed = True
+        writeFlag.Set()
         MyBase.Close()
     End Sub
 End Class
