@@ -76,14 +76,18 @@ Public Class FastColoredTextBoxStyleEditor
                 colorbutton.Anchor = AnchorStyles.Left
                 colorbutton.Text = ""
                 colorbutton.Tag = st
-                colorbutton.BackColor = New Pen(st.ForeBrush).Color
+                Using p As New Pen(st.ForeBrush)
+                    colorbutton.BackColor = p.Color
+                End Using
                 AddHandler colorbutton.Click, AddressOf formular.ColorButton
                 formular.TableLayoutPanel1.Controls.Add(colorbutton)
                 bgcolorbutton = New Button
                 bgcolorbutton.Anchor = AnchorStyles.Left
                 bgcolorbutton.Text = ""
                 bgcolorbutton.Tag = st
-                bgcolorbutton.BackColor = New Pen(st.BackgroundBrush).Color
+                Using p As New Pen(st.BackgroundBrush)
+                    bgcolorbutton.BackColor = p.Color
+                End Using
                 AddHandler bgcolorbutton.Click, AddressOf formular.BgColorButton
                 formular.TableLayoutPanel1.Controls.Add(bgcolorbutton)
 
@@ -239,8 +243,14 @@ Public Class FastColoredTextboxStyleEx
     End Function
     Friend Shared Function StyleToSetting(ByVal s As FastColoredTextBoxNS.TextStyle) As String
         ' Only R, G and B are written, so alpha is lost and a style read back is always opaque.
-        Dim f_c As Color = New Pen(s.ForeBrush).Color
-        Dim b_c As Color = New Pen(s.BackgroundBrush).Color
+        Dim f_c As Color
+        Using p As New Pen(s.ForeBrush)
+            f_c = p.Color
+        End Using
+        Dim b_c As Color
+        Using p As New Pen(s.BackgroundBrush)
+            b_c = p.Color
+        End Using
         ' The flags are written as their integer sum, e.g. Underline or Strikeout gives 12.
         Return String.Format("{0},{1},{2};{3},{4},{5};{6}", f_c.R, f_c.G, f_c.B, b_c.R, b_c.G, b_c.B, Int(CInt(s.FontStyle)))
     End Function
