@@ -51,9 +51,17 @@ Class FastColoredtextHighLighter
                 i.Append(ChrW(9))
                 i.Append(CInt(r.Style.FontStyle))
                 i.Append(ChrW(9))
-                If r.Style.ForeBrush IsNot Nothing Then i.Append((New Pen(r.Style.ForeBrush)).Color.ToArgb)
+                If r.Style.ForeBrush IsNot Nothing Then
+                    Using p As New Pen(r.Style.ForeBrush)
+                        i.Append(p.Color.ToArgb)
+                    End Using
+                End If
                 i.Append(ChrW(9))
-                If r.Style.BackgroundBrush IsNot Nothing Then i.Append((New Pen(r.Style.BackgroundBrush)).Color.ToArgb)
+                If r.Style.BackgroundBrush IsNot Nothing Then
+                    Using p As New Pen(r.Style.BackgroundBrush)
+                        i.Append(p.Color.ToArgb)
+                    End Using
+                End If
                 i.Append(vbCrLf)
             Next
             Return i.ToString
