@@ -114,7 +114,7 @@ Public Class FilteredList(Of T)
     Public Sub Insert(index As Integer, item As T) Implements IList(Of T).Insert
         ' A visible index maps to the first equal item in baselist, so with duplicates the first
         ' one is used; the new item goes before it.
-        Dim tindex = baselist.IndexOf(flist(index))
+        Dim tindex = If(index = flist.Count, baselist.Count, baselist.IndexOf(flist(index)))
         baselist.Insert(tindex, item)
         UpdateFilter()
     End Sub
