@@ -173,18 +173,18 @@ Friend Class LameParam
                         lkeys.x.Enabled = True
 
                     Case "--bitwidth"
-                        lkeys.bitwidth.Enabled = True
                         lkeys.bitwidth.Value = inp(i + 1)
+                        lkeys.bitwidth.Enabled = True
                         i += 1
 
                     Case "-m"
-                        lkeys.m.Enabled = True
                         lkeys.m.Value = inp(i + 1)
+                        lkeys.m.Enabled = True
                         i += 1
 
                     Case "-q"
-                        lkeys.q.Enabled = True
                         lkeys.q.Value = inp(i + 1)
+                        lkeys.q.Enabled = True
                         i += 1
 
                     ' The two ID3 switches exclude each other, and the last one wins.
@@ -197,48 +197,48 @@ Friend Class LameParam
                         lkeys.id1.Enabled = False
 
                     Case "--tt"
-                        lkeys.tt.Enabled = True
                         lkeys.tt.Value = inp(i + 1)
+                        lkeys.tt.Enabled = True
                         i += 1
 
                     Case "--ta"
-                        lkeys.ta.Enabled = True
                         lkeys.ta.Value = inp(i + 1)
+                        lkeys.ta.Enabled = True
                         i += 1
 
                     Case "--tl"
-                        lkeys.tl.Enabled = True
                         lkeys.tl.Value = inp(i + 1)
+                        lkeys.tl.Enabled = True
                         i += 1
 
                     Case "--tn"
-                        lkeys.tn.Enabled = True
                         lkeys.tn.Value = inp(i + 1)
+                        lkeys.tn.Enabled = True
                         i += 1
 
                     Case "--ty"
-                        lkeys.ty.Enabled = True
                         lkeys.ty.Value = inp(i + 1)
+                        lkeys.ty.Enabled = True
                         i += 1
 
                     Case "--tc"
-                        lkeys.tc.Enabled = True
                         lkeys.tc.Value = inp(i + 1)
+                        lkeys.tc.Enabled = True
                         i += 1
 
                     Case "--ti"
-                        lkeys.ti.Enabled = True
                         lkeys.ti.Value = inp(i + 1)
+                        lkeys.ti.Enabled = True
                         i += 1
 
                     Case "--tg"
-                        lkeys.tg.Enabled = True
                         lkeys.tg.Value = inp(i + 1)
+                        lkeys.tg.Enabled = True
                         i += 1
 
                     Case "--tv"
-                        lkeys.tv.Enabled = True
                         lkeys.tv.Value = inp(i + 1)
+                        lkeys.tv.Enabled = True
                         i += 1
 
                     ' -h and -f are stored as -q 2 and -q 7. Whichever of -h, -f or -q comes last
