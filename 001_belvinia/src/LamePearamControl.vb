@@ -10,6 +10,7 @@ Friend Class LamePearamControl
             ' While LockUpd is set, the change handlers return before writing back into lame, so
             ' filling the controls cannot rewrite the arguments being parsed.
             LockUpd = True
+            Try
             lame.Arguments = value
             If lame.lkeys.b.Enabled Then
                 optCBR.Checked = True
@@ -47,7 +48,9 @@ Friend Class LamePearamControl
             ' Messages already queued are handled while LockUpd is still set, so their handlers
             ' exit early.
             Application.DoEvents()
-            LockUpd = False
+            Finally
+                LockUpd = False
+            End Try
             ' Called after unlocking so TextBox1 is refilled from the parsed arguments and one
             ' ControlValueChanged is raised.
             upd()
@@ -313,6 +316,7 @@ Friend Class LamePearamControl
                 TextBox1.Location = New Point(106 + 171, 22)
                 nCBR.Visible = True
                 lCBR.Visible = True
+                If optCBR.Checked Then optCBR_CheckedChanged(optCBR, New EventArgs)
                 optCBR.Checked = True
             Case 1
                 TextBox1.Width = 136
