@@ -36,7 +36,9 @@ Public Class ListviewColumnResizer
         If e.ColumnIndex < Target.Columns.Count - 1 Then
             Target.BeginUpdate()
             For i As Integer = 0 To cc - 1
-                If i <> e.ColumnIndex + 1 Then
+                If i = e.ColumnIndex AndAlso Not e.Cancel Then
+                    CurWidth -= e.NewWidth
+                ElseIf i <> e.ColumnIndex + 1 Then
                     CurWidth -= Target.Columns.Item(i).Width
                 End If
             Next
