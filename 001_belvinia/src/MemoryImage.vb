@@ -75,7 +75,12 @@ Friend Class MemoryImage
         If Image IsNot Nothing Then Image.Dispose()
         If MemoryStream IsNot Nothing Then MemoryStream.Dispose()
         ' For Base64 input, undecodable data leaves the object empty and still raises Updated.
-        If String.IsNullOrEmpty(Base64string) Then Return
+        If String.IsNullOrEmpty(Base64string) Then
+            Image = Nothing
+            MemoryStream = Nothing
+            RaiseEvent Updated()
+            Return
+        End If
         Dim data() As Byte = TryLoadBase64(Base64string)
         If data.Length > 0 Then
             Try
