@@ -1,4 +1,4 @@
-Imports System.ComponentModel, System.Text.RegularExpressions, System.Drawing
+Imports System.ComponentModel, System.Text.RegularExpressions, System.Drawing, System.Globalization
 
 Namespace belvinia
 Public Class NumericUpDownCustomFormat : Inherits System.Windows.Forms.NumericUpDown
@@ -44,7 +44,7 @@ Public Class NumericUpDownCustomFormat : Inherits System.Windows.Forms.NumericUp
         If Not String.IsNullOrEmpty(Text) Then
             Dim Match As Match = Parser.Match(Text)
             Dim v As Decimal
-            If Match.Success AndAlso Decimal.TryParse(Match.Value, v) Then TrySetValue(v)
+            If Match.Success AndAlso Decimal.TryParse(Match.Value.Replace(","c, "."c), NumberStyles.Number, CultureInfo.InvariantCulture, v) Then TrySetValue(v)
         End If
     End Sub
 
