@@ -45,19 +45,21 @@ Public Class ParagraphPartitioner
     Public Shared Function PartitionString(ByVal InputString As String, Optional ByVal Threshold As Integer = 16384) As List(Of String)
         Dim pp As New List(Of String)
         Dim sb As New StringBuilder
-        ' Only CRLF splits lines. AppendLine adds a line end after every line, so the result gains
-        ' one at the end, e.g. "a" becomes "a" plus a line end. A chunk closes once it reaches
+        ' Only CRLF splits lines. A line end is added after every line but the last, so the joined
+        ' chunks match the input. A chunk closes once it reaches
         ' Threshold, so a chunk can exceed it by one line, but a line is never cut.
-        For Each l In Split(InputString, vbCrLf)
-            sb.AppendLine(l)
+        Dim lines = Split(InputString, vbCrLf)
+        For i = 0 To lines.Length - 1
+            sb.Append(lines(i))
+            If i < lines.Length - 1 Then sb.Append(vbCrLf)
             If sb.Length >= Threshold Then
                 pp.Add(sb.ToString)
                 sb.Clear()
             End If
         Next
-        ' Keeps the last partial chunk. An empty input still yields one chunk holding a single
-        ' line end.
-        If sb.Length > 0 Then
+        ' Keeps the last partial chunk. An empty input still yields one chunk holding an empty
+        ' string.
+        If sb.Length > 0 OrElse pp.Count = 0 Then
             pp.Add(sb.ToString)
         End If
         Return pp
