@@ -90,11 +90,12 @@ Partial Friend Class PipeStream
     ''' priority, OutStream and error reading.
     ''' </summary>
     Private Sub upd(ByVal NewArg As String)
+        ' Read while the program runs: an exited process refuses PriorityClass.
+        Dim prio As ProcessPriorityClass = _Process.PriorityClass
         WriteStream.Close()
         If OE AndAlso Not _outThread.Join(60000) Then _outThread.Abort()
         If showerr AndAlso Not _errThread.Join(5000) Then _errThread.Abort()
         _Process.WaitForExit()
-        Dim prio As ProcessPriorityClass = _Process.PriorityClass
         Dim psi As ProcessStartInfo = _Process.StartInfo
         psi.Arguments = NewArg
         _Process = New Process With {.StartInfo = psi}
@@ -221,14 +222,15 @@ Partial Friend Class PipeStream
             Return _bypass
         End Get
         Set(ByVal value As Boolean)
-            ' Pause holds Write in its wait loop while pending encoder input is flushed, so no
-            ' block is split across the switch.
+            ' Pause holds Write in its wait loop while pending encoder input is flushed and, when
+            ' stdout is copied, the program is run again after its output is copied out in full, so
+            ' no block is split across the switch and the program is ready when the bypass ends.
             Pause = True
             _bypass = value
             If value AndAlso _Process IsNot Nothing Then
                 WriteStream.Flush()
                 If OE Then
-                    _Process.StandardOutput.BaseStream.Flush()
+                    upd(_Process.StartInfo.Arguments)
                 End If
             End If
             Pause = False
