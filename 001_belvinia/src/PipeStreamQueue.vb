@@ -114,7 +114,7 @@ Public Class PipeStreamQueue : Inherits Stream
                 r.Set()
             Loop
         End While
-        ' os is closed by the writer thread. Close returns without waiting for this.
+        ' os is closed by the writer thread. Close waits for this.
         os.Close()
     End Sub
 
@@ -123,6 +123,7 @@ Public Class PipeStreamQueue : Inherits Stream
         ' The flag is set before the wake, so the thread leaves its wait and exits.
         closed = True
         w.Set()
+        ot.Join()
         MyBase.Close()
     End Sub
 End Class
