@@ -79,6 +79,7 @@ Friend Class PresetControl
     End Property
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
+        If cPreset.Text.Contains(NameDelimiter) Then Exit Sub
         Dim stor As New preset(cPreset.Text, GetPreset())
 
         ' FindStringExact ignores case, so saving under "abc" replaces an existing "ABC" entry.
@@ -131,7 +132,8 @@ Friend Class PresetControl
                         ctL.SelectedIndex = values(i)
                     Else
                         ctL.Text = values(i)
-                        ctL.SelectedIndex = ctL.FindString(values(i))
+                        Dim idx As Integer = ctL.FindStringExact(values(i))
+                        If idx >= 0 Then ctL.SelectedIndex = idx
                     End If
                 ElseIf TypeOf ctL Is TrackBar Then
                     ctL.Value = values(i)
