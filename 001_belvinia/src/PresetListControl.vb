@@ -84,8 +84,11 @@ Partial Friend Class PresetListControl
         updating+=1
         ' Handlers may change the combo without prompting a load. The refresh afterwards reselects
         ' the typed name.
-        RaiseEvent PresetSave(Me,New PresetEventArgs(cPreset.Text,false))
-        updating-=1
+        Try
+            RaiseEvent PresetSave(Me,New PresetEventArgs(cPreset.Text,false))
+        Finally
+            updating-=1
+        End Try
         RefreshPresets()
     End Sub
 	Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tDel.Click
