@@ -59,7 +59,6 @@ Class PresetManager
         Target.PresetName = PresetName
 
         Dim Item As Object = Nothing
-        MsgBox(Target.GetType.ToString)
         ReflectionCloner.Clone(Of Object)(Target, Item, True, True)
         Presets.AddOrSet(Item, -1)
         RefreshPresets(PresetName)
