@@ -42,10 +42,10 @@ Public Class CountdownProgressStatus
                 Else
                     ' TargetValue 0 yields 0 instead of dividing. Example: Value 30, TargetValue
                     ' 120, Coeff 0.5 gives 0.125.
-                    _Progress = Me.Value / Me.TargetValue * Coeff
+                    _Progress = Me.Value / Me.TargetValue
                 End If
             End If
-            Return _Progress
+            Return _Progress * Coeff
         End Get
     End Property
     Public Sub New()
@@ -64,13 +64,13 @@ Public Class PartitionedProgressStatus
                 Return 0
             End If
             Dim s As Single = 0
-            ' Every item must be a CountdownProgressStatus; any other subclass throws
-            ' InvalidCastException here. Example: two parts with Coeff 0.5 at 40% and 100% sum to
+            ' Items may be any WeightedProgressStatus, including nested partitions.
+            ' Example: two parts with Coeff 0.5 at 40% and 100% sum to
             ' 0.7.
-            For Each progressuse As CountdownProgressStatus In PartitialProgress
+            For Each progressuse As WeightedProgressStatus In PartitialProgress
                 s += progressuse.Progress
             Next
-            Return s
+            Return s * Coeff
         End Get
     End Property
 End Class
