@@ -8,6 +8,7 @@ Friend Class PropertyComparable(Of T)
     ''' on this object throws.
     ''' </summary>
     Public Overloads Function Equals(ByVal other As T) As Boolean Implements IEquatable(Of T).Equals
+        If other Is Nothing Then Return False
         For Each CurProp In GetType(T).GetProperties
             Dim Prop As PropertyInfo = CurProp
             Dim thisVal = Prop.GetValue(Me, Nothing)
