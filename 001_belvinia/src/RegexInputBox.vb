@@ -133,6 +133,11 @@ Public Class RegexInputBox : Inherits RichTextBox
         Public Font As Font
     End Structure
     Private hlRules As New List(Of rElement)
+    ''' <summary>
+    ''' One font for the lookaround marks, built like the rule fonts. It is never disposed, because
+    ''' Mono's RichTextBox keeps the Font it is given and draws with it later.
+    ''' </summary>
+    Private boldFont As New Font(MyBase.Font, FontStyle.Bold)
     Private Sub addrule(ByVal Pattern As String, ByVal Color As Color, ByVal FontStyle As FontStyle)
         ' Each rule font is built from the control font at construction, so a later Font change
         ' does not reach the rules.
@@ -179,10 +184,10 @@ Public Class RegexInputBox : Inherits RichTextBox
             Dim pos As Integer = GetCloseBracketPos(escapedText, reg.Index, "("c, ")"c)
             If pos <> -1 Then
                 MyBase.Select(reg.Index, reg.Length)
-                MyBase.SelectionFont = New Font(MyBase.Font, FontStyle.Bold)
+                MyBase.SelectionFont = boldFont
                 MyBase.SelectionColor = Color.Red
                 MyBase.Select(pos, 1)
-                MyBase.SelectionFont = New Font(MyBase.Font, FontStyle.Bold)
+                MyBase.SelectionFont = boldFont
                 MyBase.SelectionColor = Color.Red
             End If
         Next reg
