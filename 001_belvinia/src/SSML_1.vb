@@ -1,5 +1,6 @@
 Imports System.Text
 Imports System.Xml
+Imports System.Diagnostics
 
 Namespace belvinia
 
@@ -26,7 +27,7 @@ Public Class StringParagraphPartitioner : Inherits Concurrent.Partitioner(Of Str
         End Get
     End Property
     Public Overrides Function GetDynamicPartitions() As IEnumerable(Of String)
-        MsgBox(maxLength)
+        Debug.WriteLine(maxLength)
         If d Is Nothing Then
             d = New ParagraphEnumerable(text)
         End If
@@ -53,7 +54,7 @@ Public Class StringParagraphPartitioner : Inherits Concurrent.Partitioner(Of Str
                 If e(n).MoveNext = False Then
                     Exit Do
                 End If
-                r.AppendLine(e(n).Current)
+                r.Append(e(n).Current)
             Next
         Loop
         Return r.ToString
@@ -63,7 +64,7 @@ Public Class StringParagraphPartitioner : Inherits Concurrent.Partitioner(Of Str
         ' Target chunk size is the share per partition, capped at maxLength. For example, 100000
         ' chars over 8 partitions gives min(32768, 12500) = 12500.
         Dim len = CInt(Math.Min(maxLength, text.Length / partitionCount))
-        MsgBox(len)
+        Debug.WriteLine(len)
         Dim i As Long = 0
         Dim e As IEnumerator(Of String) = Split(text, vbCrLf).GetEnumerator
 
@@ -92,7 +93,7 @@ Public Class StringParagraphPartitioner : Inherits Concurrent.Partitioner(Of Str
             End If
             If last Then Exit Do
         Loop
-        Return CType(Me.parts, IList(Of IEnumerator(Of String)))
+        Return Me.parts.Select(Function(l) CType(l.GetEnumerator(), IEnumerator(Of String))).ToList()
     End Function
 
 
@@ -205,12 +206,12 @@ Public Class XmlTextPartitioner : Inherits Concurrent.Partitioner(Of String)
     End Sub
 
     Public Function Result() As XmlNode
-        Dim ee As IEnumerator(Of XmlNode) = x.ChildNodes.GetEnumerator
+        Dim ee As IEnumerator(Of XmlNode) = x.ChildNodes.Cast(Of XmlNode)().GetEnumerator
         Dim i As Integer = 0
         Do While ee.MoveNext
             If ee.Current.NodeType = XmlNodeType.Text Then
                 ee.Current.Value = parts(i).Dequeue
-                i = 1
+                i += 1
                 If i >= parts.Count Then i = 0
             End If
         Loop
@@ -235,7 +236,7 @@ Public Class XmlTextPartitioner : Inherits Concurrent.Partitioner(Of String)
         ' collected below.
         Dim len = CInt(Math.Min(max, x.InnerText.Length / partitionCount))
         Dim i As Long = 0
-        Dim e As IEnumerator(Of XmlNode) = x.ChildNodes.GetEnumerator
+        Dim e As IEnumerator(Of XmlNode) = x.ChildNodes.Cast(Of XmlNode)().GetEnumerator
 
         Dim p As New StringBuilder
         Dim last As Boolean = False
@@ -262,7 +263,7 @@ Public Class XmlTextPartitioner : Inherits Concurrent.Partitioner(Of String)
             End If
             If last Then Exit Do
         Loop
-        Return CType(parts, IList(Of IEnumerator(Of String)))
+        Return parts.Select(Function(q) CType(q.GetEnumerator(), IEnumerator(Of String))).ToList()
     End Function
 End Class
 
