@@ -70,6 +70,7 @@ Friend Class SerializableList
 
     ' Arrays are tried first because they also implement IList but cannot grow through Add.
     If DeserializeArray(x, o, T) Then Return True
+    If T.IsArray Then Return False
 
     Dim c As IList = TryCast(o, IList)
     If c Is Nothing Then Return False
