@@ -224,9 +224,10 @@ Class SpeechStyleControl3
             sc.Clear()
         End If
         If f IsNot Nothing Then
-            f.Close()
-            f.Dispose()
+            Dim ff As frmSpeechStyle = f
             f = Nothing
+            ff.Close()
+            ff.Dispose()
         End If
     End Sub
 
