@@ -284,6 +284,7 @@ Partial Friend Class StyleUI
 
             mx = Preset.SpeedMaximum
             mn = Preset.SpeedMinimum
+            decc = Preset.SpeedDecimal
             invc = 1 / 10 ^ Preset.SpeedDecimal
 
             If IsRelative Then
@@ -306,6 +307,7 @@ Partial Friend Class StyleUI
 
             mx = Preset.PitchMaximum
             mn = Preset.PitchMinimum
+            decc = Preset.PitchDecimal
             invc = 1 / 10 ^ Preset.PitchDecimal
 
             If IsRelative Then
