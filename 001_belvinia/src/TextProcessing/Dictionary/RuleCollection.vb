@@ -112,6 +112,7 @@ Class RuleCollection : Inherits List(Of Rule)
             ' rawPattern.
             If Dup.Contains(MyBase.Item(index).rawPattern) Then Dup.Remove(MyBase.Item(index).rawPattern)
             If Not AllowDuplicates AndAlso Dup.Contains(value.rawPattern) Then
+                Dup.Add(MyBase.Item(index).rawPattern)
                 DupCount += 1
                 Exit Property
             Else
