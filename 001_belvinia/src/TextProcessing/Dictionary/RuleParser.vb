@@ -41,9 +41,9 @@ Class RuleParser
 
     Public Sub Load(ByVal SourceFile As String, ByVal cb As Action(Of Rule))
         ' Encoding.Default is the system ANSI code page. A byte-order mark overrides it.
-        Dim Stream As New IO.StreamReader(SourceFile, Text.Encoding.Default, True)
-        Load(Stream, cb, SourceFile)
-        Stream.Close()
+        Using Stream As New IO.StreamReader(SourceFile, Text.Encoding.Default, True)
+            Load(Stream, cb, SourceFile)
+        End Using
     End Sub
 
     Public Sub Load(ByVal Source As IO.TextReader, ByVal cb As Action(Of Rule), Optional Filename As String = "")
