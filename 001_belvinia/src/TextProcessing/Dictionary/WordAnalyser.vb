@@ -29,8 +29,9 @@ Class WordAnalyser
     End Sub
 
     Private Sub Update()
-        If _progress IsNot Nothing Then
-            RaiseEvent Progress(Me, New ProgressEventArgs(_progress))
+        Dim pr As PartitionedProgressStatus = _progress
+        If pr IsNot Nothing Then
+            RaiseEvent Progress(Me, New ProgressEventArgs(pr))
         End If
     End Sub
 
@@ -104,6 +105,7 @@ Class WordAnalyser
             drf.ThreadPool.ThreadPriorityClass = priority
             drf.ThreadPool.MaxThreadCount = Math.Max(1, IIf(SettingsContainer.Settings.Performance.TextThreads > 0, SettingsContainer.Settings.Performance.TextThreads, CPUinfo.CPUThreadCount) - reservecores)
             result.Add(line, drf)
+            result(line).Progress.Coeff = line.Count / words.Count
         End If
 
 
