@@ -138,7 +138,7 @@ Public Class Draft
         'Add to list (to allow sorting)
         Dim lst As New List(Of Token)
         For Each t As Token In Me
-            If t IsNot Nothing AndAlso KeepInvalid = True OrElse t.IsInvalid = False Then
+            If t IsNot Nothing AndAlso (KeepInvalid = True OrElse t.IsInvalid = False) Then
                 lst.Add(t)
             End If
         Next
@@ -211,7 +211,7 @@ Public Class Draft
         kbLog.Update("ok", 0)
         kbLog.Add("Filetering overlaps (" & sorted.Count & " tokens)...", True, 0)
 
-        ThreadPool.ForParallel(0, sorted.Count,
+        Dim check As Action(Of Integer) =
             Sub(i As Integer)
                 If Not CancellationToken.IsCancellationRequested Then
                     If Not sorted(i).IsInvalid Then
@@ -238,8 +238,10 @@ Public Class Draft
                         Next
                     End If
                 End If
-            End Sub, CancellationToken
-        )
+            End Sub
+        For i As Integer = 0 To sorted.Count - 1
+            check(i)
+        Next
 
         kbLog.Update("ok", 0)
     End Sub
