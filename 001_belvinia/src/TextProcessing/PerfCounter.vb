@@ -99,7 +99,7 @@ Namespace belvinia.TextProcessing
             ' RawValue and Date ticks are both in 100 ns units, so the ratio is the share of one
             ' core. For example, 40,000,000 CPU ticks over 20,000,000 wall ticks on 8 cores gives
             ' 0.25.
-            _CpuUsage = CSng((Val2 - Val1) / ProcessTime.Ticks / cores)
+            If ProcessTime.Ticks > 0 Then _CpuUsage = CSng((Val2 - Val1) / ProcessTime.Ticks / cores)
         End Sub
 
         Public ReadOnly Property CpuUsage As Single
