@@ -7,12 +7,12 @@ Namespace belvinia.TextProcessing.Plugins
         End Sub
 
         Public Overrides Sub Process(Processing As Draft)
-            MsgBox(Processing.Text)
+            System.Diagnostics.Debug.WriteLine(Processing.Text)
 
             ' The pattern runs over the whole multiline text. Each match is wrapped in Foreign,
             ' from its start index to the index just past its end.
             For Each m As System.Text.RegularExpressions.Match In System.Text.RegularExpressions.Regex.Matches(Processing.Text, SettingsContainer.Settings.TTS.BiLang.Pattern)
-                MsgBox(m.Value)
+                System.Diagnostics.Debug.WriteLine(m.Value)
                 ' Empty matches are skipped, since they would open and close Foreign at the same
                 ' position.
                 If m.Length > 0 Then
