@@ -36,6 +36,8 @@ Namespace belvinia.TextProcessing.Plugins
             For Each rUrl As Regex In rguRL
                 For Each m As Match In rUrl.Matches(Processing.Text)
                     Dim ns As String = m.Value
+                    Dim start As Integer = m.Index
+                    Dim span As Integer = m.Length
                     If ns.Length > 1 Then
                         If ns.StartsWith("(") Then
                             ns = Regex.Replace(ns.Substring(1), "\)[^\)]*$", "")
@@ -46,6 +48,10 @@ Namespace belvinia.TextProcessing.Plugins
                         ElseIf ns.StartsWith("<") Then
                             ns = Regex.Replace(ns.Substring(1), "\>[^\>]*$", "")
                         End If
+                        If ns.Length <> m.Length Then
+                            start = m.Index + 1
+                            span = ns.Length
+                        End If
                     End If
                     If ns.Contains("@") AndAlso Not ns.ToLower.Contains("mailto:") Then
                         ns = "mailto:" & ns.Replace("<", "").Replace(">", "")
@@ -53,7 +59,7 @@ Namespace belvinia.TextProcessing.Plugins
                         If Not ns.Contains("://") Then ns = "http://" & ns.Replace("<", "").Replace(">", "")
                     End If
 
-                    Dim l As New Token.Hyperlink With {.href = ns, .Text = String.Empty, .Index = m.Index, .Skip = m.Length}
+                    Dim l As New Token.Hyperlink With {.href = ns, .Text = String.Empty, .Index = start, .Skip = span}
                     ' Discards a match that starts at the same index as an earlier link or
                     ' overlaps it.
                     For Each st As Token.Hyperlink In token
