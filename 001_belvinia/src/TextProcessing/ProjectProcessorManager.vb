@@ -3,7 +3,7 @@ Imports belvinia.Progress
 Namespace belvinia.TextProcessing
 ''' <summary>
 ''' Runs one ProjectTask and reports on the sync object's thread: ProgressUpdate every 250 ms while
-''' it runs, and ProcessComplete once at the end unless cancelled.
+''' it runs, and ProcessComplete once at the end unless cancelled or failed.
 ''' </summary>
 Class ProjectProcessorManager
     Sub New(syncobj As ISynchronizeInvoke)
@@ -40,7 +40,11 @@ Class ProjectProcessorManager
         ' task has stopped. Task must exist, so PrepareProject has to run first.
         SyncLock SyncEvent
             Me.Task.Cancellation.Cancel()
-            Me.Task.Task.Wait()
+            Try
+                Me.Task.Task.Wait()
+            Catch ex As AggregateException
+                ' The run's own failure is reported by the continuation, not by Cancel.
+            End Try
         End SyncLock
 
     End Sub
@@ -53,10 +57,15 @@ Class ProjectProcessorManager
                                     Processor)
         ' The continuation runs on a pool thread, so completion is marshalled to the sync object
         ' and skipped after cancellation.
-        Me.Task.Task.ContinueWith(Sub()
+        Me.Task.Task.ContinueWith(Sub(t)
                                       upd.Enabled = False
 
                                       If Not Me.Task.Cancellation.IsCancellationRequested Then
+                                          If t.IsFaulted Then
+                                              Dim fault As AggregateException = t.Exception
+                                              _SyncObj.BeginInvoke(New Action(Sub() Throw fault), Nothing)
+                                              Return
+                                          End If
                                           If _SyncObj.InvokeRequired Then
                                               _SyncObj.Invoke(RaiseComplete, Nothing)
                                           Else
