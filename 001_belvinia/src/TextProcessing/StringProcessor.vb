@@ -58,7 +58,7 @@ Class StringProcessor
     End Sub
     ''' <summary>
     ''' Optimized keys are checked first and are not cached. Regex results are cached per word,
-    ''' negatives included, until the next UpdateDictionaries.
+    ''' negatives included, until the next UpdateDictionaries or added regex rule.
     ''' </summary>
     Public Function HasWord(w As String) As Boolean
         If Me.Plugins.DicProcessor.OptimizedCaseSensitive.ContainsKey(w) Then Return True
@@ -102,6 +102,7 @@ Class StringProcessor
 
                 If Not rule.Optimized Then
                     .RegexRules.Add(rule)
+                    Me.cachedwords.Clear()
                 ElseIf rule.IgnoreCase Then
                     .OptimizedIgnoreCase.Add(.Parser.Rule.Pattern, rule)
                 Else
