@@ -459,6 +459,7 @@ Namespace belvinia.TextProcessing
                 r.href = href
                 r.Text = Text
                 r.LinkIndex = LinkIndex
+                r.Skip = Skip
                 Return r
             End Function
             Public Overrides ReadOnly Property HasLength As Boolean
@@ -583,9 +584,10 @@ Namespace belvinia.TextProcessing
                 End Get
             End Property
             Public Overrides Function Clone() As Object
-                Dim r As New Text
-                r.re = Text
+                Dim r As New Insert
+                r.Text = Text
                 r.Index = Index
+                r.Count = Count
                 Return r
             End Function
             Private _length As Integer = 0
