@@ -32,6 +32,13 @@ Namespace belvinia.TextProcessingExperimental.Dictionary
         Public Overrides Sub UpdateDictionaries(Optional ByVal Forced As Boolean = False)
             MyBase.UpdateDictionaries(Forced)
             Dim s As Integer = Plugins.PreProcess.RegexRules.Count + Plugins.DicProcessor.RegexRules.Count + Plugins.PostProcess.RegexRules.Count
+            ' With no regex rules at all, the three stages share progress equally.
+            If s = 0 Then
+                CoeffPre = CSng(1 / 3)
+                CoeffDic = CSng(1 / 3)
+                CoeffPost = CSng(1 / 3)
+                Return
+            End If
             CoeffPre = CSng(Plugins.PreProcess.RegexRules.Count / s)
             CoeffDic = CSng(Plugins.DicProcessor.RegexRules.Count / s)
             CoeffPost = CSng(Plugins.PostProcess.RegexRules.Count / s)
@@ -136,11 +143,14 @@ Namespace belvinia.TextProcessingExperimental.Dictionary
                     kbLog.Add("postprocessing...", True)
                     If Plugins.PostProcess.Enabled Then
                         ' Only text and dicreplace tokens carry speakable strings.
+                        Dim progressLock As New Object
                         .ThreadPool.ForEachParallel(fullPrompt,
                     Sub(x As Token)
                         If x.Type = Token.TokenType.text Then x.Cast.Text.Text = Plugins.PostProcess.Process(x.Cast.Text.Text)
                         If x.Type = Token.TokenType.dicreplace Then x.Cast.DicReplace.ReplacementString = Plugins.PostProcess.Process(x.Cast.DicReplace.ReplacementString)
-                        .Progress.Position += 1
+                        SyncLock progressLock
+                            .Progress.Position += 1
+                        End SyncLock
                     End Sub, .CancellationToken)
                     End If
                     If .CancellationToken.IsCancellationRequested Then
