@@ -89,8 +89,9 @@ Namespace belvinia.TextProcessingExperimental.Dictionary
         End Sub
 
         Overloads Function Remove(item As Rule) As Boolean
-            If Dup.Contains(item.rawPattern) Then Dup.Remove(item.rawPattern)
-            Return MyBase.Remove(item)
+            Dim removed As Boolean = MyBase.Remove(item)
+            If removed AndAlso Not Exists(Function(r) String.Equals(r.rawPattern, item.rawPattern)) Then Dup.Remove(item.rawPattern)
+            Return removed
         End Function
 
         ''' <summary>
@@ -116,6 +117,7 @@ Namespace belvinia.TextProcessingExperimental.Dictionary
                 If Dup.Contains(MyBase.Item(index).rawPattern) Then Dup.Remove(MyBase.Item(index).rawPattern)
                 If Not AllowDuplicates AndAlso Dup.Contains(value.rawPattern) Then
                     DupCount += 1
+                    Dup.Add(MyBase.Item(index).rawPattern)
                     Exit Property
                 End If
 
