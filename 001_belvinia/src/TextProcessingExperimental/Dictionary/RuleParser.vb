@@ -38,8 +38,11 @@ Namespace belvinia.TextProcessingExperimental.Dictionary
         Public Overloads Sub Load(ByVal SourceFile As String, ByVal cb As Action(Of Rule))
             ' With byte-order-mark detection on, a BOM overrides the system ANSI code page.
             Dim sr As New StreamReader(SourceFile, Encoding.Default, True)
-            Load(sr, cb, SourceFile)
-            sr.Close()
+            Try
+                Load(sr, cb, SourceFile)
+            Finally
+                sr.Close()
+            End Try
         End Sub
 
         ''' <summary>
