@@ -65,6 +65,7 @@ Namespace belvinia.TextProcessingExperimental.Dictionary
                                              x.Type = Token.TokenType.dicreplace))
 
             p.Progress.Count = tokensToProcess.Count
+            Dim progressLock As New Object
 
             ' On cancellation, tokens not yet reached keep their text, and those already processed
             ' stay changed.
@@ -73,7 +74,9 @@ Namespace belvinia.TextProcessingExperimental.Dictionary
                                              If p.CancellationToken.IsCancellationRequested Then Exit Sub
                                              If x.Type = Token.TokenType.text Then x.Cast.Text.Text = Process(x.Cast.Text.Text)
                                              If x.Type = Token.TokenType.dicreplace Then x.Cast.DicReplace.ReplacementString = Process(x.Cast.DicReplace.ReplacementString)
-                                             p.Progress.Position += 1
+                                             SyncLock progressLock
+                                                 p.Progress.Position += 1
+                                             End SyncLock
                                          End Sub, p.CancellationToken)
         End Sub
 
