@@ -85,6 +85,7 @@ Class StringProcessor : Inherits PromptProcessor
                 Else
                     .OptimizedCaseSensitive.Add(.Parser.Rule.Pattern, parsedRule)
                 End If
+                cachedwords.Clear()
             End If
         End With
     End Sub
