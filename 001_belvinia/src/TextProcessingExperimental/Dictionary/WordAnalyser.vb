@@ -87,6 +87,7 @@ Namespace belvinia.TextProcessingExperimental.Dictionary
                         Dim progress As New ParallelizedProgressStatus
                         upd.Start()
 
+                        upd.Stop()
                         RaiseEvent Complete(Me, New EventArgs)
                     End If
 
