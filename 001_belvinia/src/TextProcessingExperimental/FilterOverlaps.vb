@@ -15,7 +15,7 @@ Public Class FilterOverlaps
         vars.Sort()
         kbLog.Update("ok")
         kbLog.Add("Filetering overlaps (" & vars.Count & " tokens)...", True)
-        p.ThreadPool.ForParallel(0, vars.Count,
+        Dim check As Action(Of Integer) =
             Sub(i As Integer)
                 If p.CancellationToken.IsCancellationRequested Then Return
                 If vars(i).IsInvalid Then Return
@@ -27,19 +27,24 @@ Public Class FilterOverlaps
                             vars(k).IsInvalid = True
                         ElseIf vars(i).Priority < vars(k).Priority Then
                             vars(i).IsInvalid = True
+                            Return
                         ElseIf vars(i).Type = Token.TokenType.dicreplace And vars(k).Type = Token.TokenType.dicreplace Then
                             ' Lower rule order wins; on equal order the earlier token stays.
                             If vars(i).Cast.DicReplace.Rule.order <= vars(k).Cast.DicReplace.Rule.order Then
                                 vars(k).IsInvalid = True
                             Else
                                 vars(i).IsInvalid = True
+                                Return
                             End If
                         Else
                             vars(k).IsInvalid = True
                         End If
                     End If
                 Next
-            End Sub, p.CancellationToken)
+            End Sub
+        For idx = 0 To vars.Count - 1
+            check(idx)
+        Next
         kbLog.Update("ok")
     End Sub
 End Class
