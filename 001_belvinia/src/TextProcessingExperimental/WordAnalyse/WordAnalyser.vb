@@ -52,19 +52,24 @@ Friend Class WordAnalyser
 
     Friend ReadOnly Filter As New wordfilter(Me)
     Private analysetask As Task
+    Private ReadOnly workLock As New Object
 
     Friend Sub Analyse(t As String, Optional Append As Boolean = False)
 
-        ' Waits for the previous run, so runs never overlap on ht, _words or flt. This blocks the
-        ' caller until that run has finished.
-        If analysetask IsNot Nothing Then analysetask.Wait()
-        analysetask = New Task(Sub() Analyse1(t, Append))
-        analysetask.Start()
+        ' Queues after the previous run, so runs never overlap on ht, _words or flt. The caller
+        ' is not blocked.
+        If analysetask IsNot Nothing Then
+            analysetask = analysetask.ContinueWith(Sub(p) Analyse1(t, Append), TaskScheduler.Default)
+        Else
+            analysetask = New Task(Sub() Analyse1(t, Append))
+            analysetask.Start()
+        End If
 
     End Sub
 
 
     Private Sub Analyse1(t As String, Optional Append As Boolean = False)
+        SyncLock workLock
 
         ' With Append, counts from earlier texts are kept and added to.
         If Not Append Then ht.Clear()
@@ -142,6 +147,7 @@ Friend Class WordAnalyser
 
         ' The filter runs before AnalyseComplete, so handlers see an up-to-date WordsFiltered.
         Filter.Update()
+        End SyncLock
         RaiseAnalyseComplete()
 
     End Sub
@@ -266,9 +272,12 @@ Friend Class WordAnalyser
     Friend Sub findLinked(word As word, pat As String, ignorecase As Boolean)
 
         ' Runs are serialised the same way as Analyse.
-        If findLinkedtask IsNot Nothing Then findLinkedtask.Wait()
-        findLinkedtask = New Task(Sub() findLinked1(word, pat, ignorecase))
-        findLinkedtask.Start()
+        If findLinkedtask IsNot Nothing Then
+            findLinkedtask = findLinkedtask.ContinueWith(Sub(p) findLinked1(word, pat, ignorecase), TaskScheduler.Default)
+        Else
+            findLinkedtask = New Task(Sub() findLinked1(word, pat, ignorecase))
+            findLinkedtask.Start()
+        End If
 
     End Sub
 
@@ -276,6 +285,7 @@ Friend Class WordAnalyser
 
 
     Private Sub findLinked1(word As word, pat As String, ignorecase As Boolean)
+        SyncLock workLock
         WordsLinked.Clear()
         ' An empty pattern is replaced by one built from the word. pat must not be Nothing.
         If pat.Length = 0 Then pat = FindPattern(word.cp)
@@ -285,6 +295,7 @@ Friend Class WordAnalyser
         Dim r As New Regex(rxp, options)
         ' Only words in the current filtered view are searched.
         WordsLinked.AddRange(flt.Where(Function(x) r.IsMatch(x.cp)))
+        End SyncLock
         RaiseDLinkedUpdate()
     End Sub
 
@@ -366,6 +377,8 @@ Friend Class WordAnalyser
                                                         ' TriState.True is -1 and converts to True, and
                                                         ' TriState.False is 0 and converts to False.
                                                         Return CBool(w.Visible)
+                                                    Catch ex As ArgumentException
+                                                        Return False
                                                     Catch ex As Exception
                                                         MessageBox.Show(ex.ToString)
                                                         Return True
