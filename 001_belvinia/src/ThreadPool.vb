@@ -62,7 +62,10 @@ Public NotInheritable Class ThreadPool
         While True
             If _exit Then Exit While
             If TaskQueue.TryDequeue(tsk) Then
-                If Not tsk.IsCanceled Then tsk.RunSynchronously()
+                Try
+                    If Not tsk.IsCanceled Then tsk.RunSynchronously()
+                Catch ex As InvalidOperationException When tsk.IsCanceled
+                End Try
                 ' The countdown is signalled even for a canceled task, so the waiter in
                 ' ForEachParallel still reaches zero.
                 tsk.Countdown.Signal()
@@ -125,12 +128,16 @@ Public NotInheritable Class ThreadPool
             ' Each queued item signals once, so the wait ends when every item has run or been
             ' skipped as canceled. An empty collection gives a count of 0 and returns at once.
             Dim evnt As New CountdownEvent(Collection.Count)
+            Dim tasks As New List(Of ThreadedTask)
             For Each i As T In Collection
                 Dim tsk As New ThreadedTask(Sub() Action.Invoke(i), evnt, cancel)
+                tasks.Add(tsk)
                 TaskQueue.Enqueue(tsk)
             Next
             DoTheThing.Set()
             evnt.Wait()
+            Dim errors As List(Of Exception) = tasks.Where(Function(x) x.IsFaulted).SelectMany(Function(x) x.Exception.InnerExceptions).ToList()
+            If errors.Count > 0 Then Throw New AggregateException(errors)
         Else
             For Each i As T In Collection
                 ' This path stops at the first cancellation request and leaves the rest
