@@ -113,6 +113,7 @@ Friend Class VstPlugin
 
             ' BeginSetProgram and EndSetProgram bracket the whole batch of SetParameter calls.
             CType(pc.PluginCommandStub, IVstPluginCommands21).BeginSetProgram()
+            Try
             For parameterIdx As Integer = 0 To pc.PluginInfo.ParameterCount - 1
 
                 Dim parameterName As String = CType(pc.PluginCommandStub, IVstPluginCommands10).GetParameterName(parameterIdx)
@@ -123,7 +124,9 @@ Friend Class VstPlugin
                 Dim f As Single = CSng(parameterValue.InnerText)
                 CType(pc.PluginCommandStub, IVstPluginCommandsBase).SetParameter(parameterIdx, f)
             Next
+            Finally
             CType(pc.PluginCommandStub, IVstPluginCommands21).EndSetProgram()
+            End Try
 
             Return True
         Catch ex As Exception
@@ -305,6 +308,7 @@ Friend Class VstPlugin
     Friend Sub Close()
         ' Saves only while shown. A form closed by the user was already saved in UIclosing.
         If UIform.Visible Then If Not SaveBin("") Then SaveXml("")
+        If UIform.Visible AndAlso pc IsNot Nothing Then CType(pc.PluginCommandStub, IVstPluginCommands10).EditorClose()
 
         ' Handlers go before UIform.Close, or UIclosing would cancel the close and save again.
         RemoveHandler hostCmdStub.cSizeWindow, AddressOf UIPluginResize
