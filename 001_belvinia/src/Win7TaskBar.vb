@@ -132,6 +132,7 @@ Friend Class Win7TaskBar
             Try
                 ' If creation fails, w7tb stays Nothing and Supported reports False.
                 w7tb = New CTaskbarList
+                w7tb.HrInit()
             Catch ex As Exception
             End Try
         End If
