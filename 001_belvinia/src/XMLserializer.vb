@@ -161,9 +161,9 @@ Friend NotInheritable Class XMLserializer
         Dim oXmlNode = x.SelectSingleNode("./" & f.Name)
         If oXmlNode Is Nothing Then Continue For
         DeSerialize(oXmlNode, fValue, f.FieldType)
-        ' Read-only fields are not reassigned. Their contents have already been filled in place
-        ' above.
-        If Not f.IsInitOnly Then f.SetValue(o, fValue)
+        ' Read-only fields and constants are not reassigned. Read-only field contents have already
+        ' been filled in place above.
+        If Not f.IsInitOnly AndAlso Not f.IsLiteral Then f.SetValue(o, fValue)
       Next
       Return True
     End If
@@ -270,7 +270,8 @@ Friend Class ReflectionCloner
           Dim fy = f.GetValue(y)
           Clone(Of Object)(fX, fy, CloneproPerties, CloneFields)
           ' Read-only fields keep their instance. Only its contents were copied by the call above.
-          If f.IsInitOnly Then Continue For
+          ' Constants cannot be assigned and are skipped.
+          If f.IsInitOnly OrElse f.IsLiteral Then Continue For
           f.SetValue(y, fy)
         Next
       End If
@@ -319,11 +320,11 @@ Friend Class ReflectionCloner
     If y2 Is Nothing Then Return False
 
     Dim eType = TypeSystem.GetElementType(x.GetType)
-    ' The target is cleared first. Each element is created from the list's element type and then
-    ' filled from the source element.
+    ' The target is cleared first. Each element is created by Clone from the source element's own
+    ' type and then filled from the source element.
     y2.Clear()
     For Each ox In x2
-      Dim oy = ObjectCreator.GetNewObject(eType)
+      Dim oy As Object = Nothing
       Clone(Of Object)(ox, oy)
       y2.Add(oy)
     Next
