@@ -214,6 +214,8 @@ Class clsKBWriter
                 If TTS(i).kbwtask.tagFilename <> "" AndAlso IO.File.Exists(TTS(i).kbwtask.tagFilename) Then
                     Kill(TTS(i).kbwtask.tagFilename)
                 End If
+            Else
+                TTS(i).TTS.Dispose()
             End If
             ' Every slot gets a fresh synthesizer, so a disposed one is never reused.
             TTS(i) = New TTSTask(i)
@@ -308,11 +310,15 @@ Class clsKBWriter
                             If tmpObj.tagFilename <> "" AndAlso IO.File.Exists(tmpObj.tagFilename) Then
                                 Kill(tmpObj.tagFilename)
                             End If
+                            stat.DoneLen += CULng(tmpObj.text.Length)
+                            If ProjProg.ContainsKey(tmpObj.tagInfo) Then ProjProg(tmpObj.tagInfo).Done += tmpObj.text.Length
                             Writenext(i)
                             frmWrite.ShowTrayNotify("Тайм-аут асинхронной записи, файл удален: " & vbCrLf &
                                                     tmpObj.tagFilename,
                                                     Windows.Forms.ToolTipIcon.Warning)
                         Case 2 'continue
+                            stat.DoneLen += CULng(tmpObj.text.Length)
+                            If ProjProg.ContainsKey(tmpObj.tagInfo) Then ProjProg(tmpObj.tagInfo).Done += tmpObj.text.Length
                             Writenext(i)
                             frmWrite.ShowTrayNotify("Тайм-аут асинхронной записи, файл записан не полностью: " & vbCrLf &
                                                     tmpObj.tagFilename,
@@ -348,12 +354,12 @@ Class clsKBWriter
 
             Dim sRate As Integer = wavFormat.SamplesPerSecond
             Dim sChannels As Integer = wavFormat.ChannelCount
-            Dim sDepthBit As Integer = 16
+            Dim sDepthBit As Integer = wavFormat.BitsPerSample
             If My.Settings.EnableDSP And My.Settings.SoxResampleC Then sRate = My.Settings.SoxResampleV
             If My.Settings.EnableDSP And My.Settings.SoxChannelsC Then sChannels = My.Settings.SoxChannelsV
             If TTS(Index).kbwtask.WAVHeader <> 1 Then
                 ' The header describes what the encoder receives, so it uses the rate and channel
-                ' count after SoX resampling or remixing. Its bit depth is always 16. WAVHeader 1
+                ' count after SoX resampling or remixing. Its bit depth is the synthesizer's. WAVHeader 1
                 ' means no header is written.
                 TTS(Index).EncStream.Write(waveheader(sRate,
                                                 sDepthBit,
@@ -427,7 +433,7 @@ Class clsKBWriter
             For Each ts In TTS
                 If value And ts.TTS.State <> Synthesis.SynthesizerState.Paused Then
                     ts.TTS.Pause()
-                ElseIf ts.TTS.State = Synthesis.SynthesizerState.Paused Then
+                ElseIf Not value AndAlso ts.TTS.State = Synthesis.SynthesizerState.Paused Then
                     ts.TTS.Resume()
                 End If
             Next
@@ -499,10 +505,11 @@ Class clsKBWriter
             ' the next job. A failure aborts the whole run.
             If TTS(Index).kbwtask.CompleteTask <> "" Then Shell(TTS(Index).kbwtask.CompleteTask, AppWinStyle.Hide, True)
         Catch ex As Exception
+            Dim cmd As String = TTS(Index).kbwtask.CompleteTask
             CancelWrite()
             ClearTasks()
             ClearStat()
-            MsgBox("Команда:" & vbCrLf & TTS(Index).kbwtask.CompleteTask &
+            MsgBox("Команда:" & vbCrLf & cmd &
                    vbCrLf & "Ошибка: " & ex.Message, MsgBoxStyle.Critical, "Ошибка отложенной записи тегов")
             Return
         End Try
