@@ -64,15 +64,18 @@ Public Class ctlOptionList
         If ListView1.SelectedIndices.Count = 0 Then Exit Sub
         Dim ind = ListView1.SelectedIndices(0)
         Label1.Text = Opt(ind).Name
-        ' Integer and decimal entries share the number box, whose designer range is 0 to 10000;
-        ' assigning a stored value outside it throws.
+        ' Integer and decimal entries share the number box, whose range is set to the entry's own
+        ' limits before the stored value is assigned.
         If Opt(ind).ValType = vType.vInteger Or Opt(ind).ValType = vType.vDecimal Then
             NumericUpDown1.Visible = True
             TextBox1.Visible = False
             CheckBox1.Visible = False
+            Dim v = Opt(ind).Value
+            NumericUpDown1.Minimum = Opt(ind).MinValue
+            NumericUpDown1.Maximum = Opt(ind).MaxValue
             ' If this differs from the box's current value, ValueChanged fires and writes it back
             ' to the entry as Decimal.
-            NumericUpDown1.Value = Opt(ind).Value
+            NumericUpDown1.Value = v
             ToolTip1.SetToolTip(NumericUpDown1, Opt(ind).Description)
         ElseIf Opt(ind).ValType = vType.vString Then
             NumericUpDown1.Visible = False
