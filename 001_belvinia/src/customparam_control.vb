@@ -238,7 +238,7 @@ Partial Friend Class customparam_control
 
     Private Sub menuBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuBrowse.Click
         If IsNothing(activeTb) Then Exit Sub
-        Dim f1 As New OpenFileDialog
+        Using f1 As New OpenFileDialog
         f1.Multiselect = False
         f1.Filter = "Исполняемые файлы (*.exe)|*.exe"
         If f1.ShowDialog() = Windows.Forms.DialogResult.OK Then
@@ -257,6 +257,7 @@ Partial Friend Class customparam_control
 
             End Try
         End If
+        End Using
     End Sub
 End Class
 End Namespace
