@@ -42,7 +42,7 @@ Public Class frmDicAnExcEd
         Else
             If FastColoredTextBox1.SelectedText.Length > 0 Then
                 kbTextToSpeech.SpeakTest.Speak(FastColoredTextBox1.SelectedText)
-            ElseIf FastColoredTextBox1.Selection.ToLine <> 0 Then
+            ElseIf FastColoredTextBox1.Selection.ToLine >= 0 Then
                 kbTextToSpeech.SpeakTest.Speak(FastColoredTextBox1.GetLineText(FastColoredTextBox1.Selection.ToLine))
             End If
         End If
