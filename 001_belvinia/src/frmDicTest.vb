@@ -207,14 +207,18 @@ Friend Class frmDicTest
             ' Replacements that overlap, counting invalid ones, are ordered by ascending
             ' Rule.Preference, so competing rules on one span sit together, preference 2 before 5.
             ' Replacements that do not overlap keep text order by Index.
-            repls.Sort(
-                Function(x, y)
-                    If x.OverlapsIncludingInvalid(y) Then
-                        Return x.Rule.Preference - y.Rule.Preference
-                    Else
-                        Return x.Index - y.Index
+            repls.Sort(Function(x, y) x.Index - y.Index)
+            Dim grp(repls.Count - 1) As Integer
+            For i As Integer = 1 To repls.Count - 1
+                grp(i) = i
+                For j As Integer = grp(i - 1) To i - 1
+                    If repls(i).OverlapsIncludingInvalid(repls(j)) Then
+                        grp(i) = grp(i - 1)
+                        Exit For
                     End If
-                End Function)
+                Next
+            Next
+            repls = Enumerable.Range(0, repls.Count).OrderBy(Function(k) grp(k)).ThenBy(Function(k) repls(k).Rule.Preference).ThenBy(Function(k) repls(k).Index).Select(Function(k) repls(k)).ToList()
             For Each rep In repls
                 Dim rule As TextProcessing.Dictionary.Rule = rep.Rule
                 If Not rule Is Nothing Then
@@ -241,6 +245,7 @@ Friend Class frmDicTest
         ElseIf tNum.Checked Then
             RichTextBox2.Text = modNumeric.DictNumeric(RichTextBox1.Text)
         ElseIf tRegex.Checked Then
+            SuppressTextChanged = True
             Try
                 With RichTextBox2
                     ' The user's selection is saved and restored so colouring does not move the
@@ -270,6 +275,7 @@ Friend Class frmDicTest
             Catch ex As Exception
                 ToolStripLabel1.Text = ex.Message
             End Try
+            SuppressTextChanged = False
         End If
     End Sub
     Private Sub RichTextBox1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles RichTextBox1.KeyDown
@@ -407,6 +413,7 @@ Friend Class frmDicTest
     Private Sub RichTextBox2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RichTextBox2.TextChanged
         ' Outside regex mode RichTextBox2 is read-only output written by pr, so reacting to it
         ' there would rerun pr on its own result.
+        If SuppressTextChanged Then Return
         If Not tRegex.Checked OrElse Not tAuto.Checked Then Return
         updPR = True
         updHL = True
