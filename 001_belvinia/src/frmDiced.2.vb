@@ -209,7 +209,7 @@ endsel:
                 rIndex += 1 'сдвинули в связи с добавлением строки
                 FilterList()
             Case Windows.Forms.MouseButtons.Right
-                dicEdB.Insert(ix, lnew)
+                dicEdB.Insert(Math.Max(ix, 0), lnew)
                 For i As Integer = 0 To dicEdB.Count - 1 : lnew = dicEdB(i) : lnew.index = i : dicEdB(i) = lnew : Next
                 FilterList()
         End Select
@@ -246,13 +246,20 @@ endsel:
         If Not (rIndex < dicEdB.Count And rIndex >= 0) Then
             rIndex = dicEdB.Count - 1
         End If
+        FilterList()
         Try
-            dicList.Items(rIndex).Selected = True
+            dicList.Items(RowOfRule(rIndex)).Selected = True
         Catch ex As Exception
         End Try
 
-        FilterList()
     End Sub
+
+    Private Function RowOfRule(ByVal ix As Integer) As Integer
+        For i As Integer = 0 To dicEd.Count - 1
+            If dicEd(i).index = ix Then Return i
+        Next
+        Return -1
+    End Function
 
     Private Sub TextBox2_KeyDown(sender As Object, e As KeyEventArgs) Handles TextBox2.KeyDown
         Select Case e.KeyData
@@ -585,6 +592,7 @@ endsel:
         If String.IsNullOrEmpty(fn) Then Exit Sub
         ' The ".dic" extension is added unless already present, ignoring case.
         If Not fn.ToLower.EndsWith(".dic") Then fn = fn & ".dic"
+        If IO.File.Exists(appPath() & "\Dic\" & fn) Then MessageBox.Show("Словарь с таким именем уже существует", "Новый словарь") : Exit Sub
         ' Creates an empty file. Close releases the stream that File.Create returns.
         IO.File.Create(appPath() & "\Dic\" & fn).Close()
 
