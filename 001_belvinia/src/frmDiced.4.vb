@@ -191,7 +191,7 @@ Partial Friend Class frmDiced
         If filterText.Text.Length = 0 Then
             dicList.SmallImageList = Nothing
             ColumnHeader2.ImageIndex = -1 : ColumnHeader2.TextAlign = ColumnHeader2.TextAlign
-            ColumnHeader1.ImageIndex = -1 : ColumnHeader1.TextAlign = ColumnHeader2.TextAlign
+            ColumnHeader1.ImageIndex = -1 : ColumnHeader1.TextAlign = ColumnHeader1.TextAlign
         Else
             If SettingsContainer.Settings.DicEd.SearchIn = 0 Then
                 dicList.SmallImageList = ImageListColumnHeaders
