@@ -26,8 +26,8 @@ Partial Friend Class frmDiced
 
     Private Sub CheckRegexHL_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckRegexHL.CheckedChanged
 
-        tHighLight.Checked = CheckRegEx.Checked
-        If Not CheckRegEx.Checked Then
+        tHighLight.Checked = CheckRegexHL.Checked
+        If Not CheckRegexHL.Checked Then
             ' Passing all style bits clears every style from the pattern box.
             FastColoredTextBox1.ClearStyle(UInt16.MaxValue)
         Else
@@ -498,6 +498,7 @@ Partial Friend Class frmDiced
             ElseIf R.IsComment Then
                 R.Pattern = RuleString
                 R.Replacement = String.Empty
+                R.RuleType = RuleElementType.Com
             Else
                 R.Pattern = RuleString
                 R.Replacement = String.Empty
