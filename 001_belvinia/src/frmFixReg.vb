@@ -109,7 +109,10 @@ Partial Friend Class frmFixReg
                 rk.NewValue = "0"
                 Badkeys.Add(rk)
             End If
+            If attrib IsNot Nothing Then attrib.Close()
+            sk.Close()
         Next
+        vtokens.Close()
     End Sub
     ''' <summary>
     ''' Opens the dialog, modally, only when at least one problem was found.
@@ -143,7 +146,7 @@ Partial Friend Class frmFixReg
                     If value.Contains(ChrW(0)) Then
                         ' Cuts the string at its first NUL and drops the rest, e.g. "C:\voice.dat"
                         ' + NUL + "junk" becomes "C:\voice.dat".
-                        Dim NewValue As String = Regex.Replace(value, "\x00.*", "")
+                        Dim NewValue As String = Regex.Replace(value, "\x00.*", "", RegexOptions.Singleline)
                         rk = New rkey(sk.ToString, ValueName, value, NewValue)
                         rk.Desription = "Строка содержит недопустимые символы: "
                         Badkeys.Add(rk)
@@ -163,7 +166,7 @@ Partial Friend Class frmFixReg
                     End If
                     If String.IsNullOrEmpty(value) Then Continue For
                     If value.Contains(ChrW(0)) Then
-                        Dim NewValue As String = Regex.Replace(value, "\x00.*", "")
+                        Dim NewValue As String = Regex.Replace(value, "\x00.*", "", RegexOptions.Singleline)
                         rk = New rkey(sk.ToString, ValueName, value, NewValue)
                         rk.Desription = "Строка содержит недопустимые символы: "
                         Badkeys.Add(rk)
