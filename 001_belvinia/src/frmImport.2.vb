@@ -100,6 +100,10 @@ Partial Friend Class frmImport
             ImportProj(FileName)
             Exit Sub
         End If
+        If imp Is Nothing Then
+            ImportSuccess = False
+            Exit Sub
+        End If
         If Me.Visible Then
             imp.OwnerForm = Me
         Else
@@ -161,7 +165,7 @@ Partial Friend Class frmImport
                 ' No minimum length here. The run of allowed characters at the very start of the
                 ' text is taken, up to 100.
                 m = Regex.Match(b, "[a-zA-Zа-яА-ЯёЁ ,0-9№:\-\*]{0,100}")
-                If m.Success Then
+                If m.Success AndAlso Trim(m.Value.Replace(vbCr, "").Replace(vbLf, "")).Length > 0 Then
                     p.Info.Name = Trim(m.Value.Replace(vbCr, "").Replace(vbLf, ""))
                 Else
                     Dim i As Integer = 2
@@ -244,8 +248,8 @@ Partial Friend Class frmImport
     End Sub
     Friend Sub ImportProj(pfile As String)
         ImportSuccess = False
-        tFileName.Text = proJ.Info.SourceFile
         proJ = kbProject.LoadProj(pfile, True)
+        tFileName.Text = proJ.Info.SourceFile
         ImportSuccess = Not proJ.IsInvalid
         If proJ.IsInvalid Then
             DbgBox(proJ.Errors.Count)
