@@ -242,9 +242,9 @@ Partial Class frmImport
                 Next
             Else
                 For i = 0 To SearchResults.Count - 1
-                    ' Forwards takes the first match that starts after the caret. The match
-                    ' selected now starts at the caret, so it is skipped.
-                    If SearchResults(i).Index > st Then
+                    ' Forwards takes the first match that starts after the caret, or at it when
+                    ' nothing is selected. The match selected now starts at the caret, so it is skipped.
+                    If SearchResults(i).Index > st OrElse (SearchResults(i).Index = st AndAlso bookText.SelectionLength = 0) Then
                         'если нашли, отмечаем его
                         CurrentMatch = SearchResults(i)
                         Exit For
@@ -509,7 +509,7 @@ Partial Class frmImport
 
         If TBmode = 0 Then
             FastTB.Text = t
-        ElseIf TBmode = 2 Then
+        ElseIf TBmode = 2 AndAlso tEdit.Checked Then
             ' In edit mode the edit text is rebuilt from the blocks through the CheckedChanged
             ' handler.
             tEdit_Click(tEdit, New EventArgs())
