@@ -1,5 +1,7 @@
 Namespace belvinia
 Friend Class frmSetData
+    Private confirmed As Boolean
+
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         ' The chosen mode is returned only through DialogResult: OK means the user profile folder,
         ' Cancel means portable, Abort means the shared folder. The caller must decode the same
@@ -9,7 +11,17 @@ Friend Class frmSetData
         If optDataPortable.Checked = True Then DialogResult = System.Windows.Forms.DialogResult.Cancel
         If optDataCommon.Checked = True Then DialogResult = System.Windows.Forms.DialogResult.Abort
 
+        confirmed = True
         Close()
+    End Sub
+
+    Private Sub frmSetData_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        ' Closing by the window's button takes the ticked mode as the confirm button does, since
+        ' every DialogResult is read as a mode.
+        If Not confirmed AndAlso e.CloseReason = System.Windows.Forms.CloseReason.UserClosing Then
+            confirmed = True
+            Button1_Click(Button1, EventArgs.Empty)
+        End If
     End Sub
 
     Private Sub frmSetData_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
