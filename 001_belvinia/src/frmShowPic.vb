@@ -50,13 +50,13 @@ Friend Class frmShowPic
         End Select
         dlg.FileName = fName
         If dlg.ShowDialog = Windows.Forms.DialogResult.OK Then
-            Dim f As New IO.FileStream(dlg.FileName, IO.FileMode.Create, IO.FileAccess.Write)
+            Using f As New IO.FileStream(dlg.FileName, IO.FileMode.Create, IO.FileAccess.Write)
             ' The stream is rewound before copying so the whole image is written, and again
             ' afterwards so later readers of Cover start at the beginning.
             Cover.MemoryStream.Seek(0, IO.SeekOrigin.Begin)
             Cover.MemoryStream.CopyTo(f)
             Cover.MemoryStream.Seek(0, IO.SeekOrigin.Begin)
-            f.Close()
+            End Using
         End If
     End Sub
 
