@@ -179,6 +179,7 @@ Class frmStats
 
         Public Property SortKey As Integer
         Public Property SortReverse As Boolean = False
+        Private Const FieldSep As Char = ChrW(31)
 
         ''' <summary>
         ''' Puts the chosen column first and appends the remaining fields as tie-breakers.
@@ -187,9 +188,9 @@ Class frmStats
             Dim sb As New Text.StringBuilder
             If SortKey = 0 Then 'название
                 With sb
-                    .Append(x.Name)
-                    .Append(x.Author)
-                    .Append(x.Sequence)
+                    .Append(x.Name).Append(FieldSep)
+                    .Append(x.Author).Append(FieldSep)
+                    .Append(x.Sequence).Append(FieldSep)
                     ' Zero-padded to three digits so text order matches number order, e.g. 2
                     ' becomes "002" and sorts before "010".
                     .Append(x.SequenceIndex.ToString("000"))
@@ -199,20 +200,20 @@ Class frmStats
                 End With
             ElseIf SortKey = 1 Then 'автор
                 With sb
-                    .Append(x.Author)
-                    .Append(x.Sequence)
+                    .Append(x.Author).Append(FieldSep)
+                    .Append(x.Sequence).Append(FieldSep)
                     .Append(x.SequenceIndex.ToString("000"))
-                    .Append(x.Name)
+                    .Append(x.Name).Append(FieldSep)
                     .Append(x.DateAdded.ToString(SortDateFmt))
                     .Append(x.DateModified.ToString(SortDateFmt))
                     .Append(x.DateWritten.ToString(SortDateFmt))
                 End With
             ElseIf SortKey = 2 Then 'серия
                 With sb
-                    .Append(x.Sequence)
+                    .Append(x.Sequence).Append(FieldSep)
                     .Append(x.SequenceIndex.ToString("000"))
-                    .Append(x.Name)
-                    .Append(x.Author)
+                    .Append(x.Name).Append(FieldSep)
+                    .Append(x.Author).Append(FieldSep)
                     .Append(x.DateAdded.ToString(SortDateFmt))
                     .Append(x.DateModified.ToString(SortDateFmt))
                     .Append(x.DateWritten.ToString(SortDateFmt))
@@ -221,9 +222,9 @@ Class frmStats
             ElseIf SortKey = 3 Then 'добавлен
                 With sb
                     .Append(x.DateAdded.ToString(SortDateFmt))
-                    .Append(x.Name)
-                    .Append(x.Author)
-                    .Append(x.Sequence)
+                    .Append(x.Name).Append(FieldSep)
+                    .Append(x.Author).Append(FieldSep)
+                    .Append(x.Sequence).Append(FieldSep)
                     .Append(x.SequenceIndex.ToString("000"))
                     .Append(x.DateModified.ToString(SortDateFmt))
                     .Append(x.DateWritten.ToString(SortDateFmt))
@@ -231,9 +232,9 @@ Class frmStats
             ElseIf SortKey = 4 Then 'изменен
                 With sb
                     .Append(x.DateModified.ToString(SortDateFmt))
-                    .Append(x.Name)
-                    .Append(x.Author)
-                    .Append(x.Sequence)
+                    .Append(x.Name).Append(FieldSep)
+                    .Append(x.Author).Append(FieldSep)
+                    .Append(x.Sequence).Append(FieldSep)
                     .Append(x.SequenceIndex.ToString("000"))
                     .Append(x.DateAdded.ToString(SortDateFmt))
                     .Append(x.DateWritten.ToString(SortDateFmt))
@@ -241,9 +242,9 @@ Class frmStats
             ElseIf SortKey = 5 Then 'записан
                 With sb
                     .Append(x.DateWritten.ToString(SortDateFmt))
-                    .Append(x.Name)
-                    .Append(x.Author)
-                    .Append(x.Sequence)
+                    .Append(x.Name).Append(FieldSep)
+                    .Append(x.Author).Append(FieldSep)
+                    .Append(x.Sequence).Append(FieldSep)
                     .Append(x.SequenceIndex.ToString("000"))
                     .Append(x.DateAdded.ToString(SortDateFmt))
                     .Append(x.DateModified.ToString(SortDateFmt))
@@ -255,10 +256,19 @@ Class frmStats
         Public Function Compare(x As ProjectArchiveEntery, y As ProjectArchiveEntery) As Integer Implements System.Collections.Generic.IComparer(Of ProjectArchiveEntery).Compare
             ' Reverse order is produced by swapping the arguments.
             If SortReverse Then 'обратная сортировка
-                Return String.Compare(tostr(y), tostr(x))
+                Return CompareFields(tostr(y), tostr(x))
             Else 'нормальная сортировка
-                Return String.Compare(tostr(x), tostr(y))
+                Return CompareFields(tostr(x), tostr(y))
             End If
+        End Function
+
+        Private Function CompareFields(ByVal a As String, ByVal b As String) As Integer
+            Dim fa = a.Split(FieldSep), fb = b.Split(FieldSep)
+            For i As Integer = 0 To Math.Min(fa.Length, fb.Length) - 1
+                Dim r = String.Compare(fa(i), fb(i))
+                If r <> 0 Then Return r
+            Next
+            Return fa.Length.CompareTo(fb.Length)
         End Function
 
     End Class
