@@ -12,10 +12,12 @@ Partial Friend Class frmWrite
     Friend Shared derp As Boolean = True
 
     Private Function ShortenFN(FN As String)
-        ' Case-insensitive prefix match; the +1 drops the separator after the folder, e.g.
-        ' "C:\Out\a.mp3" becomes "a.mp3" when the folder is "C:\Out" without a trailing separator.
-        If FN.ToLower.StartsWith(Settings.Write.OutputFolder.ToLower) Then
-            Return FN.Substring(Settings.Write.OutputFolder.Length + 1)
+        ' Case-insensitive prefix match on the folder with one trailing separator, e.g.
+        ' "C:\Out\a.mp3" becomes "a.mp3" when the folder is "C:\Out" or "C:\Out\".
+        Dim folder As String = Settings.Write.OutputFolder
+        If Not folder.EndsWith(IO.Path.DirectorySeparatorChar) Then folder &= IO.Path.DirectorySeparatorChar
+        If FN.ToLower.StartsWith(folder.ToLower) Then
+            Return FN.Substring(folder.Length)
         End If
         Return FN
     End Function
@@ -98,6 +100,7 @@ Partial Friend Class frmWrite
             Try
                 If bProj <> stat(0) Then
                     If tProj IsNot Nothing Then tProj.Save()
+                    tProj = Nothing
                     bProj = stat(0)
                     tProj = kbProject.LoadProj(bProj, True)
                 End If
