@@ -56,7 +56,8 @@ Partial Friend Class frmWrite
         Catch ex As Exception
         End Try
 
-        ' The balloon, completion dialog, follow-up command, wake-state reset and shutdown action
+        PreventSleep.SetState("write", PreventSleep.TaskState.Idle)
+        ' The balloon, completion dialog, follow-up command and shutdown action
         ' all run only after a successful job.
         If Not Success Then Return
         If Settings.TrayNotify And Settings.ShowInTray Then TrayIcon.ShowBalloonTip(1000, "BelviNia", "Запись аудиофайлов завершена", ToolTipIcon.Info)
@@ -87,7 +88,6 @@ Partial Friend Class frmWrite
             Catch ex As Exception
             End Try
         End If
-        PreventSleep.SetState("write", PreventSleep.TaskState.Idle)
         'Выполняем действие после проигрывания (завершение программы, выкл., перезагр, сон, гибернация) ---
         If aa.ShutDown = 1 Then
             Close()
@@ -261,6 +261,7 @@ Partial Friend Class frmWrite
             ' The thumbnail is saved to disk only for encoders that take a file path. The MP3 path
             ' embeds tmpThumb directly in the id3 tag.
             If Settings.Audio.Codec <> Codec.Lame Then tmpThumb.SaveToFile(ThumbFile)
+            If Settings.Audio.Codec <> Codec.Lame Then NDcovers = True
             tReplacer.ThumbnailFilename = ThumbFile
         End If
 
