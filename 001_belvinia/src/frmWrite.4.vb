@@ -73,7 +73,7 @@ Partial Friend Class frmWrite
             Case Keys.Control Or Keys.V
                 tClipBoardPaste_Click(tClipBoardPaste, New System.EventArgs)
             Case Keys.Control Or Keys.X
-                tDelete_Click(tDelete, New System.EventArgs)
+                If tDelete.Enabled Then tDelete_Click(tDelete, New System.EventArgs)
             Case Keys.Control Or Keys.R
                 If btnRead.Enabled Then btnRead_Click(btnRead, New System.EventArgs)
             Case Keys.Control Or Keys.W
