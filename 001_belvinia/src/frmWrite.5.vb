@@ -216,6 +216,8 @@ Partial Friend Class frmWrite
         Dim r = New Rectangle(3, SplitContainer1.SplitterDistance + 2, SplitContainer1.Width - 6, 2)
 
         graphicPicture.DrawImage(g, r, 0, 0, r.Width, 2, GraphicsUnit.Pixel, attributes)
+        attributes.Dispose()
+        g.Dispose()
 
     End Sub
 
