@@ -59,12 +59,22 @@ Partial Friend Class frmWrite
     ''' checked.
     ''' </summary>
     Private Sub mmGlobalProfiles_DropDownOpening(sender As Object, e As EventArgs) Handles mmGlobalProfiles.DropDownOpening
+        Dim oldItems(mmGlobalProfiles.DropDownItems.Count - 1) As ToolStripItem
+        mmGlobalProfiles.DropDownItems.CopyTo(oldItems, 0)
         mmGlobalProfiles.DropDownItems.Clear()
+        For Each oldItem As ToolStripItem In oldItems
+            oldItem.Dispose()
+        Next
+        If profileBoldFont IsNot Nothing Then
+            profileBoldFont.Dispose()
+            profileBoldFont = Nothing
+        End If
         For Each rb As PresetItem In Profiles.rb
             Dim tsm As New ToolStripRadioButtonMenuItem
             tsm.Text = rb.PresetName
             If String.Equals(rb.PresetName, Settings.Presetname, StringComparison.InvariantCultureIgnoreCase) Then
-                tsm.Font = New Font(tsm.Font, FontStyle.Bold)
+                If profileBoldFont Is Nothing Then profileBoldFont = New Font(tsm.Font, FontStyle.Bold)
+                tsm.Font = profileBoldFont
                 tsm.Checked = True
             End If
 
@@ -73,6 +83,8 @@ Partial Friend Class frmWrite
 
 
     End Sub
+
+    Private profileBoldFont As Font
 
     Private Sub mLibOwnerDraw_Click(sender As Object, e As EventArgs) Handles mLibOwnerDraw.Click
         Settings.Library.AdvDraw = Not Settings.Library.AdvDraw
