@@ -9,7 +9,8 @@ Namespace belvinia
 
 
     Public Overrides Function Read(buffer() As Byte, offset As Integer, count As Integer) As Integer
-      Do While delta < count
+      Do While Threading.Thread.VolatileRead(delta) < count
+        Threading.Thread.Sleep(1)
       Loop
       Dim rest As Integer = rs.Length - rs.Position
       If rest >= count Then
@@ -17,13 +18,15 @@ Namespace belvinia
       Else
         rs.Read(buffer, offset, rest)
         rs.Seek(0, SeekOrigin.Begin)
-        rs.Write(buffer, offset + rest, count - rest)
+        rs.Read(buffer, offset + rest, count - rest)
       End If
+      Threading.Interlocked.Add(delta, -count)
       Return MyBase.Read(buffer, offset, count)
     End Function
 
     Public Overrides Sub Write(buffer() As Byte, offset As Integer, count As Integer)
-      Do While delta + count >= BufferSize
+      Do While Threading.Thread.VolatileRead(delta) + count >= BufferSize
+        Threading.Thread.Sleep(1)
       Loop
       Dim rest As Integer = ws.Length - ws.Position
       If rest >= count Then
@@ -35,6 +38,7 @@ Namespace belvinia
         ws.Seek(0, SeekOrigin.Begin)
         ws.Write(buffer, offset + rest, count - rest)
       End If
+      Threading.Interlocked.Add(delta, count)
     End Sub
 
     ''' <summary>
