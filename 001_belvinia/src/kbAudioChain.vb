@@ -23,6 +23,7 @@ Class kbAudioChain
     Private player As kbSoxAudioSourceCrossfade
     Private _EnableSox As Boolean
     Private _EnableMix As Boolean
+    Private _WOdev As Integer
 
     Public Overrides Sub Write(ByVal buffer() As Byte, ByVal offset As Integer, ByVal count As Integer)
         While Paused
@@ -56,6 +57,7 @@ Class kbAudioChain
 
         ''####################### Output ###################
         ''winmm Backend
+        _WOdev = WOdev
         WO = New kbWaveOut.WaveOutStream(WOdev, MixFormat)
         vol = New kbAudioReadOutput
         vol.OutStream = WO
@@ -112,7 +114,7 @@ Class kbAudioChain
         With soxMix.StartInfo
             .FileName = kbs.Settings.SoxExe
             ''may have to manage buffer/latency issues later
-            .Arguments = "-q --multi-threaded --buffer 65536 --input-buffer 262144 --ignore-length -s -b " & InputFormat.Bt & " -r " & CStr(InputFormat.Hz) & " -c " & CStr(InputFormat.Ch) & " -t raw - -t raw - " & MixFX
+            .Arguments = "-q --multi-threaded --buffer 65536 --input-buffer 262144 --ignore-length -s -b " & MixFormat.Bt & " -r " & CStr(MixFormat.Hz) & " -c " & CStr(MixFormat.Ch) & " -t raw - -t raw - " & MixFX
             .UseShellExecute = False
             .RedirectStandardInput = True
             .RedirectStandardOutput = True
@@ -147,10 +149,10 @@ Class kbAudioChain
             _SoxFX = value
             Dim rewo As kbWaveOut.WaveOutStream
             If SoxV IsNot Nothing Then SoxV.UpdateProc("-q --buffer 2048 --ignore-length -s -b " & InputFormat.Bt & " -r " & CStr(InputFormat.Hz) & " -c " & CStr(InputFormat.Ch) & " -t raw - -t raw - " & SoxFX)
-            ' New FX may change rate or channels. The output is reopened on device 0, and vol is
+            ' New FX may change rate or channels. The output is reopened on the configured device, and vol is
             ' repointed before the old device closes.
             If Not WO.ActiveFormat.IsEqualTo(MixFormat) Then
-                rewo = New kbWaveOut.WaveOutStream(0, MixFormat)
+                rewo = New kbWaveOut.WaveOutStream(_WOdev, MixFormat)
                 vol.OutStream = rewo
                 WO.Close()
                 WO.Dispose()
@@ -173,11 +175,15 @@ Class kbAudioChain
             _MixFX = value
             If soxMix IsNot Nothing Then
                 ' Closing stdin lets the old SoX reach end of input. A new process replaces it
-                ' without waiting for the old one.
+                ' and the old one is then ended and released.
+                Dim oldMix As Process = soxMix
                 fxpumpthread.Abort()
                 soxMix.StandardInput.Close() ''kill FX pipe
                 StartSoxMixFX() ''Start another
                 Mixer.MixStream = soxMix.StandardOutput.BaseStream ''mixer will do the rest automatically
+                If Not oldMix.HasExited Then oldMix.Kill()
+                oldMix.WaitForExit()
+                oldMix.Dispose()
             End If
         End Set
     End Property
@@ -222,10 +228,10 @@ Class kbAudioChain
             _EnableSox = value
             If SoxV IsNot Nothing Then SoxV.ByPass = Not value
             Dim rewo As kbWaveOut.WaveOutStream
-            ' Toggling SoX changes MixFormat, so the device is reopened on device 0 if the format
+            ' Toggling SoX changes MixFormat, so the device is reopened on the configured device if the format
             ' differs.
             If Not WO.ActiveFormat.IsEqualTo(MixFormat) Then
-                rewo = New kbWaveOut.WaveOutStream(0, MixFormat)
+                rewo = New kbWaveOut.WaveOutStream(_WOdev, MixFormat)
                 vol.OutStream = rewo
                 WO.Close()
                 WO.Dispose()
