@@ -68,6 +68,12 @@ Class kbAudioMixer
                 ' cnt/2, the sample is scaled by MixGain * 0.5.
                 iData = iData * MixGain * (1 - (i / cnt))
 
+                If iData > 32767 Then
+                    iData = 32767
+                ElseIf iData < -32768 Then
+                    iData = -32768
+                End If
+
                 BitConverter.GetBytes(CShort(iData)).CopyTo(bytes, i)
 
             Next
