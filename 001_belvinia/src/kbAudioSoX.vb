@@ -13,6 +13,7 @@ Namespace belvinia
     Dim _err As String, sox As Process, pump As Thread, SoxPriorityClass As ProcessPriorityClass, _upd As Boolean = False, _
         BuffSize As Integer = 2048, PumpBuffSize As Integer = 4096, Ready As Boolean = False, _
       _soxfx As String = "", FloatOut As Boolean = False
+    Private ReadOnly _lock As New Object()
 
     Public Shared ReadOnly Property SoxEXE As String
       Get
@@ -69,6 +70,7 @@ Namespace belvinia
             sox.StandardInput.Close()
             sox.WaitForExit()
             If pump IsNot Nothing Then If pump.IsAlive Then pump.Join()
+            sox.Dispose()
             sox = Nothing
           End If
           MyBase.Write(buffer, offset, count)
@@ -77,10 +79,12 @@ Namespace belvinia
           While _upd
             Thread.Sleep(10)
           End While
-          If sox Is Nothing Then NewSox()
-          sox.StandardInput.BaseStream.Write(buffer, offset, count)
+          SyncLock _lock
+            If sox Is Nothing Then NewSox()
+            sox.StandardInput.BaseStream.Write(buffer, offset, count)
+          End SyncLock
+          Position += count
         End If
-        Position += count
       End If
     End Sub
 
@@ -136,6 +140,7 @@ Namespace belvinia
           sox.WaitForExit()
         End If
         If pump IsNot Nothing Then If pump.IsAlive Then pump.Join()
+        sox.Dispose()
       End If
       If Me.Bypass Then
         sox = Nothing
@@ -170,7 +175,9 @@ Namespace belvinia
         ' A new effect string restarts SoX. An equal value keeps the running process.
         If _soxfx = value Then Return
         _soxfx = value
-        Me.NewSox()
+        SyncLock _lock
+          Me.NewSox()
+        End SyncLock
       End Set
     End Property
 
@@ -183,6 +190,8 @@ Namespace belvinia
           sox.StandardOutput.BaseStream.Flush()
         End If
         If pump IsNot Nothing Then If pump.IsAlive Then pump.Join()
+        sox.Dispose()
+        sox = Nothing
       End If
       MyBase.Close()
     End Sub
