@@ -100,6 +100,7 @@ Namespace belvinia
                 ' Each plugin's output becomes the next plugin's input.
                 vin1 = vout1
             Next
+            If pl.Count = 0 Then vout1 = vin1
             Dim i As Integer = 0
             Dim bOut(vout1(0).SampleCount * OutputFormat.SampleLen * OutputFormat.Ch - 1) As Byte
             For sp = 0 To vout1(0).SampleCount - 1
