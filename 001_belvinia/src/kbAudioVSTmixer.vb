@@ -63,9 +63,9 @@ Namespace belvinia
             ElseIf SettingsContainer.Settings.Audio.SoX.Mixer.FadeOUT > 0 AndAlso Mixstream IsNot Nothing Then
                 Dim fnc As Long = Mixstream.FMT.Hz * SettingsContainer.Settings.Audio.SoX.Mixer.FadeOUT
                 Dim s As New BinaryWriter(OutStream)
-                ' The chunk size comes from MixBuffer, so an earlier GetMixBuff call must already
-                ' have allocated it.
-                Dim scount As Integer = MixBuffer(0).SampleCount
+                ' The chunk size comes from MixBuffer when an earlier GetMixBuff call allocated
+                ' it, otherwise the whole fade is read as one chunk.
+                Dim scount As Integer = If(MixBuffer Is Nothing, fnc, MixBuffer(0).SampleCount)
                 Dim pos As Integer = 0
                 Dim l As Integer = fnc
                 Dim r As Integer
@@ -148,7 +148,7 @@ Namespace belvinia
                 Dim pos As Integer = 0
                 For Sp = 0 To BL - 1 Step Mixstream.FMT.SampleLen
                     gain = 1 - pos / FadeOut
-                    s16 = BitConverter.ToInt16(buffer, Sp) * MixGain * gain
+                    s16 = Math.Max(-32767.0F, Math.Min(CSng(Short.MaxValue), BitConverter.ToInt16(buffer, Sp) * MixGain * gain))
                     BitConverter.GetBytes(s16).CopyTo(buffer, Sp)
                     c += 1
                     ' pos advances once per frame, so all channels of a frame share one gain.
@@ -332,10 +332,10 @@ Namespace belvinia
         ''' </summary>
         Public Overrides Sub Write(buffer() As Byte, offset As Integer, count As Integer)
             If mix16bit Then
-                Process16(buffer, offset, count)
+                Process162(buffer, offset, count)
                 MyBase.Write(buffer, offset, count)
             ElseIf Mixstream Is Nothing AndAlso VoicePlugins.Count = 0 AndAlso
-                MusicPlugins.Count = 0 AndAlso MasterPlugins.Count = 0 AndAlso OutGain >= 1.0F Then
+                MusicPlugins.Count = 0 AndAlso MasterPlugins.Count = 0 AndAlso OutGain >= 1.0F AndAlso VoiceGain >= 1.0F Then
 
                 If OutputFormat.Bt = 16 And InputFormat.Bt = 32 Then
                     ' Float to 16-bit halves the bytes, for example 4096 becomes 2048.
@@ -398,6 +398,15 @@ Namespace belvinia
             For Each p In VoicePlugins
                 p.Close()
             Next
+            For Each p In MusicPlugins
+                p.Close()
+            Next
+            For Each p In MasterPlugins
+                p.Close()
+            Next
+            If mPropcessBuffer IsNot Nothing Then mPropcessBuffer.Dispose()
+            If mMixBuffer IsNot Nothing Then mMixBuffer.Dispose()
+            If mSideBuffer IsNot Nothing Then mSideBuffer.Dispose()
             MyBase.Close()
         End Sub
         ''' <summary>
