@@ -64,6 +64,7 @@ Module kbCover
         If SettingsContainer.Settings.Images.thumbSize = "(Оригинал)" Then
             Dim memstream As New MemoryStream()
             SaveJpg(Bimg, memstream, SettingsContainer.Settings.Images.thumbQuality)
+            Bimg.Dispose()
             Return New MemoryImage(memstream)
         End If
         Dim W As Integer, H As Integer
@@ -85,6 +86,7 @@ Module kbCover
             If W >= img.Size.Width And H >= img.Size.Height Then
                 Dim memstream As New MemoryStream()
                 SaveJpg(Bimg, memstream, SettingsContainer.Settings.Images.thumbQuality)
+                Bimg.Dispose()
                 Return New MemoryImage(memstream)
             End If
         End If
@@ -119,8 +121,10 @@ Module kbCover
         g.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
         g.DrawImage(Bimg, New Rectangle(0, 0, w1, h1), New Rectangle(0, 0, Bimg.Width, Bimg.Height), GraphicsUnit.Pixel)
         g.Dispose()
+        Bimg.Dispose()
         Dim thumbstream As New MemoryStream()
         SaveJpg(bmp, thumbstream, SettingsContainer.Settings.Images.thumbQuality)
+        bmp.Dispose()
         Return New MemoryImage(thumbstream)
     End Function
 
