@@ -109,14 +109,14 @@ Module kbDataFolder
         Dim destDir As New IO.DirectoryInfo(destPath)
         For Each item In sourceDir.EnumerateFiles("*.*", SearchOption.AllDirectories)
             ' The destination is a subfolder of the source, so enumeration also returns files
-            ' already sitting directly in the destination.
-            If item.Directory.FullName.ToLower = destDir.FullName.ToLower Then Continue For
+            ' already sitting in the destination or its subfolders.
+            If item.Directory.FullName.ToLower = destDir.FullName.ToLower OrElse item.FullName.ToLower.StartsWith(destDir.FullName.TrimEnd(Path.DirectorySeparatorChar).ToLower & Path.DirectorySeparatorChar) Then Continue For
             ' The + 1 drops the path separator after the source root. For example, with source
             ' C:\A, the file C:\A\x\f.txt maps to dest\x\f.txt.
             Dim target As New IO.FileInfo(Path.Combine(destDir.FullName, item.FullName.Substring(sourceDir.FullName.Length + 1)))
             If Not (target.Directory.Exists) Then IO.Directory.CreateDirectory(target.DirectoryName)
-            ' Overwrite is False, so an existing target file raises an IOException.
-            item.CopyTo(target.FullName, False)
+            ' Overwrite is True, so an existing target file is replaced with the source copy.
+            item.CopyTo(target.FullName, True)
         Next
     End Sub
 
