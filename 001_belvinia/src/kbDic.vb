@@ -101,7 +101,7 @@ Friend Class kbDic
         While activeT > 0 Or processedT < TextBuffer.Count
             If activeT < threads And currentT < TextBuffer.Count Then
                 Dim DicThread As New Threading.Thread(Sub(x As Integer)
-                                                          Threading.Interlocked.Increment(activeT)
+
                                                           ' Each thread reads and writes only its own slot, so
                                                           ' chunk order is kept for the Join at 111.
                                                           TextBuffer(x) = Process(TextBuffer(x))
@@ -113,6 +113,7 @@ Friend Class kbDic
                 DicThread.IsBackground = True
                 ' The chunk index is passed through Start rather than captured, because currentT
                 ' changes before the thread reads it.
+                Threading.Interlocked.Increment(activeT)
                 DicThread.Start(currentT)
                 currentT += 1
             End If
@@ -147,6 +148,7 @@ Friend Class kbDic
         End If
 
         Dim srd As New IO.StreamReader(Dicfilename, Encoding.Default)
+        Try
         While Not srd.EndOfStream
             Dim rd As String = srd.ReadLine
             Dim pattern, replacement As String
@@ -162,7 +164,9 @@ Friend Class kbDic
                 addRule(pattern, replacement)
             End If
         End While
-        srd.Close()
+        Finally
+            srd.Close()
+        End Try
     End Sub
 
     Friend Sub addRule(ByVal pat As String, ByVal rep As String)
