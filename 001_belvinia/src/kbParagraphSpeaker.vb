@@ -88,6 +88,8 @@ Class kbParagraphSpeaker
             Me.Paragraphs.Add(par)
         End If
 
+        ' Clamp the index again to the new paragraph list.
+        Me.CurrentIndex = Me.CurrentIndex
         Dim DisplayBuilder As New System.Text.StringBuilder
         ' Must be copied before converting, since the plain-text converter reads it.
         Me.DisplayLayout.HideEmph = Me.HideEmph
