@@ -65,9 +65,10 @@ Module kbPresets
                     Catch ex As Exception
                     End Try
                     Try
-                        ' FindString matches by prefix, so the first item starting with the text
-                        ' is selected.
-                        ctl(i).SelectedIndex = ctl(i).FindString(p(i))
+                        ' FindStringExact matches the whole text; free text that is not an item
+                        ' is kept as restored above.
+                        Dim idx As Integer = ctl(i).FindStringExact(p(i))
+                        If idx >= 0 Then ctl(i).SelectedIndex = idx
                     Catch ex As Exception
                     End Try
                 End If
