@@ -204,6 +204,7 @@ Friend Class kbProject
             KBI.SequenceIndex = SequenceIndex
             KBI.Created = Created
             KBI.Modified = Modified
+            KBI.SourceFile = SourceFile
             KBI.CoverID = CoverID
             If _Images IsNot Nothing Then
                 For Each kvp In Me._Images
@@ -257,6 +258,9 @@ Friend Class kbProject
             T.SubIndex = SubIndex
             T.Text = Text
             T.SubCount = SubCount
+            T.SplitPattern = SplitPattern
+            T.Checked = Checked
+            T.Status = Status
             If Prompt IsNot Nothing Then T.Prompt = Prompt.Clone
             Return T
         End Function
@@ -534,9 +538,9 @@ Friend Class kbProject
         If String.IsNullOrWhiteSpace(projectA.Info.Sequence) Then projectA.Info.Sequence = ProjectB.Info.Sequence
         ' A SequenceIndex of zero or less counts as unset.
         If projectA.Info.SequenceIndex <= 0 Then projectA.Info.SequenceIndex = ProjectB.Info.SequenceIndex
-        If projectA.Info.Cover.IsEmpty AndAlso Not ProjectB.Info.Cover.IsEmpty Then
-            projectA.Info.Cover = CType(ProjectB.Info.Cover.Clone, MemoryImage)
-        End If
+        Dim coverA As MemoryImage = Nothing
+        Dim takeCover As Boolean = Not (projectA.Info.Images.TryGetValue(projectA.Info.CoverID, coverA) AndAlso Not coverA.IsEmpty) AndAlso Not ProjectB.Info.Cover.IsEmpty
+        Dim coverKey As String = Nothing
         For Each kvp In ProjectB.Info.Images
             ' Empty images are skipped, including the placeholder that reading Cover inserts.
             If Not kvp.Value.IsEmpty Then
@@ -549,10 +553,11 @@ Friend Class kbProject
                     nKey = i & kvp.Key
                 End While
                 projectA.Info.Images.Add(nKey, kvp.Value)
+                If kvp.Key = ProjectB.Info.CoverID Then coverKey = nKey
             End If
         Next
-        If projectA.Info.Cover.IsEmpty AndAlso Not ProjectB.Info.Cover.IsEmpty Then
-            projectA.Info.CoverID = ProjectB.Info.CoverID
+        If takeCover AndAlso coverKey IsNot Nothing Then
+            projectA.Info.CoverID = coverKey
         End If
     End Sub
 #End Region
@@ -583,7 +588,7 @@ Friend Class kbProject
             kbLibrary.Libb.Add(oldProjCache.FullFileName, oldProjCache)
         End If
         ' Если предыдущий файл проекта - в другой кодировке - удалим его из библиотеки, 
-        If Me.Gzip <> SettingsContainer.Settings.CompressText AndAlso IO.File.Exists(fn) Then IO.File.Delete(fn)
+        If Not String.Equals(fn, GetFullFileName(SettingsContainer.Settings.CompressText)) AndAlso IO.File.Exists(fn) Then IO.File.Delete(fn)
 
         Me.Gzip = SettingsContainer.Settings.CompressText
         ' Recomputed because the extension follows Gzip.
@@ -634,7 +639,8 @@ Friend Class kbProject
             ' If the current format fails, the older format reader is tried. Its success discards
             ' the errors logged by the first attempt.
             If Not RC Then
-                S.Seek(0, 0)
+                fS.Seek(0, IO.SeekOrigin.Begin)
+                If Gzip Then S = New GZipStream(fS, CompressionMode.Decompress)
                 RC = kbprojectFileOld.Load(Me, S, fullload)
                 If RC Then Errors.Clear()
             End If
