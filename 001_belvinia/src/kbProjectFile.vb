@@ -186,9 +186,9 @@ Friend Class kbProjectFile
                     blk.SubIndex = kbStringFunctions.TryGetXmlText(xnode, "./partindex", "0")
                     blk.SubCount = kbStringFunctions.TryGetXmlText(xnode, "./partcount", "0")
                     ' The default compares the number of blocks loaded so far, which is this
-                    ' block's index, against the range. While endblock is still -1 here, every
-                    ' block without a write element defaults to False.
-                    blk.Checked = kbStringFunctions.TryGetXmlText(xnode, "./write", If(Proj.Blocks.Count >= Proj.pStartBlock And Proj.Blocks.Count <= Proj.pEndBlock, "True", "False"))
+                    ' block's index, against the range. While endblock is still -1 here, it
+                    ' counts as running through the last block.
+                    blk.Checked = kbStringFunctions.TryGetXmlText(xnode, "./write", If(Proj.Blocks.Count >= Proj.pStartBlock And (Proj.pEndBlock = -1 Or Proj.Blocks.Count <= Proj.pEndBlock), "True", "False"))
                     blk.Text = kbStringFunctions.TryGetXmlText(xnode, "./blocktext", "")
                     ' Proj.Stat.Ready is re-checked for every block, so after one cache fails to
                     ' deserialize, the caches of all later blocks are skipped too.
@@ -212,6 +212,9 @@ Friend Class kbProjectFile
                         Proj.Info.Images.AddOrSet(id, img)
                     End If
                 Next
+                ' Image ids are stored escaped (EscapeXMLAttribute), the cover id as it is, so a
+                ' cover id that only matches in its escaped form takes that form.
+                If Not Proj.Info.Images.ContainsKey(Proj.Info.CoverID) AndAlso Proj.Info.Images.ContainsKey(modMisc.EscapeXMLAttribute(Proj.Info.CoverID)) Then Proj.Info.CoverID = modMisc.EscapeXMLAttribute(Proj.Info.CoverID)
                 ' This runs only in full loads, after all blocks and images are in place.
                 TextProcessing.Plugins.hyperlinks.Reindicate(Proj)
             Else
