@@ -67,9 +67,9 @@ Class kbResampleStream
         Dim NEWC As Integer
         Dim OUTBUF() As Byte
         Dim FRAMEoffset As Integer
-        ' With input 8000 and output 16000 the ratio is 0.5.
-        ratio = RateIN / RateOUT
-        ' Example: 100 bytes at ratio 0.5 gives 50 output bytes, that is 25 samples.
+        ' With input 8000 and output 16000 the ratio is 2.
+        ratio = RateOUT / RateIN
+        ' Example: 100 bytes at ratio 2 gives 200 output bytes, that is 100 samples.
         NEWC = (((count / 2) * ratio) * 2)
         ' Kept even so every output sample gets both of its bytes.
         If (NEWC Mod 2) <> 0 Then NEWC -= 1
@@ -79,8 +79,8 @@ Class kbResampleStream
             INC = (i) / (ratio)
             ' Moves an odd index back one so the pair starts on a sample boundary.
             If (INC Mod 2) Then INC -= 1
-            OUTBUF(i) = buffer(INC)
-            OUTBUF(i + 1) = buffer(INC + 1)
+            OUTBUF(i) = buffer(offset + INC)
+            OUTBUF(i + 1) = buffer(offset + INC + 1)
         Next
         OutStream.Write(OUTBUF, 0, NEWC)
     End Sub
