@@ -162,7 +162,7 @@ Partial Class DicAnSettings
     ''' that Unicode range. VB string literals have no backslash escapes, so \d reaches the regex
     ''' engine unchanged.
     ''' </summary>
-    Private _FilterPresets As String = vbCrLf & "(?#Латиница)[A-z]" & vbCrLf & "(?#Кириллица)[А-яЁё]" & vbCrLf & "(?#цифры)\d"
+    Private _FilterPresets As String = vbCrLf & "(?#Латиница)[A-Za-z]" & vbCrLf & "(?#Кириллица)[А-яЁё]" & vbCrLf & "(?#цифры)\d"
     Public Event FilterPresetsChanged As EventHandler
     Public Property FilterPresets As String
         Get
