@@ -28,7 +28,7 @@ Class DicEdSettings
     ''' so the text inside it can serve as a label. Ё and ё fall outside the Unicode range А-я, so
     ''' they are listed separately.
     ''' </summary>
-    Private _FilterPresets As String = vbCrLf & "(?#Латиница)[A-z]" & vbCrLf & "(?#Кириллица)[А-яЁё]" & vbCrLf & "(?#цифры)\d"
+    Private _FilterPresets As String = vbCrLf & "(?#Латиница)[A-Za-z]" & vbCrLf & "(?#Кириллица)[А-яЁё]" & vbCrLf & "(?#цифры)\d"
     Private _FilterRegEx As Boolean = True
     ''' <summary>
     ''' Each instance creates its own default Font objects. The getters return the stored instance
