@@ -35,6 +35,10 @@ Friend Class kbSoxAudioSource
         ' between HasExited and Kill makes Kill throw; it has ended, which is all Close asks.
         Try
             If Not sox Is Nothing Then If Not sox.HasExited Then sox.Kill()
+        If Not sox Is Nothing Then
+            sox.Dispose()
+            sox = Nothing
+        End If
         Catch ex As Exception
         End Try
         MyBase.Close()
@@ -141,7 +145,7 @@ Friend Class kbSoxAudioSource
 
     Public ReadOnly Property AudioPos As Single
         Get
-            Return _pos / FMT.ABPS
+            Return _pos / FMT.Hz
         End Get
     End Property
 
