@@ -23,8 +23,9 @@ Namespace belvinia
     Public Property WrittenProjects As ULong
     Public Property WrittenBlocks As ULong
 
-    Public Property ProjectsArchive As New Dictionary(Of String, ProjectArchiveEntery)
+    <XmlIgnore> Public Property ProjectsArchive As New Dictionary(Of String, ProjectArchiveEntery)
     Public Property Projects As List(Of ProjectArchiveEntery)
+    Private Shared ReadOnly StatsLock As New Object
     ''' <summary>
     ''' The key depends only on name, author, sequence and index. Writing a project with the same
     ''' details again updates its entry instead of adding a new one.
@@ -44,6 +45,7 @@ Namespace belvinia
         ' above 1 the project archive is kept as well.
         If SettingsContainer.Settings.Stats <= 0 Then Exit Sub
 
+        SyncLock StatsLock
         If SettingsContainer.Settings.Stats > 1 AndAlso proj IsNot Nothing Then
             Dim Key As String = ProjKey(proj)
             If Stats.ProjectsArchive.ContainsKey(Key) Then
@@ -67,6 +69,7 @@ Namespace belvinia
             .WrittenChars += WrittenChars
             .WrittenBlocks += writtenBlocks
         End With
+        End SyncLock
         Save(False)
     End Sub
 
@@ -139,6 +142,7 @@ Namespace belvinia
     ''' p = 0 clears everything, 1 clears only the totals, and 2 clears only the archive.
     ''' </summary>
     Friend Shared Sub Clear(Optional p As Integer = 0)
+        SyncLock StatsLock
         With Stats
             If p = 2 Or p = 0 Then
                 If .Projects IsNot Nothing Then .Projects.Clear()
@@ -153,6 +157,7 @@ Namespace belvinia
                 .WrittenTimeTicks = 0
             End If
         End With
+        End SyncLock
         Save(True)
     End Sub
 
@@ -164,12 +169,14 @@ Namespace belvinia
         SaveDelay.Enabled = False
         ' The dictionary is not serialized. Projects is rebuilt from it on every save so the file
         ' holds the whole archive.
+        SyncLock StatsLock
         If Stats.Projects Is Nothing Then : Stats.Projects = New List(Of ProjectArchiveEntery) : Else : Stats.Projects.Clear() : End If
         For i = 0 To Stats.ProjectsArchive.Count - 1
             Stats.Projects.Add(Stats.ProjectsArchive.Values(i))
         Next
         Dim x As Xml.XmlDocument = XMLserializer.Serialize(Stats, "kbStats")
         x.Save(StatsXmlFile)
+        End SyncLock
     End Sub
 End Class
 End Namespace
