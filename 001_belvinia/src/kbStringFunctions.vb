@@ -54,9 +54,9 @@ Module kbStringFunctions
     ''' <summary>
     ''' Group 1 is the directory up to the last backslash, group 2 the basename and group 3 the last
     ''' extension. For example, "C:\a\b.c.mp3" gives "C:\a\", "b.c" and ".mp3". A name without a
-    ''' backslash or extension does not match, and all groups are empty.
+    ''' backslash leaves group 1 empty, and a name without an extension leaves group 3 empty.
     ''' </summary>
-    Private pathrgx As New Regex("^(.+\\)([^\\]+?)(\.[^\.]+)$")
+    Private pathrgx As New Regex("^(.*\\)?([^\\]+?)(\.[^\.]+)?$")
 
     Public Sub ForEachRegex(ByVal src As String, ByVal pat As String, ByVal MatchAction As Action(Of Match), ByVal TextAction As Action(Of String), Optional ByVal RegOpt As RegexOptions = RegexOptions.None)
         If String.IsNullOrEmpty(src) Then Return
@@ -228,7 +228,7 @@ Module kbStringFunctions
         r = Replace(r, "&apos;", "'")
         r = Replace(r, "&quot;", """")
         r = Replace(r, "&lsaquo;", "<")
-        r = Replace(r, "&rsaquo", ">")
+        r = Replace(r, "&rsaquo;", ">")
         r = Replace(r, "&frasl;", "/")
         Return r
     End Function
@@ -307,7 +307,7 @@ Module kbStringFunctions
     End Function
     Public Function TrimLongFileName(ByVal s As String, Optional ByVal maxlen As Integer = MAX_FILENAME_LENGTH, Optional ByVal noext As Boolean = False) As String
         Dim r As String
-        Dim sp() As String = Split(s, Path.PathSeparator)
+        Dim sp() As String = Split(s, Path.DirectorySeparatorChar)
         For i = 0 To sp.Length - 2
             ' Each segment except the last that is longer than 248 characters becomes 247
             ' characters plus "~".
@@ -315,7 +315,7 @@ Module kbStringFunctions
                 sp(i) = sp(i).Substring(0, 247) & "~"
             End If
         Next
-        r = Join(sp, Path.PathSeparator)
+        r = Join(sp, Path.DirectorySeparatorChar)
         If r.Length > maxlen Then
             If noext Then
                 ' maxlen - 1 characters plus "~" gives exactly maxlen.
