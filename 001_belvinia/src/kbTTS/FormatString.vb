@@ -439,16 +439,16 @@ Class FormatString
                 ' Consecutive sections of the same kind are joined into one entry.
                 If secList.Count > 0 AndAlso secList(secList.Count - 1)(1) = "1" Then
                     n = secList(secList.Count - 1)
-                    n(0) &= nt.InnerText
+                    n(0) &= OwnText(nt)
                 Else
-                    secList.Add({nt.InnerText, "1"})
+                    secList.Add({OwnText(nt), "1"})
                 End If
             Else
                 If secList.Count > 0 AndAlso secList(secList.Count - 1)(1) = "0" Then
                     n = secList(secList.Count - 1)
-                    n(0) &= bt(nt.Name) & nt.InnerText
+                    n(0) &= bt(nt.Name) & OwnText(nt)
                 Else
-                    secList.Add({bt(nt.Name) & nt.InnerText, "0"})
+                    secList.Add({bt(nt.Name) & OwnText(nt), "0"})
                 End If
             End If
         Next
@@ -459,9 +459,24 @@ Class FormatString
         For i = 0 To secList.Count - 1
             If i > 0 Then sb.Append("|")
             sb.Append(secList(i)(0))
-            MsgBox(secList(i)(0))
         Next
 
+        Return sb.ToString
+    End Function
+
+    Private Shared Function OwnText(ByVal node As XmlNode) As String
+        Dim sb As New StringBuilder
+        For Each cn As XmlNode In node.ChildNodes
+            Select Case cn.Name
+                Case "speak-narration", "speak-direct", "speak-direct-alt", "speak-author", "lat"
+                Case Else
+                    If cn.NodeType = XmlNodeType.Element Then
+                        sb.Append(OwnText(cn))
+                    ElseIf cn.NodeType = XmlNodeType.Text OrElse cn.NodeType = XmlNodeType.CDATA OrElse cn.NodeType = XmlNodeType.Whitespace OrElse cn.NodeType = XmlNodeType.SignificantWhitespace Then
+                        sb.Append(cn.Value)
+                    End If
+            End Select
+        Next
         Return sb.ToString
     End Function
     Public Shared Function MIX(ByVal t As String, Optional ByVal noLines As Boolean = True, Optional ByVal blockNum As Integer = -1)
@@ -488,7 +503,7 @@ Class FormatString
             If m.Value.EndsWith("/>") OrElse m.Value.EndsWith("/ >") Then Continue For
             If m.Value.StartsWith("</") Then 'this is a closing tag
                 stringCls = "<" & m.Value.Substring(2)
-                If el.Peek = stringCls Then el.Dequeue()
+                If el.Count > 0 AndAlso el.Peek = stringCls Then el.Dequeue()
             Else 'this is an opening tag
                 el.Enqueue(m.Value)
             End If
