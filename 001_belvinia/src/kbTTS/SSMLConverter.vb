@@ -204,7 +204,7 @@ Friend MustInherit Class LayoutConverter
                         End If
                     End If
                 Else
-                    MsgBox(ns.Style)
+                    System.Diagnostics.Debug.WriteLine(ns.Style.ToString())
                 End If
             Case TTSprompt.NodeType.pause
                 Dim np = DirectCast(nn, TTSprompt.NodePause)
@@ -395,7 +395,7 @@ Friend Class LayoutELAN : Inherits LayoutConverter
 
         ' "a\nb" becomes "a\r\nb". A \n at the very start has no preceding character and stays
         ' bare.
-        t = System.Text.RegularExpressions.Regex.Replace(t, "([^\r])\n", "$1" & vbCrLf)
+        t = System.Text.RegularExpressions.Regex.Replace(t, "(?<=[^\r])\n", vbCrLf)
 
         t = System.Text.RegularExpressions.Regex.Replace(t, "\r([^\n])", vbCrLf & "$1")
         Return t
