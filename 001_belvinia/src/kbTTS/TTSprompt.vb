@@ -254,6 +254,7 @@ Namespace belvinia.kbTTS
                             tp.WriteText(bld.ToString)
                             bld.Clear()
                         End If
+                        If Not r.MoveNext Then Throw New Exception("Error parsing encocded string")
                         Dim st As SpeechStyleType = readHex(r)
                         If r.Current = "+" Then
                             tp.WriteStyle(st, True)
@@ -293,6 +294,7 @@ Namespace belvinia.kbTTS
                             tp.WriteText(bld.ToString)
                             bld.Clear()
                         End If
+                        If Not r.MoveNext Then Throw New Exception("Error parsing encocded string")
                         Dim idx As Integer = readHex(r)
                         tp.WriteImage(idx)
                         ' readHex already stops on the first non-hex character, so there is no
@@ -305,11 +307,12 @@ Namespace belvinia.kbTTS
                             bld.Clear()
                         End If
                         Dim pt As Integer
+                        If Not r.MoveNext Then Throw New Exception("Error parsing encocded string")
                         Dim spd As Integer = readHex(r)
                         ' Steps over the comma between speed and pitch.
                         If Not r.MoveNext Then Throw New Exception("Error parsing encocded string")
                         pt = readHex(r)
-                        tp.WriteStyle(pt, spd <> 0)
+                        tp.Add(New NodeCustomStyle With {.Speed = spd, .Pitch = pt})
                         If r.Current <> FormatChar Then Throw New Exception("Error parsing encocded string")
                         Exit Select
                     Case ChrW(FormatInt + NodeType.custompause)
@@ -317,6 +320,7 @@ Namespace belvinia.kbTTS
                             tp.WriteText(bld.ToString)
                             bld.Clear()
                         End If
+                        If Not r.MoveNext Then Throw New Exception("Error parsing encocded string")
                         Dim pms As Integer = readHex(r)
                         tp.WritePause(pms)
                         If r.Current <> FormatChar Then Throw New Exception("Error parsing encocded string")
@@ -789,7 +793,7 @@ Namespace belvinia.kbTTS
                 End If
             End If
             ' Element walk: each known element adds its node, then the children of every element,
-            ' known or not, are visited into the same p. Comments, whitespace and other node kinds
+            ' known or not, except a hyperlink with a url, are visited into the same p. Comments, whitespace and other node kinds
             ' add nothing.
             If p Is Nothing Then p = New TTSprompt
             If x.NodeType = XmlNodeType.Text Then
@@ -800,6 +804,8 @@ Namespace belvinia.kbTTS
                         Case "style", "s"
                             Dim m As XmlAttribute = Nothing
                             Dim nst As New NodeStyle
+                            Dim sb As Boolean
+                            If x.Name = "style" AndAlso ((x.Attributes("speed") IsNot Nothing AndAlso x.Attributes("pitch") IsNot Nothing) OrElse (x.Attributes("name") IsNot Nothing AndAlso x.Attributes("set") IsNot Nothing AndAlso System.Boolean.TryParse(x.Attributes("set").Value, sb))) Then GoTo StyleValues
                             If x.Attributes.TryGetAttribute({"clear", "pop", "unset", "remove"}, m) Then
                                 nst.Active = False
                             ElseIf x.Attributes.TryGetAttribute({"set", "push", "add", "push"}, m) Then
@@ -826,10 +832,11 @@ Namespace belvinia.kbTTS
                             p.WriteStyle(v, False)
                             Exit Select
                         Case "style"
+StyleValues:
                             Dim ms As XmlAttribute = x.Attributes("speed")
                             Dim mp As XmlAttribute = x.Attributes("pitch")
                             If Not (ms Is Nothing) And Not (mp Is Nothing) Then
-                                p.WriteStyle(Int32.Parse(mp.Value), Int32.Parse(ms.Value) <> 0)
+                                p.Add(New NodeCustomStyle With {.Speed = Int32.Parse(ms.Value), .Pitch = Int32.Parse(mp.Value)})
                             Else
                                 Dim mn As XmlAttribute = x.Attributes("name")
                                 Dim mb As XmlAttribute = x.Attributes("set")
@@ -870,6 +877,7 @@ Namespace belvinia.kbTTS
                             If i IsNot Nothing Then Integer.TryParse(i.Value, ix)
                             If u IsNot Nothing Then
                                 p.WriteHyperLink(u.Value, x.InnerText, ix)
+                                Return p
                             End If
                     End Select
                     If x.HasChildNodes() Then
