@@ -99,6 +99,7 @@ Friend Class kbTTSDotNet
     ''' </summary>
     Public Sub SpeakSync(ByVal TextToSpeak As String, ByVal IsXML As Boolean) Implements IkbTTSSynth.SpeakSync
         If String.IsNullOrEmpty(TextToSpeak) Then TextToSpeak = " "
+        _textLength = TextToSpeak.Length
         Status.Text = TextToSpeak
         Status.TextFormat = IIf(IsXML, "SSML", "plain text / engine specific")
         DebugCollector.Register(Me)
@@ -139,6 +140,7 @@ Friend Class kbTTSDotNet
             ' The replacement gets the same voice and output stream, so later calls behave as
             ' before.
             tts = New SpeechSynthesizer
+            If Not SettingsContainer.Settings.TTS.DisableSpeakProgress Then AddHandler tts.SpeakProgress, AddressOf tts_SpeakProgress
             SetVoice(_voice)
             If _outstream IsNot Nothing Then SetOutput(_outstream)
         Else
