@@ -43,33 +43,41 @@ Class kbTextProcessor
     Private Cancellation As New HashSet(Of CancellationTokenSource)
     Sub PrepareProject(ByVal Proj As kbProject, key As String)
         Me.Key = key
-        ' A negative count is treated as zero before this run is counted, so IsBusy turns True for
-        ' the new task.
-        If TaskCount < 0 Then TaskCount = 1 Else TaskCount += 1
         Dim cts As New CancellationTokenSource
-        Cancellation.Add(cts)
+        SyncLock Cancellation
+            ' A negative count is treated as zero before this run is counted, so IsBusy turns True for
+            ' the new task.
+            If TaskCount < 0 Then TaskCount = 1 Else TaskCount += 1
+            Cancellation.Add(cts)
+        End SyncLock
         If Settings.Performance.PriorityText < 0 Then Settings.Performance.PriorityText = 0
         ' The token is also passed to StartNew, so a cancellation before the task starts skips
         ' PrepareBackground. The continuation has no options, so it runs on success, fault and
         ' cancellation alike, and always decrements the count.
-        Dim t = Threading.Tasks.Task.Factory.StartNew(Sub() PrepareBackground(Proj, cts), cts.Token)
+        Dim t = Threading.Tasks.Task.Factory.StartNew(Sub() PrepareBackground(Proj, cts, key), cts.Token)
         t.ContinueWith(Sub()
-                           TaskCount -= 1
-                           Try
-                               Cancellation.Remove(cts)
-                           Catch
-                           End Try
+                           SyncLock Cancellation
+                               TaskCount -= 1
+                               Try
+                                   Cancellation.Remove(cts)
+                               Catch
+                               End Try
+                           End SyncLock
                        End Sub)
     End Sub
     Sub Cancel()
-        For Each c In Cancellation
-            If Not c Is Nothing Then c.Cancel()
-        Next
-        ' Marshalled event calls already in flight are let finish before the token set is cleared
-        ' and Key is reset.
-        WaitForEventHandlers()
-        Cancellation.Clear()
-        TaskCount = 0
+        SyncLock Cancellation
+            For Each c In Cancellation
+                If Not c Is Nothing Then c.Cancel()
+            Next
+        End SyncLock
+        ' Off the SyncObj thread, marshalled event calls already in flight are let finish before the
+        ' token set is cleared and Key is reset.
+        If SyncObj Is Nothing OrElse SyncObj.InvokeRequired Then WaitForEventHandlers()
+        SyncLock Cancellation
+            Cancellation.Clear()
+            TaskCount = 0
+        End SyncLock
         Key = String.Empty
     End Sub
 
@@ -81,7 +89,7 @@ Class kbTextProcessor
     ''' dedicated threads, then punctuation pauses. A cancellation in any stage returns without
     ''' ProcessComplete.
     ''' </summary>
-    Private Sub PrepareBackground(ByVal Proj As kbProject, cts As CancellationTokenSource)
+    Private Sub PrepareBackground(ByVal Proj As kbProject, cts As CancellationTokenSource, CurKey As String)
         Dim An As New kbDialogAnalyse
         An.EnableBiLang = Proj.Stat.BiLang
         An.EnableDialog = Proj.Stat.dialAnFlag
@@ -97,7 +105,7 @@ Class kbTextProcessor
         ' Both parallel loops share these options, so a cancellation makes either loop throw
         ' OperationCanceledException.
         Dim po As New ParallelOptions With {.MaxDegreeOfParallelism = Dthreads, .CancellationToken = cts.Token}
-        RaiseProgress(0, 1, Key)
+        RaiseProgress(0, 1, CurKey)
         '-----1-----
         Try
             '-----2------
@@ -182,7 +190,7 @@ Class kbTextProcessor
                                                 Next
                                             End SyncLock
                                             If Not cts.IsCancellationRequested Then
-                                                RaiseProgress(cmplt, pi.CharsCount, Key)
+                                                RaiseProgress(cmplt, pi.CharsCount, CurKey)
                                             End If
                                         End Sub)
 
@@ -233,8 +241,8 @@ Class kbTextProcessor
             Next
             Do
                 ' A signal leads to a check whether all workers have ended. A one-second timeout
-                ' leads to either the cancellation check or a progress report, so progress is
-                ' raised only from this loop.
+                ' leads to the cancellation check, then the same worker check, then a progress
+                ' report, so progress is raised only from this loop.
                 If iwait.WaitOne(1000) Then
                     If pt.All(Function(tt) Not tt.IsAlive) Then Exit Do
                 Else
@@ -249,6 +257,8 @@ Class kbTextProcessor
                             End Try
                         Next
                         Return
+                    ElseIf pt.All(Function(tt) Not tt.IsAlive) Then
+                        Exit Do
                     Else
                         cb.Invoke(Nothing)
                     End If
@@ -288,7 +298,7 @@ Class kbTextProcessor
         '---5 -----
         Proj.Stat.Ready = True
         If Not cts.IsCancellationRequested Then
-            RaiseComplete(Proj, Key, pi.CharsCount, CurDictHash)
+            RaiseComplete(Proj, CurKey, pi.CharsCount, CurDictHash)
         End If
     End Sub
     Private Sub WaitForEventHandlers()
@@ -318,10 +328,10 @@ Class kbTextProcessor
         If SyncObj Is Nothing OrElse Not SyncObj.InvokeRequired Then
             RaiseEvent ProgressUpdate(Me, ea)
         Else
-            WaitEvents += 1
+            Interlocked.Increment(WaitEvents)
             SyncObj.Invoke(Sub()
                                RaiseEvent ProgressUpdate(Me, ea)
-                               WaitEvents -= 1
+                               Interlocked.Decrement(WaitEvents)
                            End Sub, Nothing)
         End If
     End Sub
@@ -345,10 +355,10 @@ Class kbTextProcessor
         If SyncObj Is Nothing OrElse Not SyncObj.InvokeRequired Then
             RaiseEvent ProcessComplete(Me, ea)
         Else
-            WaitEvents += 1
+            Interlocked.Increment(WaitEvents)
             SyncObj.Invoke(Sub()
                                RaiseEvent ProcessComplete(Me, ea)
-                               WaitEvents -= 1
+                               Interlocked.Decrement(WaitEvents)
                            End Sub, Nothing)
         End If
     End Sub
