@@ -88,6 +88,7 @@ Public Class kbTextThreadPool
                 DoTheThing.Set()
             Loop Until Threads(i).Join(1000)
         Next
+        maxthreads = 0
         ' Cleared so that threads started afterwards keep running.
         _exit = False
     End Sub
@@ -133,13 +134,20 @@ Public Class kbTextThreadPool
             ' same items. Otherwise the countdown never reaches zero. An empty collection gives an
             ' already-set event and returns at once.
             Dim countdown As New CountdownEvent(Collection.Count)
+            Dim works As New List(Of ThreadedTask)
             For Each item In Collection
                 Dim work = New ThreadedTask(Sub() Action(item), countdown, cancel)
+                works.Add(work)
                 TaskQueue.Enqueue(work)
             Next
             DoTheThing.Set()
             ' Blocks the caller until every item has been run or skipped by cancellation.
             countdown.Wait()
+            Dim errors As New List(Of Exception)
+            For Each done In works
+                If done.IsFaulted Then errors.AddRange(done.Exception.InnerExceptions)
+            Next
+            If errors.Count > 0 Then Throw New AggregateException(errors)
         Else
             For Each item In Collection
                 ' The sequential path checks for cancellation before each item.
