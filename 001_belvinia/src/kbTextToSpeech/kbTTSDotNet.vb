@@ -170,12 +170,15 @@ Namespace belvinia.kbTextToSpeech
             If SettingsContainer.Settings.TTS.TroubleShootDisableDotNetManaged Then Return
             ' The old synthesizer is paused, replaced, and disposed on a low-priority background
             ' thread, so Cancel does not wait for disposal. Assigning the WithEvents field rewires
-            ' SpeakCompleted to the new instance. SpeakProgress, added with AddHandler in New, is
-            ' not attached to it.
+            ' SpeakCompleted to the new instance. SpeakProgress is attached to it with AddHandler,
+            ' as in New.
             If safecancel Then
                 Dim ttstmp = tts
                 ttstmp.Pause()
                 tts = New SpeechSynthesizer
+                If Not SettingsContainer.Settings.TTS.DisableSpeakProgress Then
+                    AddHandler tts.SpeakProgress, AddressOf tts_SpeakProgress
+                End If
                 Dim t = New System.Threading.Thread(Sub() ttstmp.Dispose()) With {.Priority = ThreadPriority.Lowest, .IsBackground = True}
                 t.Start()
                 SetVoice(_voice)
