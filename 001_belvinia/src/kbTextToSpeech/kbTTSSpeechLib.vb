@@ -65,7 +65,7 @@ Friend Class kbTTSSpeechLib
             If _fmt Is Nothing Then
                 _fmt = New kbTTSFMT(16000, 16, 1)
                 For i = 0 To Slformats.GetLength(0) - 1
-                    If tts.AudioOutputStream.Format.Type = Slformats(i, 3) Then
+                    If tts IsNot Nothing AndAlso tts.AudioOutputStream.Format.Type = Slformats(i, 3) Then
                         _fmt.Hz = Slformats(i, 0)
                         _fmt.Bt = Slformats(i, 1)
                         _fmt.Ch = Slformats(i, 2)
