@@ -29,7 +29,7 @@ Namespace belvinia.kbTextToSpeech
                     Dim ErrStreamR = New IO.StreamReader(ErrInfo.OpenRead, System.Text.Encoding.UTF8)
                     Dim Errinstance() As String = Split(ErrStreamR.ReadLine, vbTab)
                     ErrStreamR.Close()
-                    If MessageBox.Show(String.Format("Во время прыдыдущего запуска программы произошла непредвиденная ошибка при инициализации речевого синтезатора [{1}] ""{2}"" .{0}Внести данный движок в черный список?{0}(Изменить черные списки модулей речевого синтеза можноо в разделе ""Исправление неполадок"" в окне настроек программы)", vbCrLf, If(Errinstance(0) = "0", ".NET", "SAPI5"), Errinstance(1)), "BelviNia", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = System.Windows.Forms.DialogResult.Yes Then
+                    If Errinstance.Length > 1 AndAlso MessageBox.Show(String.Format("Во время прыдыдущего запуска программы произошла непредвиденная ошибка при инициализации речевого синтезатора [{1}] ""{2}"" .{0}Внести данный движок в черный список?{0}(Изменить черные списки модулей речевого синтеза можноо в разделе ""Исправление неполадок"" в окне настроек программы)", vbCrLf, If(Errinstance(0) = "0", ".NET", "SAPI5"), Errinstance(1)), "BelviNia", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = System.Windows.Forms.DialogResult.Yes Then
                         If Errinstance(0) = "0" Then
                             SettingsContainer.Settings.TTS.TroubleShootBlacklistNet &= Errinstance(1)
                         Else
@@ -42,7 +42,7 @@ Namespace belvinia.kbTextToSpeech
             Dim tmptts As IkbTTSSynth = Nothing
             ' The file is created or truncated before the synthesizer is built, so a crash in the
             ' constructor leaves it empty.
-            ErrStream = New IO.StreamWriter(ErrInfo.Create, System.Text.Encoding.UTF8) With {.AutoFlush = True}
+            ErrStream = New IO.StreamWriter(ErrInfo.Create, New System.Text.UTF8Encoding(False)) With {.AutoFlush = True}
             Try
                 If SettingsContainer.Settings.TTS.API = 0 Then
                     tmptts = New kbTTSDotNet
@@ -74,7 +74,11 @@ Namespace belvinia.kbTextToSpeech
                 ' Managed exceptions are shown here and do not count as a crash, because the file
                 ' is still deleted below.
                 ef.ShowErr("Ошибка при инициализации речевого синтеза:" & vbCrLf & vbCrLf & ex.ToString, "TTSInitException", Now)
-                If ef.ExitApp Then End
+                If ef.ExitApp Then
+                    ErrStream.Close()
+                    ErrInfo.Delete()
+                    End
+                End If
                 ef.Dispose()
             End Try
             If tmptts IsNot Nothing Then
