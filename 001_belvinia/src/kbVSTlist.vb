@@ -26,6 +26,7 @@ Friend Class kbVSTlist
             ToolStrip1.Enabled = False
             Me.Cursor = Cursors.WaitCursor
             vList.Cursor = Cursors.WaitCursor
+            Try
             For Each s As String In Str
                 arr = Split(s, ";")
                 If arr.Length = 3 Then
@@ -37,10 +38,12 @@ Friend Class kbVSTlist
                     vList.SetItemChecked(i, Plugin.Checked)
                 End If
             Next
+            Finally
             vList.Enabled = True
             ToolStrip1.Enabled = True
             Me.Cursor = Cursors.Default
             vList.Cursor = Cursors.Default
+            End Try
         End Set
     End Property
     Private Sub tProp_Click(sender As Object, e As EventArgs) Handles tProp.Click
@@ -127,8 +130,8 @@ Friend Class kbVSTlist
                 ' ID has the form "(prefix_NNNNNN_filename)" with a six-digit random number.
                 Dim id As String = "(" & idPrefix & "_" & r.Next(100000, 999999) & fid & ")"
 
-                While IO.File.Exists(appPath("") & "\VSTbanks\" & id & ".*")
-                    id = "(voice_" & r.Next(100000, 999999) & fid & ") "
+                While IO.Directory.Exists(appPath("") & "\VSTbanks") AndAlso IO.Directory.GetFiles(appPath("") & "\VSTbanks", id & ".*").Length > 0
+                    id = "(" & idPrefix & "_" & r.Next(100000, 999999) & fid & ")"
                 End While
                 Plugin.ID = id
                 vList.Items.Add(Plugin)
