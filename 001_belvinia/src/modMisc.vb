@@ -103,7 +103,7 @@ Module modMisc
             If String.IsNullOrEmpty(_VersionString) Then
                 Try
                     Dim tVersion As New kbVersion(Application.ProductVersion)
-                    _VersionString = String.Format("{0}.{1}.{2}.{3} ({4:00}.{5:00}.{6:0000})", _
+                    _VersionString = String.Format("{0}.{1}.{2}.{3} ({4:00}.{5:00}.{6:0000}){7}", _
                                                    tVersion.Major, _
                                                    tVersion.Minor, _
                                                    tVersion.Build, _
@@ -153,6 +153,11 @@ Module modMisc
         inf.AppendLine(number0Key.GetValue("ProcessorNameString"))
         inf.AppendLine(number0Key.GetValue("Identifier"))
         inf.AppendLine(number0Key.GetValue("~Mhz") & "MHz")
+        number0Key.Close()
+        centralProcessorKey.Close()
+        systemKey.Close()
+        descriptionKey.Close()
+        hardwareKey.Close()
         ' There are 1048576 bytes per MB and the result is truncated, e.g. 8589934592 bytes gives
         ' 8192MB.
         inf.AppendLine("RAM: " & Int(My.Computer.Info.TotalPhysicalMemory / 1048576) & "MB")
