@@ -98,9 +98,9 @@ Module modNumeric
 
         ' добавляем ведущие нули
         Dim k As Integer = x.Groups(2).Index
-        ' Each leading zero is spoken, and the last character of z is never counted. For example,
+        ' Each leading zero is spoken, and the last digit of the integer part is never counted. For example,
         ' "007" gives "ноль ноль " before the word for 7.
-        Do While k < z.Length - 1
+        Do While k < x.Groups(2).Index + x.Groups(2).Length - 1 AndAlso k < z.Length - 1
             If Not z(k) = "0"c Then Exit Do
             k += 1
             sb.Append("ноль ")
@@ -382,17 +382,17 @@ Module modNumeric
                     ' in vf.
                     For i = regexp.GetGroupNames.Length - 1 To 0 Step -1
                         groupName = regexp.GetGroupNames()(i)
-                        If Regex.IsMatch(groupName, "\w+\d\d") Then
+                        If Regex.IsMatch(groupName, "\w+\d\d") AndAlso m.Groups(groupName).Success Then
                             Dim mg As Group = m.Groups(groupName)
                             ' The last two characters of the group name give case and form. For
                             ' example, a group named "sum21" is spoken in the genitive, form 1.
                             Dim rp As String = groupName(groupName.Length - 2)
                             Dim rr As String = groupName(groupName.Length - 1)
-                            Dim vfy As String = NumberToString(mg.Value, rp, rr)
+                            Dim vfy As String = NumberToString(Regex.Replace(mg.Value, "^0+(?=\d)", ""), rp, rr)
                             ' Leading zeros are spoken, but the last digit is kept for the number
                             ' itself.
                             For zx = 0 To mg.Length - 2
-                                If Not mg.Value(zx) = "0"c Then Exit For
+                                If Not mg.Value(zx) = "0"c OrElse Not Char.IsDigit(mg.Value(zx + 1)) Then Exit For
                                 vfy = "ноль " & vfy
                             Next
                             vfy = " " & vfy & " "
@@ -410,11 +410,11 @@ Module modNumeric
                             sb.Append("ноль ")
                         Next
                     Else
-                        Do Until vf.StartsWith("0") = False
+                        Do While Regex.IsMatch(vf, "^0\d")
                             sb.Append("ноль ")
                             vf = vf.Substring(1)
                         Loop
-                        sb.Append(NumberToString(m.Value, P.ToString, r.ToString) & " ")
+                        sb.Append(NumberToString(vf, P.ToString, r.ToString) & " ")
                     End If
                 End If
 
@@ -470,6 +470,7 @@ Module modNumeric
         Dim pr() As String
 
         Dim sr As New IO.StreamReader(kbDataFolder.appPath("") & "\numeric.dic")
+        Try
 
         While Not sr.EndOfStream
             line = sr.ReadLine
@@ -500,7 +501,9 @@ Module modNumeric
             End If
         End While
 
-        sr.Close()
+        Finally
+            sr.Close()
+        End Try
     End Sub
 
     Function DictNumeric(ByVal SourceString As String) As String
