@@ -67,6 +67,7 @@ Module modProj
                 r.Text = Me.Text
                 r.TextD = Me.TextD
                 r.Type = Me.Type
+                r.Status = Me.Status
                 Return r
             End Function
             ''' <summary>
@@ -304,8 +305,15 @@ Module modProj
             nd.AppendChild(doc.CreateNode(Xml.XmlNodeType.Element, "blocktitle", "")).InnerText = bl.Name
             nd.AppendChild(doc.CreateNode(Xml.XmlNodeType.Element, "blocktext", "")).InnerText = bl.Text
             ' InnerXml parses TextD as markup, so it must be a well-formed fragment. Otherwise
-            ' XmlException is thrown before any file is opened, and nothing is written.
-            nd.AppendChild(doc.CreateNode(Xml.XmlNodeType.Element, "blockcache", "")).InnerXml = bl.TextD
+            ' XmlException is thrown before any file is opened, and nothing is written. A TextD
+            ' read by LoadProj is already the whole blockcache element and is not wrapped again.
+            If bl.TextD IsNot Nothing AndAlso bl.TextD.StartsWith("<blockcache") Then
+                Dim fr As Xml.XmlDocumentFragment = doc.CreateDocumentFragment
+                fr.InnerXml = bl.TextD
+                nd.AppendChild(fr)
+            Else
+                nd.AppendChild(doc.CreateNode(Xml.XmlNodeType.Element, "blockcache", "")).InnerXml = bl.TextD
+            End If
 
         Next
         If Not IsNothing(proj.Info.Cover) Then pr.AppendChild(doc.CreateNode(Xml.XmlNodeType.Element, "cover", "")).InnerText = Imageb64(proj.Info.Cover)
@@ -382,9 +390,9 @@ Module modProj
 
         w.WriteLine("<?xml version=""1.0"" encoding=""UTF-8"" ?>")
         w.WriteLine("<belvinia xmlns=""belvinia-project"">")
-        w.WriteLine("<title>" & proj.Info.Name & "</title>")
-        w.WriteLine("<author>" & proj.Info.Author & "</author>")
-        w.WriteLine("<sequence>" & proj.Info.Sequence & "</sequence>")
+        w.WriteLine("<title>" & XMLTextToEntity(proj.Info.Name) & "</title>")
+        w.WriteLine("<author>" & XMLTextToEntity(proj.Info.Author) & "</author>")
+        w.WriteLine("<sequence>" & XMLTextToEntity(proj.Info.Sequence) & "</sequence>")
         w.WriteLine("<sequenceindex>" & proj.Info.SequenceIndex & "</sequenceindex>")
         w.WriteLine("<startblock>" & proj.pStartBlock & "</startblock>")
         w.WriteLine("<endblock>" & proj.pEndBlock & "</endblock>")
@@ -398,7 +406,7 @@ Module modProj
         For i = 0 To proj.Blocks.Count - 1
             w.WriteLine("<block>")
             w.WriteLine("<status>" & proj.Blocks(i).Status & "</status>")
-            w.WriteLine("<blocktitle>" & proj.Blocks(i).Name & "</blocktitle>")
+            w.WriteLine("<blocktitle>" & XMLTextToEntity(proj.Blocks(i).Name) & "</blocktitle>")
             Dim xd As New XmlDocument
             ' Setting InnerText through an XmlDocument escapes &, < and > in the block text.
             ' LoadProj removes the xmlns on this element again.
@@ -494,6 +502,7 @@ Module modProj
     End Function
 
     Public Function LoadProj(ByVal pFile As String, Optional ByVal fullload As Boolean = True) As projTp
+        Dim fs As IO.FileStream = Nothing
         Try
             Dim r As New projTp
             r.pFileName = System.IO.Path.GetFileNameWithoutExtension(pFile)
@@ -504,7 +513,7 @@ Module modProj
             ' No external DTDs or entities are fetched while parsing.
             doc.XmlResolver = Nothing
 
-            Dim fs As IO.FileStream = New IO.FileStream(pFile, FileMode.Open)
+            fs = New IO.FileStream(pFile, FileMode.Open)
             Dim sr As Stream
             If System.IO.Path.GetExtension(pFile).ToLower = ".gz" Then
                 r.Compress = True
@@ -597,6 +606,7 @@ Module modProj
             ' damaged, and a placeholder project is returned instead of an exception. Its title
             ' names the file with an error note and Ready is True, so the caller can still list
             ' it.
+            If fs IsNot Nothing Then fs.Close()
             MsgBox("Файл """ & System.IO.Path.GetFileName(pFile) & """ поврежден. Ошибка загрузки XML:" & vbCrLf & ex.Message, MsgBoxStyle.Critical)
             Dim r As New projTp
             r.FullFilename = pFile
@@ -655,6 +665,7 @@ Module modProj
             G.InterpolationMode = Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
             G.DrawImage(I, New Drawing.Rectangle(0, 0, X1, Y1), New Drawing.Rectangle(0, 0, I.Width, I.Height), GraphicsUnit.Pixel)
             G.Dispose()
+            I.Dispose()
             Return Resized
         End If
 
@@ -704,6 +715,7 @@ Module modProj
             Resized.Save(Filename, Drawing.Imaging.ImageFormat.Jpeg)
             G.Dispose()
             Resized.Dispose()
+            I.Dispose()
         End If
 
     End Sub
