@@ -260,11 +260,11 @@ Public Class kbsettings
 
         If Not settingNode Is Nothing Then
             ' Check to see if the node exists, if so then set its new value
-            settingNode.InnerText = propVal.SerializedValue.ToString()
+            settingNode.InnerText = Convert.ToString(propVal.SerializedValue)
         Else
             If IsRoaming(propVal.Property) Then
                 settingNode = SettingsXML.CreateElement(propVal.Name)
-                settingNode.InnerText = propVal.SerializedValue.ToString()
+                settingNode.InnerText = Convert.ToString(propVal.SerializedValue)
                 SettingsXML.SelectSingleNode(SETTINGSROOT).AppendChild(settingNode)
             Else
                 ' Store the value as an XmlElement
@@ -288,7 +288,7 @@ Public Class kbsettings
                 End If
 
                 settingNode = SettingsXML.CreateElement(propVal.Name)
-                settingNode.InnerText = propVal.SerializedValue.ToString()
+                settingNode.InnerText = Convert.ToString(propVal.SerializedValue)
 
                 compNode.AppendChild(settingNode)
             End If
