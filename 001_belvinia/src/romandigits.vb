@@ -55,18 +55,19 @@ Module romandigits
                 targ = targ.Substring(0, indx)
                 ri = ri.Replace(targ & ")", "")
                 ri = ri.Replace("(", "")
-                While ndx < 12
+                While ndx < 13
                     If targ.Length < Letters(ndx).Length Then
                     Else
                         If targ.Substring(0, Letters(ndx).Length) = Letters(ndx) Then
                             rint = rint + (Parts(ndx) * 1000)
-                            targ = targ.Substring(Letters(ndx).Length, targ.Length - 1)
+                            targ = targ.Substring(Letters(ndx).Length)
                             If targ = "" Then Exit While
                             ndx -= 1
                         End If
                     End If
                     ndx += 1
                 End While
+                If ri <> "" Then rint += CLng(romantoint(ri))
                 repVal = rint
             Else
                 ndx = 0
