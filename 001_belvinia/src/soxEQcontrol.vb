@@ -211,9 +211,8 @@ Friend Class soxEQcontrol
                 s = Regex.Match(m.Value, "(?<=equalizer )\d+")
                 If s.Success Then b.Freq = CInt(s.Value)
                 s = Regex.Match(m.Value, "(?<=equalizer \d+ )\d+(\.\d+)?")
-                ' This reverses the dot that the getter writes in place of the comma before CDec
-                ' parses the value.
-                If s.Success Then b.Bw = CDec(s.Value.Replace("."c, ","c))
+                ' The getter always writes a dot, so the value is parsed with the invariant culture.
+                If s.Success Then b.Bw = Decimal.Parse(s.Value, Globalization.CultureInfo.InvariantCulture)
                 s = Regex.Match(m.Value, "(?<=equalizer \d+ \d+(\.\d+)?[qohk]? )\-?\d+")
                 If s.Success Then b.Gain = CInt(s.Value)
                 eq.Add(b)
