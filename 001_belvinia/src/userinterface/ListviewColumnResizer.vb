@@ -31,7 +31,7 @@ Public Class ListviewColumnResizer
             Target.BeginUpdate()
             For col = 0 To colcount
                 If col <> e.ColumnIndex + 1 Then
-                    newsize = newsize - Target.Columns(col).Width
+                    newsize = newsize - If(col = e.ColumnIndex AndAlso Not e.Cancel, e.NewWidth, Target.Columns(col).Width)
                 End If
             Next
             Target.Columns(e.ColumnIndex + 1).Width = newsize
