@@ -1,3 +1,4 @@
+Imports System.Globalization
 Imports System.Text.RegularExpressions
 Namespace belvinia.userinterface
 Public Class NumericUpDownCustomFormat
@@ -46,7 +47,7 @@ Public Class NumericUpDownCustomFormat
             Dim m = Parser.Match(Text)
             Dim d As Decimal
             If m.Success Then
-                If Decimal.TryParse(m.Value, d) Then
+                If Decimal.TryParse(m.Value.Replace(",", "."), NumberStyles.Number, CultureInfo.InvariantCulture, d) Then
                     TrySetValue(d)
                 End If
             End If
