@@ -100,9 +100,13 @@ Namespace belvinia.userinterface
             ' Below 0.001 no fill is drawn, because the wedge would have almost no area.
             If Volume > 0.001 Then
                 Dim bgrd As New LinearGradientBrush(r, Color.LightGreen, Color.OrangeRed, 0)
-                g.FillPath(bgrd, FillPath(r, rRad, Volume))
+                Dim fp As GraphicsPath = FillPath(r, rRad, Volume)
+                g.FillPath(bgrd, fp)
+                If fp IsNot VolPath Then fp.Dispose()
+                bgrd.Dispose()
             End If
             g.DrawPath(p, VolPath)
+            p.Dispose()
 
             ' The "0%" format multiplies by 100 and rounds, so 0.456 shows "46%".
             Dim vs As String = Volume.ToString("0%")
@@ -113,6 +117,7 @@ Namespace belvinia.userinterface
             loc.X = r.Location.X + (r.Width / 2) - (sizeF.Width / 2)
             loc.Y = r.Bottom - sizeF.Height - 1
             g.DrawString(vs, f, Brushes.Black, loc)
+            f.Dispose()
 
             If Image IsNot Nothing Then
                 g.DrawImage(Image, New Point(r.X, 1))
