@@ -19,7 +19,7 @@ Public Class xmlflat
     Public Sub New(xt As String)
         Dim xx = New XmlDocument()
         xx.LoadXml(xt)
-        _Node = xx
+        _Node = xx.DocumentElement
     End Sub
 
     ReadOnly Property Flat As List(Of String)
