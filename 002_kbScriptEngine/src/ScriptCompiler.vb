@@ -21,7 +21,7 @@ Public Class ScriptCompiler
         ElseIf ext = ".cs" Then
             asm = CompileAssembly(IO.File.ReadAllText(FileName, System.Text.Encoding.Default), ScriptLanguage.CS, err)
         ElseIf ext = ".dll" Then
-            asm = System.Reflection.Assembly.LoadFile(FileName)
+            asm = System.Reflection.Assembly.LoadFile(IO.Path.GetFullPath(FileName))
         Else
             Throw New ArgumentException("Can't load script """ & FileName & """")
         End If
@@ -58,12 +58,14 @@ Public Class ScriptCompiler
         Dim scripts As New List(Of Script)
         If ScriptAssembly Is Nothing Then Return scripts
         For Each t As Type In ScriptAssembly.GetTypes
-            If IsScript(t) Then
+            If IsScript(t) AndAlso Not t.IsAbstract Then
                 ' Each Script subclass needs a public parameterless constructor. Every call
                 ' creates new instances.
                 Dim ci As ConstructorInfo = t.GetConstructor(Type.EmptyTypes)
-                Dim script As Script = DirectCast(ci.Invoke(Nothing), Script)
-                scripts.Add(script)
+                If ci IsNot Nothing Then
+                    Dim script As Script = DirectCast(ci.Invoke(Nothing), Script)
+                    scripts.Add(script)
+                End If
             End If
         Next
         Return scripts
@@ -106,9 +108,9 @@ Public Class ScriptCompiler
                          Optional ByRef err As CompilerErrorCollection = Nothing) As Assembly
         Dim prov As CodeDomProvider = GetCodePropvider(Lang)
         Dim CompiledAssembly As CompilerResults = prov.CompileAssemblyFromSource(CompilerParameters, SourceCode)
-        ' Errors also holds warnings, so with WarningLevel 4 a single warning is enough to return
-        ' Nothing instead of the assembly.
-        If CompiledAssembly.Errors.Count = 0 Then
+        ' Errors also holds warnings, so only real errors make this return Nothing instead of
+        ' the assembly.
+        If Not CompiledAssembly.Errors.HasErrors Then
             Return CompiledAssembly.CompiledAssembly
         Else
             ' err is left as the caller passed it when compilation succeeds, so test the returned
@@ -123,7 +125,7 @@ Public Class ScriptCompiler
                          Optional ByRef err As CompilerErrorCollection = Nothing) As Assembly
         Dim prov As CodeDomProvider = GetCodePropvider(Lang)
         Dim CompiledAssembly As CompilerResults = prov.CompileAssemblyFromFile(CompilerParameters, SourceFiles)
-        If CompiledAssembly.Errors.Count = 0 Then
+        If Not CompiledAssembly.Errors.HasErrors Then
             Return CompiledAssembly.CompiledAssembly
         Else
             err = CompiledAssembly.Errors
