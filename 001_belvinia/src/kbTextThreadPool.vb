@@ -63,7 +63,10 @@ Public Class kbTextThreadPool
         Do While True
             If _exit Then Exit Do
             If TaskQueue.TryDequeue(task) Then
-                If Not task.IsCanceled Then task.RunSynchronously()
+                Try
+                    If Not task.IsCanceled Then task.RunSynchronously()
+                Catch ex As InvalidOperationException When task.IsCanceled
+                End Try
                 ' The countdown is signalled for cancelled tasks too, so that the Wait in
                 ' ForEachParallel still returns.
                 task.Countdown.Signal()
