@@ -37,7 +37,7 @@ Friend Class PerfCounter : Implements IDisposable
         Dim cores As Integer = Math.Max(1, Environment.ProcessorCount) ' since we are using ALL cores, it is cpu-usage = 1 - (1/cores) increase = 1.
         ' RawValue counts processor time in 100-nanosecond units, the same unit as TimeSpan.Ticks.
         ' Example: 4 s of processor time over 2 s on 4 cores gives 4 / 2 / 4 = 0.5.
-        _CpuUsage = CSng((Val2 - Val1) / ProcessTime.Ticks / cores)
+        If ProcessTime.Ticks > 0 Then _CpuUsage = CSng((Val2 - Val1) / ProcessTime.Ticks / cores)
 
 
     End Sub
