@@ -86,8 +86,9 @@ Class RuleCollection : Inherits List(Of Rule)
     End Sub
 
     Public Shadows Function Remove(ByVal item As Rule) As Boolean
-        If Dup.Contains(item.rawPattern) Then Dup.Remove(item.rawPattern)
-        Return MyBase.Remove(item)
+        Dim removed As Boolean = MyBase.Remove(item)
+        If removed AndAlso Not Exists(Function(r) String.Equals(r.rawPattern, item.rawPattern)) Then Dup.Remove(item.rawPattern)
+        Return removed
     End Function
 
     ''' <summary>
