@@ -28,7 +28,9 @@ Namespace belvinia.TextProcessing.Dictionary
                     ' A setting of "*" or the IncludeDisabled flag scans the folder and yields
                     ' full paths. Path.Combine returns a rooted second argument unchanged, so the
                     ' combine below works for both full paths and bare names.
-                    If Settings.Dic.dicfilesPreprocess = "*" Or (Group And DicGroup.IncludeDisabled) = DicGroup.IncludeDisabled Then
+                    If Not Directory.Exists(DicConfig.DicFolder(DicGroup.PreProcess)) Then
+                        preprocess = New String() {}
+                    ElseIf Settings.Dic.dicfilesPreprocess = "*" Or (Group And DicGroup.IncludeDisabled) = DicGroup.IncludeDisabled Then
                         preprocess = IO.Directory.GetFiles(DicConfig.DicFolder(DicGroup.PreProcess), "*.dic")
                     Else
                         ' Names are used exactly as written between the commas; entries that do
@@ -62,7 +64,9 @@ Namespace belvinia.TextProcessing.Dictionary
 
                 If (Group And DicGroup.PostProcess) = DicGroup.PostProcess Then
                     Dim postprocess() As String
-                    If Settings.Dic.dicfilesPostprocess = "*" Or (Group And DicGroup.IncludeDisabled) = DicGroup.IncludeDisabled Then
+                    If Not Directory.Exists(DicConfig.DicFolder(DicGroup.PostProcess)) Then
+                        postprocess = New String() {}
+                    ElseIf Settings.Dic.dicfilesPostprocess = "*" Or (Group And DicGroup.IncludeDisabled) = DicGroup.IncludeDisabled Then
                         postprocess = IO.Directory.GetFiles(DicConfig.DicFolder(DicGroup.PostProcess), "*.dic")
                     Else
                         postprocess = Split(Settings.Dic.dicfilesPostprocess, ",")
