@@ -10,7 +10,7 @@ Namespace belvinia.TextProcessing.Plugins
         ''' A zero-width lookbehind, so the split removes no characters. The chunk lengths add up to
         ''' the full text length, which keeps pos aligned with the text.
         ''' </summary>
-        Private Shared ReadOnly rgDialogBreak As New Regex("(?<=[\.,!\?:…]\ {1,2}[-–—]\ {1,2})")
+        Private Shared ReadOnly rgDialogBreak As New Regex("(?<=[\.,!\?:…]\ {1,2}[-–—]\ {1,2})(?!\ )")
         ''' <summary>
         ''' Dialogue means up to six spaces, a dash, one or two spaces, up to four tags, then an
         ''' uppercase Latin or Cyrillic letter.
