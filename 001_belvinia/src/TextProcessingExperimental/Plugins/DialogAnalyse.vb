@@ -12,7 +12,7 @@ Public Class DialogAnalyse
     ''' Zero-width lookbehind: splitting drops no characters, so the parts rejoin to the line and dx
     ''' ends at its length. "— Yes, — he said. — Go." splits after ", — " and ". — ".
     ''' </summary>
-    Private Shared ReadOnly rgDialogBreak As New Regex("(?<=[\.,!\?:…]\ {1,2}[-–—]\ {1,2})")
+    Private Shared ReadOnly rgDialogBreak As New Regex("(?<=[\.,!\?:…]\ {1,2}[-–—]\ {1,2})(?!\ )")
     ''' <summary>
     ''' Up to six leading spaces, a hyphen, en or em dash, one or two spaces, then up to four tags
     ''' before a capital Latin or Cyrillic letter.
