@@ -151,7 +151,9 @@ Public Class FastColoredTextBoxStyleEditor
     Friend Sub ColorButton(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim style As FastColoredTextBoxNS.TextStyle = sender.Tag
         Dim diag As New ColorDialog
-        diag.Color = New Pen(style.ForeBrush).Color
+        Using p As New Pen(style.ForeBrush)
+            diag.Color = p.Color
+        End Using
         If diag.ShowDialog = Windows.Forms.DialogResult.OK Then
             style.ForeBrush = New SolidBrush(diag.Color)
             sender.BackColor = diag.Color
@@ -161,7 +163,9 @@ Public Class FastColoredTextBoxStyleEditor
     Friend Sub BgColorButton(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim style As FastColoredTextBoxNS.TextStyle = sender.Tag
         Dim diag As New ColorDialog
-        diag.Color = New Pen(style.BackgroundBrush).Color
+        Using p As New Pen(style.BackgroundBrush)
+            diag.Color = p.Color
+        End Using
 
         If diag.ShowDialog = Windows.Forms.DialogResult.OK Then
             style.BackgroundBrush = New SolidBrush(diag.Color)
