@@ -33,7 +33,9 @@ Friend Class frmHLconfig
 
     Private Shared Function BrushColor(ByVal b As Brush, ByVal def As Color) As Color
         If b Is Nothing Then Return def
-        Return (New Pen(b)).Color
+        Using p As New Pen(b)
+            Return p.Color
+        End Using
     End Function
 
     Private Sub ShowRule()
