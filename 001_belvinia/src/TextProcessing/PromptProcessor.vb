@@ -135,12 +135,16 @@ Friend Class ProjectProcessor
 
   ''' <summary>
   ''' Each coefficient is that stage's share of all regex rules. For example, 2, 6 and 2 rules give
-  ''' 0.2, 0.6 and 0.2. With no regex rules, each division is 0/0 and gives NaN.
+  ''' 0.2, 0.6 and 0.2. With no regex rules, the three stages share progress equally.
   ''' </summary>
   Public Overrides Sub UpdateDictionaries(Optional Forced As Boolean = False)
     MyBase.UpdateDictionaries(Forced)
     With Plugins
       Dim rules As Integer = .PreProcess.RegexRules.Count + .DicProcessor.RegexRules.Count + .PostProcess.RegexRules.Count
+      If rules = 0 Then
+        CoeffPre = CSng(1 / 3) : CoeffDic = CSng(1 / 3) : CoeffPost = CSng(1 / 3)
+        Return
+      End If
       CoeffPre = CSng(.PreProcess.RegexRules.Count / rules)
       CoeffDic = CSng(.DicProcessor.RegexRules.Count / rules)
       CoeffPost = CSng(.PostProcess.RegexRules.Count / rules)
@@ -272,7 +276,9 @@ Friend Class ProjectProcessor
           If Plugins.PostProcess.Enabled Then .ThreadPool.ForEachParallel(Of Token)(r, Sub(x As Token)
                                                                                          If x.Type = Token.TokenType.text Then x.Cast.Text.re = Plugins.PostProcess.Process(x.Cast.Text.re)
                                                                                          If x.Type = Token.TokenType.dicreplace Then x.Cast.DicReplace.ReplacementString = Plugins.PostProcess.Process(x.Cast.DicReplace.ReplacementString)
-                                                                                         CType(.Progress, Progress.CountdownProgressStatus).Value += 1
+                                                                                         SyncLock .Progress
+                                                                                           CType(.Progress, Progress.CountdownProgressStatus).Value += 1
+                                                                                         End SyncLock
 
                                                                                        End Sub, CType(.CancellationToken, System.Threading.CancellationToken))
         Else
@@ -319,7 +325,9 @@ Friend Class ProjectProcessor
             .ThreadPool.ForEachParallel(Of Token)(r, Sub(x As Token)
                                                        If x.Type = Token.TokenType.text Then x.Cast.Text.re = Plugins.PostProcess.Process(x.Cast.Text.re)
                                                        If x.Type = Token.TokenType.dicreplace Then x.Cast.DicReplace.ReplacementString = Plugins.PostProcess.Process(x.Cast.DicReplace.ReplacementString)
-                                                       CType(.Progress, Progress.CountdownProgressStatus).Value += 1
+                                                       SyncLock .Progress
+                                                         CType(.Progress, Progress.CountdownProgressStatus).Value += 1
+                                                       End SyncLock
 
                                                      End Sub, CType(.CancellationToken, System.Threading.CancellationToken))
           Else
