@@ -156,7 +156,9 @@ Namespace belvinia.TextProcessing.Dictionary
                                                                                    Repl.Add(New Token.DicReplace With {.OriginalString = m.Value.Substring(r.IndexOffset, m.Length - r.LengthOffset), .ReplacementString = m.Result(r.Result), .Rule = r, .Index = m.Index + r.IndexOffset})
                                                                                End If
                                                                            Next m
-                                                                           Processing.Progress.Value += 1
+                                                                           SyncLock Processing.Progress
+                                                                               Processing.Progress.Value += 1
+                                                                           End SyncLock
                                                                        End Sub, Processing.CancellationToken)
 
 
