@@ -89,7 +89,7 @@ Public Class frmDicAnExcEd
         End If
         If FastColoredTextBox1.SelectedText.Length > 0 Then
             kbTextToSpeech.SpeakTest.Speak(FastColoredTextBox1.SelectedText)
-        ElseIf FastColoredTextBox1.Selection.ToLine <> 0 Then
+        ElseIf FastColoredTextBox1.Selection.ToLine >= 0 Then
             kbTextToSpeech.SpeakTest.Speak(FastColoredTextBox1.GetLineText(FastColoredTextBox1.Selection.ToLine))
         End If
     End Sub
