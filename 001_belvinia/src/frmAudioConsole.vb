@@ -95,8 +95,8 @@ Public Class frmAudioConsole
             ' Six digits from 100000 to 999998 plus the file name, e.g. Reverb.dll gives
             ' "(voice_123456_Reverb)".
             Dim vstid As String = "(voice_" & rnd.Next(100000, 999999) & vstfile & ")"
-            While IO.File.Exists(kbDataFolder.appPath & "\VSTbanks\" & vstid & ".*")
-                vstid = "(voice_" & rnd.Next(100000, 999999) & vstfile & ") "
+            While IO.Directory.Exists(kbDataFolder.appPath & "\VSTbanks") AndAlso IO.Directory.GetFiles(kbDataFolder.appPath & "\VSTbanks", vstid & ".*").Length > 0
+                vstid = "(voice_" & rnd.Next(100000, 999999) & vstfile & ")"
             End While
             vst.ID = vstid
             Me.vstvoice.Items.Add(vst)
