@@ -452,7 +452,7 @@ Namespace belvinia
             ' loop so that it consumes the right channel.
             Dim lc As Integer = count / InputFormat.SampleLen
             ds = 0
-            For Bpos = 0 To lc - 1
+            For Bpos = offset / InputFormat.SampleLen To offset / InputFormat.SampleLen + lc - 1
                 If InputFormat.Bt = 16 Then
                     ' Scaled by 1/32768, so -32768 maps to exactly -1.0.
                     ProcessBuffer(0)(ds) = conv.s16(Bpos) / 32768
