@@ -225,7 +225,7 @@ Public Class XmlTextPartitioner : Inherits Concurrent.Partitioner(Of String)
         Do
             For n As Integer = 0 To parts.Count - 1
                 If parts(n).Count <= 0 Then Exit Do
-                r.AppendLine(parts(n).Dequeue())
+                r.Append(parts(n).Dequeue())
             Next
         Loop
         Return r.ToString
