@@ -323,11 +323,13 @@ Friend Class LamePearamControl
                 TextBox1.Location = New Point(106 + 171, 22)
                 nABR.Visible = True
                 lABR.Visible = True
+                If optABR.Checked Then optABR_CheckedChanged(optABR, New EventArgs)
                 optABR.Checked = True
             Case 2
                 TextBox1.Width = 243
                 TextBox1.Location = New Point(42 + 128, 22)
                 nVBR.Visible = True
+                If optVBR.Checked Then optVBR_CheckedChanged(optVBR, New EventArgs)
                 optVBR.Checked = True
             Case 3
                 TextBox1.Visible = True
