@@ -404,7 +404,7 @@ Namespace belvinia.TextProcessing
             'remove long sequences of uppercase letters
             t = System.Text.RegularExpressions.Regex.Replace(t, "([А-ЯЁ])([А-ЯЁ]{11,})", Function(m As System.Text.RegularExpressions.Match) m.Groups(1).Value & m.Groups(2).Value.ToLower)
 
-            t = System.Text.RegularExpressions.Regex.Replace(t, "([^\r])\n", "$1" & vbCrLf)
+            t = System.Text.RegularExpressions.Regex.Replace(t, "(?<=[^\r])\n", vbCrLf)
             t = System.Text.RegularExpressions.Regex.Replace(t, "\r([^\n])", vbCrLf & "$1")
 
             'replace long dashs with hyphen
