@@ -487,7 +487,6 @@ Class FormatString
                 tg(i) = "<speak-narration>" & tg(i)
             End If
             Dim s As String = CloseXMLTags(tg(i))
-            MsgBox(s)
         Next
 
         Return t
