@@ -145,6 +145,7 @@ Namespace belvinia.kbTextToSpeech
             If String.IsNullOrEmpty(TextToSpeak) Then
                 TextToSpeak = " "
             End If
+            _textLength = TextToSpeak.Length
             Status.Text = TextToSpeak
             Status.TextFormat = IIf(IsXML, "SSML", "plain text / engine specific")
             DebugCollector.Register(Me)
