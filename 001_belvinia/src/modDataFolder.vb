@@ -70,8 +70,8 @@ Module modDataFolder
             ' "sub\x.xml" under the target.
             Dim di1 As New IO.FileInfo(IO.Path.Combine(ddi.FullName, i.FullName.Substring(di.FullName.Length + 1)))
             If Not di1.Directory.Exists Then di1.Directory.Create()
-            ' Existing target files are not overwritten; CopyTo throws instead.
-            i.CopyTo(di1.FullName, False)
+            ' Existing target files are overwritten with the source copy.
+            i.CopyTo(di1.FullName, True)
         Next
     End Sub
     Private Function ApplicationData() As String
