@@ -312,8 +312,9 @@ Partial Friend Class frmWrite
         If aa.ShowMsg Then aaMessage.Checked = 1 : aaMessage.Font = New Font(aaMessage.Font, FontStyle.Bold Or FontStyle.Underline) Else aaMessage.Checked = 0 : aaMessage.Font = New Font(aaMessage.Font, FontStyle.Regular)
 
         If aa.ShutDown > 0 Then
-            ' RunCmd and ShutDown are 1-based menu positions here, and 0 means the action is off.
-            aaShutDownSub.Image = aaShutDownSub.DropDownItems(aa.ShutDown - 1).Image
+            ' ShutDown is the item's index (index 0 is the hidden "no action" item), RunCmd below a
+            ' 1-based position; 0 means the action is off.
+            aaShutDownSub.Image = aaShutDownSub.DropDownItems(aa.ShutDown).Image
             aaShutDownSub.Checked = 1
             aaShutDownSub.Font = New Font(aaShutDownSub.Font, FontStyle.Bold Or FontStyle.Underline)
         Else
