@@ -339,16 +339,12 @@ Friend Class ReflectionCloner
     Dim y2 = TryCast(y, System.Collections.IDictionary)
     If y2 Is Nothing Then Return False
 
-    ' The key and value types come from the Keys and Values collections. For example,
-    ' Dictionary(Of String, Integer) gives String and Integer.
-    Dim eTypeK = TypeSystem.GetElementType(x2.Keys.GetType)
-    Dim eTypeV = TypeSystem.GetElementType(x2.Values.GetType)
-
     y2.Clear()
     ' Enumerating IDictionary yields DictionaryEntry values, so Key and Value are late-bound here.
+    ' Each key and value is created by Clone from the source's own type.
     For Each ox In x2
-      Dim ok = ObjectCreator.GetNewObject(eTypeK)
-      Dim ov = ObjectCreator.GetNewObject(eTypeV)
+      Dim ok As Object = Nothing
+      Dim ov As Object = Nothing
       Clone(Of Object)(ox.Key, ok)
       Clone(Of Object)(ox.Value, ov)
       y2.Add(ok, ov)
