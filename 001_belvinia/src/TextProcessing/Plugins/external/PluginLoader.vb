@@ -14,14 +14,14 @@ Namespace belvinia.TextProcessing.Plugins.external
             Dim _assembly As Assembly = Nothing
             Dim PLu As New List(Of iPlugin)
             If Not LoadedAssemblies.TryGetValue(PluginFile, _assembly) Then
-                _assembly = Assembly.LoadFile(PluginFile)
+                _assembly = Assembly.LoadFile(Path.GetFullPath(PluginFile))
                 LoadedAssemblies.Add(PluginFile, _assembly)
             End If
             Dim _types() As Type = _assembly.GetTypes
             For Each _type As Type In _types
-                If GetType(iPlugin).IsAssignableFrom(_type) Then
-                    ' Creates new instances on every call, even for a cached assembly. Each type
-                    ' needs a public parameterless constructor.
+                If GetType(iPlugin).IsAssignableFrom(_type) AndAlso Not _type.IsAbstract AndAlso _type.GetConstructor(Type.EmptyTypes) IsNot Nothing Then
+                    ' Creates new instances on every call, even for a cached assembly. Abstract
+                    ' types and types without a public parameterless constructor are skipped.
                     PLu.Add(CType(Activator.CreateInstance(_type), iPlugin))
                 End If
             Next
