@@ -154,7 +154,7 @@ Class kbDialogAnalyse
         Dim s As String = txt
         s = Replace(s, vbTab, " ")
         s = Replace(s, Chr(160), " ")
-        s = Regex.Replace(s, "([^\r])\n", "$1" & vbCrLf)
+        s = Regex.Replace(s, "(?<=[^\r])\n", vbCrLf)
         s = Regex.Replace(s, "\r([^\n])", vbCrLf & "$1")
 
         ' "- ." is parked as "-_." so the next replace, which drops the space before a period,
