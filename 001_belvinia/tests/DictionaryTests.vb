@@ -72,7 +72,8 @@ Public Class DictionaryTests
 
     <Fact>
     Public Sub EditorAddsRuleSavesItAndAsksAboutUnsavedChangesOnClosing()
-        Dim file As String = UseDic("editor.dic", "кот=ко<т")
+        ' A commented regex rule is kept as written.
+        Dim file As String = UseDic("editor.dic", "//#(з)амок=\1а<мок", "кот=ко<т")
         Dim questions As New List(Of String)
         Dim ed As New frmDiced
         ed.Show()
@@ -83,7 +84,7 @@ Public Class DictionaryTests
         ' A left click on "add" (the handler reads the mouse button), then "save".
         GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(ed.btnAddRule, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
         ed.ToolSave.PerformClick()
-        Assert.Equal({"кот=ко<т", "замок=за<мок"}, IO.File.ReadAllLines(file))
+        Assert.Equal({"//#(з)амок=\1а<мок", "замок=за<мок", "кот=ко<т"}, IO.File.ReadAllLines(file))
 
         ' A rule deleted and not saved: closing asks, and "No" leaves the file as saved.
         ed.btnDelRule.PerformClick()
@@ -91,12 +92,12 @@ Public Class DictionaryTests
         ed.Close()
         t.Stop()
         Assert.Equal({"Обнаружены изменения в словарях"}, questions)
-        Assert.Equal({"кот=ко<т", "замок=за<мок"}, IO.File.ReadAllLines(file))
+        Assert.Equal({"//#(з)амок=\1а<мок", "замок=за<мок", "кот=ко<т"}, IO.File.ReadAllLines(file))
 
         ' Opened again: the saved rules are read back, in the window's last size.
         ed = New frmDiced
         ed.Show()
-        Assert.Equal(2, ed.dicList.VirtualListSize)
+        Assert.Equal(3, ed.dicList.VirtualListSize)
         Assert.Equal(New Drawing.Size(900, 600), ed.Size)
         ed.Close()
     End Sub
@@ -105,6 +106,26 @@ Public Class DictionaryTests
     Public Sub ActiveRuleChangesThePreparedText()
         UseDic("prepare.dic", "$Замок=Зам<ок", "замок=за<мок")
         Assert.Equal("Старый за<мок и Зам<ок.", Prepared("Старый замок и Замок."))
+    End Sub
+
+    <Fact>
+    Public Sub LinkInBracketsLeavesBracketsAndFullStopInTheText()
+        UseDic("link.dic", "кот=ко<т")
+        Assert.Equal("Сайт кота (). Дальше.", Prepared("Сайт кота (http://example.com). Дальше."))
+    End Sub
+
+    <Fact>
+    Public Sub MissingPreprocessFolderDoesNotStopPreparation()
+        UseDic("pre.dic", "замок=за<мок")
+        Dim pre As String = Path.Combine(TestData.DataFolder(), "Dic", "1")
+        Dim moved As String = pre & ".away"
+        If Directory.Exists(pre) Then Directory.Move(pre, moved)
+        Try
+            SettingsContainer.Settings.Dic.dicfilesPreprocess = "*"
+            Assert.Equal("Старый за<мок.", Prepared("Старый замок."))
+        Finally
+            If Directory.Exists(moved) Then Directory.Move(moved, pre)
+        End Try
     End Sub
 
     <Fact>
@@ -198,7 +219,7 @@ Public Class DictionaryTests
     Public Sub TestWindowShowsDictionaryNumeralAndRegexResults()
         UseDic("test.dic", "замок=за<мок")
         Dim numeric As String = Path.Combine(TestData.DataFolder(), "numeric.dic")
-        IO.File.WriteAllText(numeric, "\d+,1,0")
+        IO.File.WriteAllText(numeric, "\d+([.,]\d+)?,1,0")
         Dim dt As New frmDicTest
         Try
             dt.Show()
@@ -212,6 +233,11 @@ Public Class DictionaryTests
             dt.RichTextBox1.Text = "5 котов"
             dt.ToolStripButton5.PerformClick()
             Assert.Equal({"пять", "котов"}, dt.RichTextBox2.Text.Split({" "c}, StringSplitOptions.RemoveEmptyEntries))
+            ' Each leading zero is spoken once, also before a decimal comma.
+            dt.RichTextBox1.Text = "агент 007 выпил 0,5 литра"
+            dt.ToolStripButton5.PerformClick()
+            Assert.Equal("агент ноль ноль семь выпил ноль целых и пять десятых литра",
+                         String.Join(" ", dt.RichTextBox2.Text.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)))
 
             dt.tRegex.PerformClick()
             dt.RichTextBox1.Text = "\d+"
