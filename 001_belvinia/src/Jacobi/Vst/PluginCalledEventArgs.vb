@@ -9,8 +9,8 @@ Namespace belvinia.Jacobi.Vst
    ''' </summary>
    Class PluginCalledEventArgs
       Inherits EventArgs
-      Public Sub New(ByVal message__1 As String)
-         Me.Message = message__1
+      Public Sub New(ByVal message As String)
+         Me.Message = message
       End Sub
       Public Property Message() As String
          Get
