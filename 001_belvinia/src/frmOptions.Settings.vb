@@ -27,7 +27,7 @@ Partial Friend Class frmOptions
         Settings = New kbSettings
         ReflectionCloner.Clone(SettingsContainer.Settings, Settings)
         AddHandler Settings.PropertyRequested, AddressOf Binder.NotifyProperty
-        cApiDotNet.Checked = Settings.TTS.API = 0
+        cApiDotNet.Checked = Settings.TTS.API = kbTextToSpeech.kbTTSApi.DotNET
         cApiSAPI5.Checked = Not cApiDotNet.Checked
         cApi_CheckedChanged(cApiDotNet, e)
         With Settings
@@ -385,7 +385,7 @@ Partial Friend Class frmOptions
 #Region "Синтез речи"
     Private Sub cApi_CheckedChanged(sender As Object, e As EventArgs) Handles cApiDotNet.CheckedChanged
         Dim eng As String = Settings.TTS.Engine
-        Settings.TTS.API = If(cApiDotNet.Checked, 0, 1)
+        Settings.TTS.API = If(cApiDotNet.Checked, kbTextToSpeech.kbTTSApi.DotNET, kbTextToSpeech.kbTTSApi.SAPI5)
         cTTSEngine.Items.Clear()
         cTTSEngine.Items.AddRange(If(cApiDotNet.Checked, kbTextToSpeech.kbTTSDotNet.CachedVoices, kbTextToSpeech.kbTTSSpeechLib.CachedVoices))
         cTTSEngine.Text = eng
@@ -398,7 +398,7 @@ Partial Friend Class frmOptions
     ''' </summary>
     Private Sub ComboSpeakTags_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboSpeakTags.SelectedIndexChanged
         If ComboSpeakTags.SelectedIndex >= 0 Then Settings.TTS.XMLLayout = ComboSpeakTags.SelectedIndex = 1
-        Dim list As PresetListControl = If(Not Settings.TTS.XMLLayout, ElanPresets, If(Settings.TTS.API = 0, SSMLPresets, SXMLPresets))
+        Dim list As PresetListControl = If(Not Settings.TTS.XMLLayout, ElanPresets, If(Settings.TTS.API = kbTextToSpeech.kbTTSApi.DotNET, SSMLPresets, SXMLPresets))
         ElanPresets.Visible = list Is ElanPresets
         SSMLPresets.Visible = list Is SSMLPresets
         SXMLPresets.Visible = list Is SXMLPresets
@@ -462,7 +462,7 @@ Partial Friend Class frmOptions
             Sub()
                 If Not Threading.Monitor.TryEnter(ListenLock) Then Return
                 Try
-                    Dim tts As kbTextToSpeech.IkbTTSSynth = If(api = 0, CType(New kbTextToSpeech.kbTTSDotNet, kbTextToSpeech.IkbTTSSynth), New kbTextToSpeech.kbTTSSpeechLib)
+                    Dim tts As kbTextToSpeech.IkbTTSSynth = If(api = kbTextToSpeech.kbTTSApi.DotNET, CType(New kbTextToSpeech.kbTTSDotNet, kbTextToSpeech.IkbTTSSynth), New kbTextToSpeech.kbTTSSpeechLib)
                     tts.SetVoice(eng)
                     tts.Format = fmt
                     Dim sox As kbAudioSoX = If(fx = "", Nothing, New kbAudioSoX(fx, fmt))

@@ -90,7 +90,7 @@ Friend Class frmRead
     ''' </summary>
     Private Sub StartReading()
         Dim s As kbSettings = SettingsContainer.Settings
-        If s.TTS.API = 0 Then TTS = New kbTTSDotNet Else TTS = New kbTTSSpeechLib
+        If s.TTS.API = kbTTSApi.DotNET Then TTS = New kbTTSDotNet Else TTS = New kbTTSSpeechLib
         TTS.Format = s.TTS.TTSAudioFormat.GetFormat
         TTS.SetVoice(s.TTS.Engine)
         If s.Audio.EnableDSP Then
