@@ -93,7 +93,7 @@ Partial Friend Class frmDiced
         End If
         ' The extra 5 characters are "\Dic\". For example, with appPath "C:\App" (6 characters),
         ' "C:\App\Dic\main.dic" is cut at 11, which leaves "main.dic".
-        If ToolMetaD.Checked Then CType(comboDic, Object).Text = dicEdB(rIndex).DicFile.Substring(appPath().Length + 5)
+        If ToolMetaD.Checked Then comboDic.Text = dicEdB(rIndex).DicFile.Substring(appPath().Length + 5)
 
         dicList.Refresh()
 
@@ -139,7 +139,7 @@ endsel:
         ' When dicEdB is empty, ix ends at -1, so the insert below goes to position 0.
         If ix >= dicEdB.Count Then ix = dicEdB.Count - 1
 
-        rl.DicFile = appPath() & "\Dic\" & DirectCast(comboDic, Object).Text
+        rl.DicFile = appPath() & "\Dic\" & comboDic.Text
 
         If DicTb.Visible Then
             ' In text mode, the rule is inserted as a new line after the caret's line in DicTb,
@@ -175,7 +175,7 @@ endsel:
         lnew.PatternRegex = IIf(Rtype = 1, lnew.Pattern, PatternToRegEx(lnew.Pattern, -1, False))
         lnew.Replacement = Rep
         lnew.CaseSens = CaseS
-        lnew.DicFile = appPath() & "\Dic\" & DirectCast(comboDic, Object).Text
+        lnew.DicFile = appPath() & "\Dic\" & comboDic.Text
 
         addRule(lnew)
 
@@ -197,7 +197,7 @@ endsel:
         lnew.PatternRegex = IIf(CheckRegEx.Checked, lnew.Pattern, PatternToRegEx(lnew.Pattern, -1, False))
         lnew.Replacement = TextBox2.Text
         lnew.CaseSens = CheckCaseSens.Checked
-        lnew.DicFile = appPath() & "\Dic\" & DirectCast(comboDic, Object).Text
+        lnew.DicFile = appPath() & "\Dic\" & comboDic.Text
         lnew.IsComment = CheckComment.Checked
         DicChanged(lnew.DicFile)
         ' Left click inserts after the current rule. Right click inserts before it, and the new
@@ -347,9 +347,9 @@ endsel:
         ct = WrdType(word)
         WrdTrim(word, ct)
         Select Case ct
-            ' Cycles the pattern's capitalisation: shiftUpLower, shiftUpFirstWord,
-            ' shiftUpEachWord, shiftDownAll, and back to shiftUpLower. Unknown types restart at
-            ' shiftUpLower.
+            ' Steps the pattern's wildcard marks: the plain word (shiftUpLower), "wrd*"
+            ' (shiftUpFirstWord), "*wrd" (shiftUpEachWord), "*wrd*" (shiftDownAll), and back to
+            ' the plain word. Unknown types restart at the plain word.
             Case textdepth.shiftUpLower
                 curdep = textdepth.shiftUpFirstWord
             Case textdepth.shiftUpFirstWord
@@ -451,12 +451,12 @@ endsel:
         Dim path As String
         Dim i As Integer
 
-        path = IO.Path.Combine(appPath, "Dic", CType(comboDic, Object).Text)
+        path = IO.Path.Combine(appPath, "Dic", comboDic.Text)
         saveDic(path, "")
 
 
         'удаляем все записи об измененных файлах
-        path = CType(comboDic, Object).Text.ToLower
+        path = comboDic.Text.ToLower
         ' Runs backwards so RemoveAt does not skip entries. Entries are matched by file name only,
         ' ignoring case.
         For i = ChangedFile.Count - 1 To 0 Step -1
@@ -545,7 +545,7 @@ endsel:
                 loadDic(appPath() & "\Dic\" & str, True)
             Next
             FilterList()
-            DirectCast(comboDic, Object).Text = IO.Path.GetFileName(dicEdB(rIndex).DicFile)
+            comboDic.Text = IO.Path.GetFileName(dicEdB(rIndex).DicFile)
         Else
             Dim st As String
             Dim i As Integer
