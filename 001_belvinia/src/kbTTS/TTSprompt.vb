@@ -231,8 +231,7 @@ Namespace belvinia.kbTTS
                 If Not r.MoveNext Then Exit Do
             Loop
             If String.IsNullOrEmpty(s) Then Return 0
-            Dim ss As Integer = Integer.Parse(s, Globalization.NumberStyles.HexNumber)
-            Return ss
+            Return Integer.Parse(s, Globalization.NumberStyles.HexNumber)
         End Function
 
         ''' <summary>
