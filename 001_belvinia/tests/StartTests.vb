@@ -21,6 +21,10 @@ Public Class StartTests
         project.Info.Author = "Автор"
         project.Blocks.Add("Глава 1", "Текст первой главы.")
         project.Save()
+        ' A crash during that run's synthesizer setup left its marker holding only the
+        ' byte-order mark: the start goes on and removes it.
+        Dim marker As String = Path.Combine(TestData.DataFolder(), "ttsinit.err")
+        File.WriteAllBytes(marker, New Byte() {&HEF, &HBB, &HBF})
 
         ' Under the test runner the exe folder (Application.StartupPath) is the runner's, which
         ' lacks the program's own files: the file check lists them and the user goes on. Any
@@ -49,9 +53,16 @@ Public Class StartTests
         ' A copy of the program the user runs at the same time would take the start as its
         ' second instance: this one runs on its own.
         GetType(Global.My.MyApplication).BaseType.GetProperty("IsSingleInstance", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(Global.My.MyProject.Application, False)
-        Global.My.MyApplication.Main(New String() {})
+        Dim markerLeft As Boolean
+        Try
+            Global.My.MyApplication.Main(New String() {})
+        Finally
+            markerLeft = File.Exists(marker)
+            File.Delete(marker)
+        End Try
 
         Assert.Empty(questions)
+        Assert.False(markerLeft)
         Assert.Equal(kbTTSDotNet.CachedVoices.Last(), SettingsContainer.Settings.TTS.Engine)
         Assert.Equal(1, listSize)
         Assert.StartsWith("Проверочная книга|Автор|", row)
