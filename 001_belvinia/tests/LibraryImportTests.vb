@@ -50,6 +50,18 @@ Public Class LibraryImportTests
     End Sub
 
     <Fact>
+    Public Sub PastedTextWithoutALeadingWordGetsTheUnnamedTitle()
+        Dim w As frmWrite = MainWindow()
+        ' The text starts with no letter or digit, so no title can be taken from it.
+        Clipboard.SetText("«Ура»")
+        w.tClipBoardPaste.PerformClick()
+        Assert.Equal("Безымянный", Global.My.MyProject.Forms.frmImport.TextName.Text)
+        Global.My.MyProject.Forms.frmImport.btnAdd.PerformClick()
+
+        Assert.Equal({"Безымянный||"}, Rows(w))
+    End Sub
+
+    <Fact>
     Public Sub RightButtonDropCombinesFilesIntoOneProject()
         Dim w As frmWrite = MainWindow()
         Drop(w, 2, Book("a.txt", "Текст А."), Book("b.txt", "Текст Б."))
@@ -159,6 +171,20 @@ Public Class LibraryImportTests
         Assert.Equal({"Часть 1||"}, Rows(w))
         Dim text As String = kbProject.LoadProj(kbLibrary.Libb.Keys.Single, True).Blocks.Text
         Assert.True(text.IndexOf("Начало.") >= 0 AndAlso text.IndexOf("Начало.") < text.IndexOf("Конец."))
+    End Sub
+
+    <Fact>
+    Public Sub OlderCompressedProjectInTheLibraryOpens()
+        Dim w As frmWrite = MainWindow()
+        ' Saved compressed by an earlier version, in its flat layout.
+        Dim fn As String = Path.Combine(TestData.DataFolder(), "Lib", "Старая.xml.gz")
+        Using s As New StreamWriter(New GZipStream(IO.File.Create(fn), CompressionMode.Compress))
+            s.Write("<?xml version=""1.0"" encoding=""utf-8""?><belvinia><title>Старая книга</title><author>Автор</author><block><blocktitle>Глава 1</blocktitle><blocktext>Жил-был кот.</blocktext></block></belvinia>")
+        End Using
+        w.FillLib()
+
+        Assert.Equal({"Старая книга|Автор|"}, Rows(w))
+        Assert.Contains("Жил-был кот.", kbProject.LoadProj(fn, True).Blocks.Text)
     End Sub
 
     <Fact>
