@@ -134,6 +134,20 @@ Public Class OptionsTests
             End Sub)
     End Sub
 
+    <Fact>
+    Public Sub BitrateModeChosenAfterCustomArgumentsGoesIntoTheArguments()
+        WithOptions(
+            Sub(f, boxes)
+                Dim lame As LamePearamControl = f.LamePearamControl1
+                lame.LAMEArguments = "-b 128"
+                ' Arguments without a bitrate key show the custom mode; the user then picks CBR.
+                lame.LAMEArguments = "-q 2"
+                Assert.Equal(3, lame.cmbBR.SelectedIndex)
+                lame.cmbBR.SelectedIndex = 0
+                Assert.Equal("-b 128 -q 2", f.Settings.Audio.MP3.Arguments)
+            End Sub)
+    End Sub
+
     ''' <summary>
     ''' The page refuses a custom encoder whose program is missing (an empty or wrong path).
     ''' Nothing is saved then, and the window stays open.
