@@ -41,10 +41,12 @@ Public Class ScriptJobsTests
     End Sub
 
     <Fact>
-    Public Sub CsScriptFromFileRunsFromAnyCurrentFolder()
+    Public Sub CsScriptWithAWarningRunsFromAnyCurrentFolder()
+        ' The unused variable gives a compiler warning, which does not stop the script loading.
         Dim f As String = WriteFile("reverse.cs",
             "public class Reverse : kbScriptEngine.Script {" & vbLf &
             "    public override string ProcessText(string s, kbScriptEngine.ProgressStatus p) {" & vbLf &
+            "        int unused;" & vbLf &
             "        char[] c = s.ToCharArray(); System.Array.Reverse(c); return new string(c); } }" & vbLf)
         ' The engine is found where it was loaded from, not in the current folder.
         Dim cwd As String = Environment.CurrentDirectory
