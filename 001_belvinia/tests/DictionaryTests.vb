@@ -134,11 +134,14 @@ Public Class DictionaryTests
         Dim an As New frmDicAn
         an.Show()
         an.tPresets.SelectedIndex = 1
-        an.DictAnalyze("Старый замок." & vbCrLf & "Высокая башня. Замок стоял.")
+        an.DictAnalyze("Старый замок, Игорь." & vbCrLf & "Высокая башня. Замок стоял.")
         WaitFor(Function() an.Analyser.Words.Count > 0 AndAlso an.Analyser.Words.All(Function(w) w.DicState <> TriState.Unknown), 15)
         Dim words As Dictionary(Of String, word) = an.Analyser.Words.ToDictionary(Function(w) w.kr.ToLower)
         Assert.Equal(TriState.True, words("замок").DicState)
         Assert.Equal(TriState.False, words("башня").DicState)
+        ' A capital after a comma is a name already where the word first stands.
+        Assert.Equal(1, words("игорь").isNameCount)
+        Assert.Equal(0, words("высокая").isNameCount)
 
         ' "Контекст" marks the word where it stands in the text, after a vbCrLf line break.
         an.ListView1.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "башня").Selected = True

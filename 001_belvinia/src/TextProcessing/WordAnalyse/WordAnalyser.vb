@@ -131,7 +131,7 @@ Namespace belvinia.TextProcessing.WordAnalyse
 							ls = RTrim(t.Substring(m.Index - 9, 9))
 							If ls.Length > 0 Then
 								sc = ls.ToCharArray
-								isn = Regex.Match(CStr(sc.Last), "[А-Яа-яЁёA-Za-z]").Success
+								isn = Regex.Match(CStr(sc.Last), "[А-Яа-яЁёA-Za-z,]").Success
 							End If
 						End If
 					End If
@@ -341,7 +341,7 @@ Namespace belvinia.TextProcessing.WordAnalyse
 						If FilterRegex Then
 							' When FilterRgx is Nothing, the word stays hidden.
 							If FilterRgx IsNot Nothing Then
-								w.Visible = If(FilterRgx.IsMatch(w.kr), TriState.True, TriState.False)
+								w.Visible = If(FilterRgx.IsMatch(w.kr) Xor Invert, TriState.True, TriState.False)
 							End If
 						Else
 							If (InStr(w.kr, FilterString,

@@ -89,8 +89,8 @@ Friend Class WordAnalyser
             If ht.TryGetValue(mt.Value, wd) Then
                 IsNx = False
                 ' A capitalised word with a lowercase rest counts as a name only if the nearest
-                ' non-space character in the 9 before it is a letter (or, for a word already
-                ' known, a comma). So "the Ivan" counts, but ". Ivan" does not. The Index >= 9
+                ' non-space character in the 9 before it is a letter or a comma. So "the Ivan" counts,
+                ' but ". Ivan" does not. The Index >= 9
                 ' test keeps Substring in range, so a word in the first 9 characters is never
                 ' counted as a name.
                 If Char.IsUpper(wd.cp.ToCharArray.First) AndAlso _
@@ -116,7 +116,7 @@ Friend Class WordAnalyser
                     wtext = RTrim(t.Substring(mt.Index - 9, 9))
                     If wtext.Length > 0 Then
                         utx = wtext.ToCharArray
-                        IsNx = Regex.Match(utx.Last, "[А-Яа-яЁёA-Za-z]").Success
+                        IsNx = Regex.Match(utx.Last, "[А-Яа-яЁёA-Za-z,]").Success
                     End If
                 End If
                 wd = New word
