@@ -83,12 +83,16 @@ Public Class WritingTests
 
     ''' <summary>
     ''' A two-chapter project written to MP3: a file a chapter named from the patterns, with ID3v2
-    ''' (title first) and ID3v1 tags, a playlist, and audio sox reads back that is longer for the
-    ''' longer chapter.
+    ''' (title first; version 2.4 chosen, so frame sizes are synchsafe, the cover's too) and ID3v1
+    ''' tags, a playlist, and audio sox reads back that is longer for the longer chapter.
     ''' </summary>
     <Fact>
     Public Sub WritesChaptersToMp3()
         Dim f As frmWrite = ShowLibrary("Жил-был кот.", "Однажды кот пошёл гулять в лес и встретил там ежа. Они подружились и вместе пили чай до самого вечера.")
+        Dim tags As String = SettingsContainer.Settings.Audio.MP3.Tags
+        Dim v24() As String = Split(tags, ChrW(31))
+        v24(3) = "4"
+        SettingsContainer.Settings.Audio.MP3.Tags = Join(v24, ChrW(31))
         Try
             f.btnWriteProj_Click(f.btnWriteProj, EventArgs.Empty)
             Assert.True(WaitFor(Function() File.Exists(Chapter(2)) AndAlso Not f.btnStop.Enabled))
@@ -104,10 +108,25 @@ Public Class WritingTests
                 Assert.Equal("TAG", Text.Encoding.ASCII.GetString(bytes, bytes.Length - 128, 3))
                 Assert.Contains("Глава " & n, Text.Encoding.GetEncoding(1251).GetString(bytes, 0, 200))
             Next
+            ' The frames of the first file, walked by their sizes: the comment and the link each
+            ' follow an empty description.
+            Dim tag As Byte() = File.ReadAllBytes(Chapter(1))
+            Dim frames As New Dictionary(Of String, String)
+            Dim pos As Integer = 10
+            While pos < 10 + (CInt(tag(6)) << 21 Or CInt(tag(7)) << 14 Or CInt(tag(8)) << 7 Or tag(9)) AndAlso tag(pos) <> 0
+                Dim size As Integer = CInt(tag(pos + 4)) << 21 Or CInt(tag(pos + 5)) << 14 Or CInt(tag(pos + 6)) << 7 Or tag(pos + 7)
+                frames.Add(Text.Encoding.ASCII.GetString(tag, pos, 4), Text.Encoding.GetEncoding(1251).GetString(tag, pos + 10, size))
+                pos += 10 + size
+            End While
+            Assert.Equal(ChrW(0) & "Глава 1" & ChrW(0), frames("TIT2"))
+            Assert.StartsWith(ChrW(0) & "eng" & ChrW(0) & "BelviNia v", frames("COMM"), StringComparison.Ordinal)
+            Assert.StartsWith(ChrW(0) & ChrW(0) & "http", frames("WXXX"), StringComparison.Ordinal)
+            Assert.True(frames("APIC").Length > 1000)
             Dim len1 As Double = Double.Parse(Run("sox", "--i -D """ & Chapter(1) & """"), Globalization.CultureInfo.InvariantCulture)
             Dim len2 As Double = Double.Parse(Run("sox", "--i -D """ & Chapter(2) & """"), Globalization.CultureInfo.InvariantCulture)
             Assert.InRange(len1, 0.5, len2 - 1)
         Finally
+            SettingsContainer.Settings.Audio.MP3.Tags = tags
             CloseLibrary(f)
         End Try
     End Sub

@@ -267,8 +267,9 @@ Namespace belvinia.kbID3TAG
             bw.BaseStream.Position = spos
             Dim l() As Byte = BitConverter.GetBytes(frameLen) ' Frame length
             ' BitConverter gives little-endian bytes on usual platforms, and the frame size is
-            ' stored big-endian.
+            ' stored big-endian; version 2.4 stores it synchsafe, as the tag size.
             Array.Reverse(l)
+            If TagSubVersion = ID3V2SubVersion.ID3V2_4 Then l = taglen(CInt(frameLen))
             bw.Write(l)
             ' Return to the end so the next frame appends after this one.
             bw.BaseStream.Seek(0, SeekOrigin.End)
@@ -283,13 +284,16 @@ Namespace belvinia.kbID3TAG
             bw.Write(New Byte() {0, 0, 0, 0, 0, 0})
             If enc = TagEncoding.ISO Then
                 bw.Write(New Byte() {0})
-                ' Comment frames carry a three-letter language code after the encoding byte.
+                ' Comment frames carry a three-letter language code after the encoding byte. Comment
+                ' and link frames then hold an empty description ahead of the text.
                 If FieldName = "COMM" Then bw.Write(System.Text.Encoding.ASCII.GetBytes(New Char() {"e"c, "n"c, "g"c}))
+                If FieldName = "COMM" OrElse FieldName = "WXXX" Then bw.Write(New Byte() {0})
                 bw.Write(System.Text.Encoding.GetEncoding(1251).GetBytes(FieldVal.ToCharArray))
                 bw.Write(New Byte() {0})
             ElseIf enc = TagEncoding.UNICODE Then
                 bw.Write(New Byte() {1})
                 If FieldName = "COMM" Then bw.Write(System.Text.Encoding.ASCII.GetBytes(New Char() {"e"c, "n"c, "g"c}))
+                If FieldName = "COMM" Then bw.Write(New Byte() {255, 254, 0, 0})
                 ' This byte order mark matches Encoding.Unicode, which is little-endian.
                 bw.Write(New Byte() {255, 254})
                 bw.Write(System.Text.Encoding.Unicode.GetBytes(FieldVal.ToCharArray))
@@ -297,16 +301,19 @@ Namespace belvinia.kbID3TAG
             ElseIf enc = TagEncoding.UNICODE_BE Then
                 bw.Write(New Byte() {2})
                 If FieldName = "COMM" Then bw.Write(System.Text.Encoding.ASCII.GetBytes(New Char() {"e"c, "n"c, "g"c}))
+                If FieldName = "COMM" Then bw.Write(New Byte() {0, 0})
                 bw.Write(System.Text.Encoding.BigEndianUnicode.GetBytes(FieldVal.ToCharArray))
                 bw.Write(New Byte() {0, 0})
             ElseIf enc = TagEncoding.UTF8 Then
                 bw.Write(New Byte() {3})
                 If FieldName = "COMM" Then bw.Write(System.Text.Encoding.ASCII.GetBytes(New Char() {"e"c, "n"c, "g"c}))
+                If FieldName = "COMM" Then bw.Write(New Byte() {0})
                 bw.Write(System.Text.Encoding.UTF8.GetBytes(FieldVal.ToCharArray))
                 bw.Write(New Byte() {0})
             Else
                 bw.Write(New Byte() {0})
                 If FieldName = "COMM" Then bw.Write(System.Text.Encoding.ASCII.GetBytes(New Char() {"e"c, "n"c, "g"c}))
+                If FieldName = "COMM" Then bw.Write(New Byte() {0})
                 bw.Write(System.Text.Encoding.GetEncoding(1251).GetBytes(FieldVal.ToCharArray))
                 bw.Write(New Byte() {0})
             End If
@@ -314,6 +321,7 @@ Namespace belvinia.kbID3TAG
             bw.BaseStream.Position = spos
             Dim l() As Byte = BitConverter.GetBytes(frameLen) ' Frame length
             Array.Reverse(l)
+            If TagSubVersion = ID3V2SubVersion.ID3V2_4 Then l = taglen(CInt(frameLen))
             bw.Write(l)
             bw.BaseStream.Seek(0, SeekOrigin.End)
         End Sub
