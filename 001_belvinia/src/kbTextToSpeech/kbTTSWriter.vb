@@ -224,7 +224,7 @@ Namespace belvinia.kbTextToSpeech
 					End If
 				End If
 				Dim ppd As ProjProgressData = Nothing
-				If ProjProgr.TryGetValue(Worker.Task.ProjKey, ppd) Then
+				If Not String.IsNullOrEmpty(Worker.Task.ProjKey) AndAlso ProjProgr.TryGetValue(Worker.Task.ProjKey, ppd) Then
 					' This worker's in-flight count is zeroed so its characters are not counted in
 					' both WrittenChars and TempChars.
 					ppd.TempChars(Worker.ID) = 0
@@ -335,8 +335,10 @@ Namespace belvinia.kbTextToSpeech
 					Exit Sub
 				End If
 				TTS.Status.TimeoutCount += 1
-				RaiseEvent onTimeOut(Me, TimeOutMode)
+				' Canceled first, so the output is closed before the handler deletes or keeps it
+				' and disposes this worker.
 				Cancel()
+				RaiseEvent onTimeOut(Me, TimeOutMode)
 			End Sub
 			Private Sub EncErr()
 				oops = True
@@ -691,7 +693,7 @@ Namespace belvinia.kbTextToSpeech
 				Dim fp As Integer = (Workers(i).Progress.Position / Workers(i).Progress.Length) * 100
 				RaiseEvent FileProgress(Workers(i).Task.AudioFile, fp)
 				Dim ppd As ProjProgressData = Nothing
-				If ProjProgr.TryGetValue(Workers(i).Task.ProjKey, ppd) Then
+				If Not String.IsNullOrEmpty(Workers(i).Task.ProjKey) AndAlso ProjProgr.TryGetValue(Workers(i).Task.ProjKey, ppd) Then
 					ppd.TempChars(i) = Workers(i).Progress.Position
 					If Not jpd.ProjStates.ContainsKey(Workers(i).Task.ProjKey) Then
 						jpd.ProjStates.Add(Workers(i).Task.ProjKey, ppd)
