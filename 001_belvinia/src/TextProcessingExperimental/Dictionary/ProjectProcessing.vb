@@ -229,7 +229,11 @@ Namespace belvinia.TextProcessingExperimental.Dictionary
             upd.Enabled = False
             SyncLock SyncEvent
                 Task.Cancellation.Cancel()
-                Task.Task.Wait()
+                Try
+                    Task.Task.Wait()
+                Catch ex As AggregateException
+                    ' The run's own failure is reported by the continuation, not by Cancel.
+                End Try
             End SyncLock
         End Sub
         Public Sub PrepareProject(ByVal pj As kbProject, ByVal key As String)
@@ -238,11 +242,17 @@ Namespace belvinia.TextProcessingExperimental.Dictionary
             Processor.UpdateDictionaries()
             _Task = New ProjectTask(pj, Processor)
             ' Registered before Start so completion is not missed. It runs on any outcome but
-            ' raises the event only without cancellation, marshalled to the sync target.
+            ' raises the event only without cancellation or failure, marshalled to the sync
+            ' target; a failure is rethrown there instead.
             Task.Task.ContinueWith(
-                Sub()
+                Sub(t)
                     upd.Enabled = False
                     If Not Task.Cancellation.IsCancellationRequested Then
+                        If t.IsFaulted Then
+                            Dim fault As AggregateException = t.Exception
+                            syncTarget.BeginInvoke(New Action(Sub() Throw fault), Nothing)
+                            Return
+                        End If
                         If syncTarget.InvokeRequired Then
                             syncTarget.Invoke(RaiseComplete, Nothing)
                         Else
