@@ -73,7 +73,7 @@ Friend Class DebugProcessor
 
   ''' <summary>
   ''' Exact-pattern tables are checked first and never cached. Regex answers, both positive and
-  ''' negative, are cached per exact string.
+  ''' negative, are cached per exact string until the next update or added regex rule.
   ''' </summary>
   Public Function HasWord(w As String) As Boolean
     If Plugins.DicProcessor.OptimizedCaseSensitive.ContainsKey(w) Then Return True
@@ -110,6 +110,7 @@ Friend Class DebugProcessor
         Re.Preference = p
         If Not Re.Optimized Then
           .RegexRules.Add(Re)
+          cachedwords.Clear()
         Else
           If Re.IgnoreCase Then
             .OptimizedIgnoreCase.Add(.Parser.Rule.Pattern, Re)
