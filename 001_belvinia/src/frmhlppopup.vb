@@ -84,20 +84,20 @@ Friend Class frmhlppopup
         Dim WorkingArea As Rectangle
         Dim FormRight, FormBottom As Integer
         WorkingArea = Screen.GetWorkingArea(Me)
-        ' For example, Left 1000 and a text right edge of 343 give 1350. Against a width of 1280,
-        ' the form moves 70 px left.
+        ' For example, Left 1000 and a text right edge of 343 give 1350. Against a working area
+        ' whose right edge is 1280, the form moves 70 px left.
         FormRight = Me.Left + rHelpText.Bounds.Right + 8 - 1
         FormBottom = Me.Top + rHelpText.Bounds.Bottom + 8 - 1
 
-        If FormRight > WorkingArea.Width Then
-            Me.Left = Me.Left - (FormRight - WorkingArea.Width)
+        If FormRight > WorkingArea.Right Then
+            Me.Left = Me.Left - (FormRight - WorkingArea.Right)
         End If
 
-        If FormBottom > WorkingArea.Height Then
+        If FormBottom > WorkingArea.Bottom Then
             ' The form moves up, so ArrowArea moves down by the same amount. This keeps the arrow
             ' aimed at the same screen spot. It must run before CutOut, which reads ArrowArea.
-            ArrowArea.Y = ArrowArea.Y + (FormBottom - WorkingArea.Height)
-            Me.Top = Me.Top - (FormBottom - WorkingArea.Height)
+            ArrowArea.Y = ArrowArea.Y + (FormBottom - WorkingArea.Bottom)
+            Me.Top = Me.Top - (FormBottom - WorkingArea.Bottom)
         End If
 
     End Sub
