@@ -493,22 +493,22 @@ Class FormatString
     End Function
 
     ''' <summary>
-    ''' Appends closing tags for opening tags left open, in the order they were opened. A close tag
-    ''' removes an entry only when it matches the oldest one. Self-closing tags are ignored.
+    ''' Appends closing tags for opening tags left open, the last opened first. A close tag
+    ''' removes an entry only when it matches the newest one. Self-closing tags are ignored.
     ''' </summary>
     Private Shared Function CloseXMLTags(ByVal t As String) As String
-        Dim el As New Queue(Of String), stringCls As String
+        Dim el As New Stack(Of String), stringCls As String
         For Each m As Match In Regex.Matches(t, "<[^>]+?>")
             If m.Value.EndsWith("/>") OrElse m.Value.EndsWith("/ >") Then Continue For
             If m.Value.StartsWith("</") Then 'this is a closing tag
                 stringCls = "<" & m.Value.Substring(2)
-                If el.Count > 0 AndAlso el.Peek = stringCls Then el.Dequeue()
+                If el.Count > 0 AndAlso el.Peek = stringCls Then el.Pop()
             Else 'this is an opening tag
-                el.Enqueue(m.Value)
+                el.Push(m.Value)
             End If
         Next
         While el.Count > 0
-            stringCls = el.Dequeue
+            stringCls = el.Pop
             stringCls = "</" & stringCls.Substring(1)
             t &= stringCls
         End While
