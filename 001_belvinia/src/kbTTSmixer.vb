@@ -131,8 +131,6 @@ Friend Class kbTTSmixer
     End Sub
 
     Public Function SetVoice(ByVal VoiceString As String) As Boolean Implements kbTextToSpeech.IkbTTSSynth.SetVoice
-        MsgBox(VoiceString)
-
         Dim voices() As String = Split(VoiceString, "|")
 
         ' Expects "prefix:name|prefix:name". The prefix is 5 or 6 characters long. Any other
