@@ -168,7 +168,7 @@ Namespace belvinia.kbTTS
         ''' <summary>
         ''' Text is written raw. Every other node becomes its marker, its data, then FormatChar.
         ''' Example: a 500 ms custom pause becomes U+FE06 "1F4" U+FE00. Text must not contain U+FE00
-        ''' to U+FE07, which the decoder drops or reads as markers.
+        ''' to U+FE08, which the decoder drops or reads as markers.
         ''' </summary>
         Function ToEncodedString() As String
             Dim s As New StringBuilder
@@ -204,6 +204,13 @@ Namespace belvinia.kbTTS
                         Case NodeType.img
                             s.Append(DirectCast(n, NodeImage).Index.ToString("X"))
                         Case NodeType.block
+                        Case NodeType.hyperlink
+                            ' Index in hex, then the url and the text, each after the hyperlink
+                            ' marker.
+                            Dim nh As NodeHyperlink = DirectCast(n, NodeHyperlink)
+                            s.Append(nh.index.ToString("X"))
+                            s.Append(ChrW(FormatInt + NodeType.hyperlink)).Append(nh.url)
+                            s.Append(ChrW(FormatInt + NodeType.hyperlink)).Append(nh.text)
                     End Select
                     s.Append(FormatChar)
                 End If
@@ -331,6 +338,25 @@ Namespace belvinia.kbTTS
                         End If
                         tp.Add(New NodeBlock())
                         If Not r.MoveNext OrElse r.Current <> FormatChar Then Throw New Exception("Error parsing encocded string")
+                        Exit Select
+                    Case ChrW(FormatInt + NodeType.hyperlink)
+                        If bld.Length > 0 Then
+                            tp.WriteText(bld.ToString)
+                            bld.Clear()
+                        End If
+                        If Not r.MoveNext Then Throw New Exception("Error parsing encocded string")
+                        Dim hidx As Integer = readHex(r)
+                        If r.Current <> ChrW(FormatInt + NodeType.hyperlink) Then Throw New Exception("Error parsing encocded string")
+                        ' The url runs up to the next hyperlink marker, the text up to FormatChar.
+                        Dim hl() As String = {String.Empty, String.Empty}
+                        For k As Integer = 0 To 1
+                            Do
+                                If Not r.MoveNext() Then Throw New Exception("Error parsing encocded string")
+                                If r.Current = If(k = 0, ChrW(FormatInt + NodeType.hyperlink), FormatChar) Then Exit Do
+                                hl(k) &= r.Current
+                            Loop
+                        Next
+                        tp.WriteHyperLink(hl(0), hl(1), hidx)
                         Exit Select
                     Case Else
                         bld.Append(r.Current)
